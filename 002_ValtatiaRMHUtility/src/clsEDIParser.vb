@@ -1,0 +1,3 @@
+Public Class clsEDIParser
+
+End Class

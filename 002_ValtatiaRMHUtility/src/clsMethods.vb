@@ -220,4 +220,44 @@ Public Class clsMethods
 
         Return dtDateTime
     End Function
+
+    ''' <summary>
+    ''' A full path is returned as it is; any other folder is taken under the root (and the sub folder,
+    ''' when one is given).
+    ''' </summary>
+    Public Shared Function GetCompleteFolderPath(strRootFolder As String, strSubFolder As String, strFolder As String) As String
+        If IO.Path.IsPathRooted(strFolder) Then Return strFolder
+        Return IO.Path.Combine(IO.Path.Combine(strRootFolder, strSubFolder), strFolder)
+    End Function
+
+    ''' <summary>
+    ''' True when the folder exists, or was missing and has been created.
+    ''' </summary>
+    Public Shared Function CheckDirectory(strPath As String, Optional blnCreateIfMissing As Boolean = False) As Boolean
+        If IO.Directory.Exists(strPath) Then Return True
+        If blnCreateIfMissing Then IO.Directory.CreateDirectory(strPath)
+        Return blnCreateIfMissing
+    End Function
+
+    ''' <summary>
+    ''' Reads a CSV file into a table of that name; with a header row, it gives the column names.
+    ''' </summary>
+    Public Shared Function ReadTextFileToDataTable(strFilePath As String, strTableName As String, Optional blnIsFirstRowHeader As Boolean = True) As System.Data.DataTable
+        Return Valtatia.Utils.Data.Csv.ReadCsvToDataTable(strFilePath, blnIsFirstRowHeader, strTableName)
+    End Function
+
+    ''' <summary>
+    ''' Tries the delete up to intTries times, half a second apart; False when every try failed.
+    ''' </summary>
+    Public Shared Function DeleteFile(strFilePath As String, Optional intTries As Integer = 1) As Boolean
+        For i As Integer = 1 To intTries
+            Try
+                IO.File.Delete(strFilePath)
+                Return True
+            Catch ex As Exception
+                If i < intTries Then Threading.Thread.Sleep(500)
+            End Try
+        Next
+        Return False
+    End Function
 End Class

@@ -45,6 +45,15 @@ Public Class clsSettings
     Public XeroEndOfDayTaxRateNonRevenueAcc As String = "BAS Excluded"
     Public XeroStoreInitialName As String = ""
 
+    ' Read by the service (RMHUtilityService, clsEDIFileImportingHelper). The three folders may be
+    ' names under EDIRootFolder or full paths.
+    Public EDIScheduleIntervalInSecond As Integer = 60
+    Public EDIAutoCalculateTax As Boolean = True
+    Public EDIRootFolder As String = ""
+    Public EDIMonitoringFolder As String = ""
+    Public EDIProcessedFolder As String = ""
+    Public EDIErrorFolder As String = ""
+
     ''' <summary>
     ''' FileMode.Create truncates an existing file. Every failure is swallowed, so callers get no
     ''' signal that the save did not happen.

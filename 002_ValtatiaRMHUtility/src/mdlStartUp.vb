@@ -14,7 +14,8 @@ Module mdlStartUp
     End Sub
 
     Public Sub ServiceMain()
-
+        ' Hands the service to the service host (the Windows service manager, or mono-service).
+        System.ServiceProcess.ServiceBase.Run(New RMHUtilityService())
     End Sub
 
     Public Sub Main()

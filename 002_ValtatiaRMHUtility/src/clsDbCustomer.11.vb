@@ -11,7 +11,7 @@ Partial Friend NotInheritable Class clsDbCustomer
   ''' <param name="stTransaction">Transaction to enroll in, or null to skip.</param>
   ''' <param name="intID">Table key.</param>
   ''' <param name="aspParams">List of column values to update, as SqlParameter objects.</param>
-  Friend Overloads Shared Sub Update(ByVal scConnection As SqlConnection,
+  Friend Shared Sub Update(ByVal scConnection As SqlConnection,
                                      ByVal stTransaction As SqlTransaction,
                                      ByVal intID As Integer,
                                      ByVal ParamArray aspParams() As SqlParameter)
@@ -76,7 +76,7 @@ Partial Friend NotInheritable Class clsDbCustomer
   ''' </summary>
   ''' <returns>clsDrCustomer object.</returns>
   ''' <exception cref="ApplicationException">On error.</exception>
-  Friend Overloads Shared Function GetDataRow() As clsDrCustomer
+  Friend Shared Function GetDataRow() As clsDrCustomer
 
     ' No WHERE or ORDER BY is used, so the whole table is read and only the first row is kept.
     ' Which row comes first is up to the server. Returns Nothing when the table is empty.
@@ -130,7 +130,7 @@ Partial Friend NotInheritable Class clsDbCustomer
   ''' <param name="aspParams">List of parameters to filter with.</param>
   ''' <returns>clsDrCustomer object.</returns>
   ''' <exception cref="ApplicationException">Thrown if the filter cannot be built from the aspParams array.</exception>
-  Friend Overloads Shared Function GetDataRow(ByVal ParamArray aspParams() As SqlParameter) As clsDrCustomer
+  Friend Shared Function GetDataRow(ByVal ParamArray aspParams() As SqlParameter) As clsDrCustomer
 
     ' Returns the first row matching every parameter, or Nothing if none match. Each parameter
     ' name, minus its '@', must be a Customer column.
@@ -203,7 +203,7 @@ Partial Friend NotInheritable Class clsDbCustomer
   ''' <param name="aspParams">List of LIKE parameters to filter with.</param>
   ''' <returns>clsDrCustomer object.</returns>
   ''' <exception cref="ApplicationException">Thrown if the filter cannot be built from the aspParams array.</exception>
-  Friend Overloads Shared Function GetDataRowLike(ByVal ParamArray aspParams() As SqlParameter) As clsDrCustomer
+  Friend Shared Function GetDataRowLike(ByVal ParamArray aspParams() As SqlParameter) As clsDrCustomer
 
     ' Same as the exact-match GetDataRow, except String values are compared with LIKE. Returns the
     ' first matching row or Nothing.
@@ -278,7 +278,7 @@ Partial Friend NotInheritable Class clsDbCustomer
   ''' <param name="intID">Table key.</param>
   ''' <returns>clsDrCustomer object.</returns>
   ''' <exception cref="ApplicationException">On error.</exception>
-  Friend Overloads Shared Function GetDataRow(ByVal intID As Integer) As clsDrCustomer
+  Friend Shared Function GetDataRow(ByVal intID As Integer) As clsDrCustomer
 
     ' ID is the table key, so at most one row is expected. Returns Nothing when no row has this
     ' ID.
@@ -332,7 +332,7 @@ Partial Friend NotInheritable Class clsDbCustomer
   ''' </summary>
   ''' <returns>clsDtCustomer object.</returns>
   ''' <exception cref="ApplicationException">On error.</exception>
-  Friend Overloads Shared Function GetDataTable() As clsDtCustomer
+  Friend Shared Function GetDataTable() As clsDtCustomer
 
     ' Reads every row and column of Customer into a single table with no filter or limit. Memory
     ' use grows with the table size.
@@ -379,7 +379,7 @@ Partial Friend NotInheritable Class clsDbCustomer
   ''' <param name="strOrderBy">Sort by expression.</param>
   ''' <returns>clsDtCustomer object.</returns>
   ''' <exception cref="ApplicationException">On error.</exception>
-  Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String) As clsDtCustomer
+  Friend Shared Function GetDataTableSort(ByVal strOrderBy As String) As clsDtCustomer
 
     ' strOrderBy is appended as raw text after ORDER BY, not as a parameter. It must be a valid
     ' T-SQL sort list such as "[LastName], [FirstName] DESC". An empty string leaves "ORDER BY "
@@ -425,7 +425,7 @@ Partial Friend NotInheritable Class clsDbCustomer
   ''' </summary>
   ''' <returns>clsDtCustomer object.</returns>
   ''' <exception cref="ApplicationException">On error.</exception>
-  Friend Overloads Shared Function GetDataTable(ByVal ParamArray aspParams() As SqlParameter) As clsDtCustomer
+  Friend Shared Function GetDataTable(ByVal ParamArray aspParams() As SqlParameter) As clsDtCustomer
 
     ' Returns every row whose columns equal all the given values. With no parameters, it returns
     ' the whole table. An empty result is an empty table, not Nothing.
@@ -491,7 +491,7 @@ Partial Friend NotInheritable Class clsDbCustomer
   ''' <param name="strOrderBy">Sort by expression.</param>
   ''' <returns>clsDtCustomer object.</returns>
   ''' <exception cref="ApplicationException">On error.</exception>
-  Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String,
+  Friend Shared Function GetDataTableSort(ByVal strOrderBy As String,
                                            ByVal ParamArray aspParams() As SqlParameter) As clsDtCustomer
 
     ' The sort text must come after the WHERE clause. Reversing that order yields invalid SQL.
@@ -558,7 +558,7 @@ Partial Friend NotInheritable Class clsDbCustomer
   ''' </summary>
   ''' <returns>clsDtCustomer object.</returns>
   ''' <exception cref="ApplicationException">On error.</exception>
-  Friend Overloads Shared Function GetDataTableLike(ByVal ParamArray aspParams() As SqlParameter) As clsDtCustomer
+  Friend Shared Function GetDataTableLike(ByVal ParamArray aspParams() As SqlParameter) As clsDtCustomer
 
     ' Returns all rows matching every condition. Strings are matched by LIKE and other types by
     ' equality. An empty result is an empty table, and no parameters returns all rows.

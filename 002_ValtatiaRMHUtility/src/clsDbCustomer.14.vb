@@ -716,19 +716,4 @@ Partial Friend NotInheritable Class clsDbCustomer
 
     End Function
 
-    ' Rejects an ORDER BY clause that could end the statement or start a comment or literal.
-    Private Shared Sub CheckOrderBy(ByVal strOrderBy As String)
-        ' A clause of Nothing passes the check unchanged.
-        If strOrderBy Is Nothing Then Return
-        ' These four sequences can end the statement or open a literal or comment. Brackets,
-        ' commas, spaces, dots and ASC/DESC all pass, so "[LastName], [FirstName] DESC" is
-        ' accepted.
-        If strOrderBy.Contains(";") OrElse strOrderBy.Contains("'") OrElse _
-            strOrderBy.Contains("--") OrElse strOrderBy.Contains("/*") Then
-            ' The caller invokes this inside its own Try, so the exception reaches callers as the
-            ' InnerException of the retrieval error.
-            Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
-        End If
-    End Sub
-
 End Class

@@ -1207,23 +1207,4 @@ Partial Friend NotInheritable Class clsDbCustomer
 
 	End Function
 
-	''' <summary>
-	''' Rejects an ORDER BY clause that holds anything but column names, brackets, dots,
-	''' commas and sort keywords.
-	''' </summary>
-	Private Shared Sub CheckOrderBy(ByVal strOrderBy As String)
-
-		' Nothing or an empty string passes without a check. Whether an empty sort is allowed is
-		' left to the caller.
-		If String.IsNullOrEmpty(strOrderBy) Then Exit Sub
-		' Allowed characters are letters, digits, "_", brackets, dots, whitespace and commas, so
-		' "[LastName] DESC, [FirstName] ASC" passes. Quotes, semicolons, parentheses and dashes
-		' are rejected, which rules out string literals, comments and a second statement. Column
-		' names are not checked against the table, so an unknown column fails only when the query
-		' runs.
-		If Not Regex.IsMatch(strOrderBy, "^[\w\[\]\.\s,]+$") Then _
-			Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
-
-	End Sub
-
 End Class

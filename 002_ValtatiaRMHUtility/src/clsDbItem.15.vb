@@ -6,7 +6,7 @@ Partial Friend NotInheritable Class clsDbItem
 	''' Updates record in table "Item" with the specified values.
 	''' </summary>
     ''' <param name="drRow">DataRow containing values to be updated.</param>
-	Friend Overloads Shared Sub Update(ByVal scConnection As SqlClient.SqlConnection, ByVal drRow As clsDbItem.clsDrItem)
+	Friend Shared Sub Update(ByVal scConnection As SqlClient.SqlConnection, ByVal drRow As clsDbItem.clsDrItem)
 
 		Try
 
@@ -129,7 +129,7 @@ Partial Friend NotInheritable Class clsDbItem
 	''' <summary>
 	''' Updates record in table "Item" with the specified by value parameters aspParams.
     ''' </summary>
-	Friend Overloads Shared Sub Update(ByVal scConnection As SqlClient.SqlConnection, ByVal intID As Integer, ByVal ParamArray aspParams() As SqlClient.SqlParameter)
+	Friend Shared Sub Update(ByVal scConnection As SqlClient.SqlConnection, ByVal intID As Integer, ByVal ParamArray aspParams() As SqlClient.SqlParameter)
 
 		' Builds the SET list from the parameter names, so each name minus its '@' must be an
 		' existing column of Item.

@@ -93,7 +93,7 @@ Partial Friend NotInheritable Class clsDbItem
     '******************************************
     ' Fill DataSet By PrimaryKey
     '******************************************
-    Friend Overloads Shared Sub Fill(ByVal dsDataSet As DataSet, ByVal intID As Integer)
+    Friend Shared Sub Fill(ByVal dsDataSet As DataSet, ByVal intID As Integer)
         'Create the command string
         Try
             ' Lookup by the single [ID] value, passed as a parameter rather than written into the
@@ -129,7 +129,7 @@ Partial Friend NotInheritable Class clsDbItem
     '******************************************
     ' Fill DataSet By PrimaryKeySort
     '******************************************
-    Friend Overloads Shared Sub FillSort(ByVal dsDataSet As DataSet, ByVal strOrderBy As String, ByVal intID As Integer)
+    Friend Shared Sub FillSort(ByVal dsDataSet As DataSet, ByVal strOrderBy As String, ByVal intID As Integer)
         'Create the command string
         Try
             ' The ORDER BY text is appended after the ID filter as given, so it follows the same
@@ -161,7 +161,7 @@ Partial Friend NotInheritable Class clsDbItem
     '******************************************
     ' Fill DataSet All
     '******************************************
-    Friend Overloads Shared Sub Fill(ByVal dsDataSet As DataSet, ByVal scConnection As SqlConnection)
+    Friend Shared Sub Fill(ByVal dsDataSet As DataSet, ByVal scConnection As SqlConnection)
         'Create the command string
         Try
             ' No filter, so every row of [Item] is loaded.
@@ -189,7 +189,7 @@ Partial Friend NotInheritable Class clsDbItem
     '******************************************
     ' Fill DataSet By SortFull
     '******************************************
-    Friend Overloads Shared Sub FillSort(ByVal dsDataSet As DataSet, ByVal strOrderBy As String, ByVal scConnection As SqlConnection)
+    Friend Shared Sub FillSort(ByVal dsDataSet As DataSet, ByVal strOrderBy As String, ByVal scConnection As SqlConnection)
         'Create the command string
         Try
             ' Loads the whole table. strOrderBy is placed in the SQL text as given and must be a
@@ -216,7 +216,7 @@ Partial Friend NotInheritable Class clsDbItem
     '******************************************
     ' Fill DataSet By Multiple Index
     '******************************************
-    Friend Overloads Shared Sub Fill(ByVal dsDataSet As DataSet, ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter)
+    Friend Shared Sub Fill(ByVal dsDataSet As DataSet, ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter)
         'Create the command string
         Try
             ' Exact-match filter on the caller's connection, with no sort.
@@ -267,7 +267,7 @@ Partial Friend NotInheritable Class clsDbItem
     '******************************************
     ' Fill DataSet By Multiple Index Sort
     '******************************************
-    Friend Overloads Shared Sub FillSort(ByVal dsDataSet As DataSet, ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter)
+    Friend Shared Sub FillSort(ByVal dsDataSet As DataSet, ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter)
         'Create the command string
         Try
             ' Exact-match filter as in Fill, with the caller's sort appended after the WHERE
@@ -316,7 +316,7 @@ Partial Friend NotInheritable Class clsDbItem
     '******************************************
     ' Fill DataSet By Like
     '******************************************
-    Friend Overloads Shared Sub FillLike(ByVal dsDataSet As DataSet, ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter)
+    Friend Shared Sub FillLike(ByVal dsDataSet As DataSet, ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter)
         'Create the command string
         Try
             ' Pattern filter on the caller's connection. String values use LIKE and all other

@@ -325,7 +325,7 @@ Partial Friend NotInheritable Class clsDbItem
 	''' <summary>
 	''' Same as FillLike, with strOrderBy appended after the WHERE clause.
 	''' </summary>
-	Friend Shared Sub FillLikeSort(ByVal dsDataSet As DataSet, ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, _
+	Friend Overloads Shared Sub FillLikeSort(ByVal dsDataSet As DataSet, ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, _
 		ByVal ParamArray aspParams() As SqlParameter)
 
 		' ** Purpose : Fill sorted dataset table from database table using LIKE in WHERE clause

@@ -9,7 +9,7 @@ Partial Friend NotInheritable Class clsDbItem
 	''' dates and booleans, Notes and NumberFormat map Nothing to NULL. Every other argument is sent
 	''' exactly as given.
 	''' </summary>
-	Friend Overloads Shared Function Insert( _
+	Friend Shared Function Insert( _
 	 ByVal scConnection As SqlConnection, ByVal strBinLocation As String, ByVal decBuydownPrice As Decimal, _
 	 ByVal dblBuydownQuantity As Double, ByVal decCommissionAmount As Decimal, ByVal decCommissionMaximum As Decimal, _
 	 ByVal intCommissionMode As Integer, ByVal sngCommissionPercentProfit As Single, ByVal sngCommissionPercentSale As Single, _

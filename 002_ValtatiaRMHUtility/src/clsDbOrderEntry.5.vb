@@ -606,23 +606,6 @@ Partial Friend NotInheritable Class clsDbOrderEntry
 
 #End Region
 
-    ''' <summary>
-    ''' Rejects an ORDER BY clause that contains anything other than
-    ''' column names, brackets, dots, commas and spaces
-    ''' </summary>
-	Private Shared Sub CheckOrderBy(ByVal strOrderBy As String)
-		' Nothing and an empty string both pass, since neither has a character to reject.
-		If strOrderBy Is Nothing Then Return
-		For Each chT As Char In strOrderBy
-			' Char.IsLetterOrDigit also accepts non-ASCII letters and digits. Tabs, quotes,
-			' semicolons, hyphens and parentheses are all rejected, as is any sort direction
-			' written with symbols.
-			If Not (Char.IsLetterOrDigit(chT) OrElse " _,.[]".IndexOf(chT) >= 0) Then
-				Throw New ApplicationException("Invalid character in ORDER BY clause: " & strOrderBy)
-			End If
-		Next
-	End Sub
-
 #End Region
 
 End Class

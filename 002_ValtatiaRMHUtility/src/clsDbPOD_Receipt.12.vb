@@ -87,7 +87,7 @@ Partial Friend NotInheritable Class clsDbPOD_Receipt
   End Function
 
   '''' <summary>Gets the data for POD_Receipt</summary>
-  Friend Overloads Shared Function GetDataSet(scConnection As SqlConnection, stTransaction As SqlTransaction, _
+  Friend Shared Function GetDataSet(scConnection As SqlConnection, stTransaction As SqlTransaction, _
                                                    intID As Integer) As clsDsPOD_Receipt
     ' Reads the receipt whose ID equals intID, using the caller's connection and transaction. An
     ' unknown ID gives an empty table, not an error.
@@ -130,7 +130,7 @@ Partial Friend NotInheritable Class clsDbPOD_Receipt
   End Function
 
   '  ''' <summary>Gets the record for POD_Receipt</summary>
-  Friend Overloads Shared Function GetRecord(scConnection As SqlConnection, stTransaction As SqlTransaction, _
+  Friend Shared Function GetRecord(scConnection As SqlConnection, stTransaction As SqlTransaction, _
                                                      intID As Integer) As clsDsPOD_Receipt
     ' Same query and result shape as GetDataSet by ID. A missing ID leaves the POD_Receipt table
     ' empty.
@@ -171,7 +171,7 @@ Partial Friend NotInheritable Class clsDbPOD_Receipt
   End Function
 
   '''' <summary>Gets the data for POD_Receipt, filtering on columns with equality</summary>
-  Friend Overloads Shared Function GetRecord(scConnection As SqlConnection, stTransaction As SqlTransaction, _
+  Friend Shared Function GetRecord(scConnection As SqlConnection, stTransaction As SqlTransaction, _
                                                      ByVal ParamArray aspParams() As SqlParameter) As clsDsPOD_Receipt
     ' Equality-only variant: every parameter, string or not, becomes "[column] = @name". String
     ' values are therefore compared exactly, and % or _ have no wildcard meaning.
@@ -229,7 +229,7 @@ Partial Friend NotInheritable Class clsDbPOD_Receipt
   End Function
 
   '  ''' <summary>Gets the data for POD_Receipt, filtering on columns by like</summary>
-  Friend Overloads Shared Function GetRecordLike(scConnection As SqlConnection, stTransaction As SqlTransaction, _
+  Friend Shared Function GetRecordLike(scConnection As SqlConnection, stTransaction As SqlTransaction, _
                                                      ByVal ParamArray aspParams() As SqlParameter) As clsDsPOD_Receipt
     ' Same filtering rules as GetDataSetLikeSort but with no ORDER BY, so rows come back in
     ' whatever order the server returns them.
@@ -289,7 +289,7 @@ Partial Friend NotInheritable Class clsDbPOD_Receipt
   End Function
 
   '  ''' <summary>Fills data into POD_Receipt</summary>
-  Friend Overloads Shared Sub Fill(ByVal dsDataSet As DataSet)
+  Friend Shared Sub Fill(ByVal dsDataSet As DataSet)
     ' Loads the whole table into the caller's dataset, using a connection opened and closed here
     ' from g_strConnectionString. Rows are appended to the "POD_Receipt" table. If that table has
     ' a primary key, rows with the same key are refreshed instead of added; otherwise a second
@@ -334,7 +334,7 @@ Partial Friend NotInheritable Class clsDbPOD_Receipt
   End Sub
 
   '  ''' <summary>Fills data into POD_Receipt</summary>
-  Friend Overloads Shared Sub FillSort(ByVal dsDataSet As DataSet, strOrderBy As String)
+  Friend Shared Sub FillSort(ByVal dsDataSet As DataSet, strOrderBy As String)
     ' Whole table, sorted. strOrderBy must be a valid ORDER BY list, as above. New rows go to the
     ' end of the table in the order received, so the sort holds only for rows added to an empty
     ' table.
@@ -376,7 +376,7 @@ Partial Friend NotInheritable Class clsDbPOD_Receipt
   End Sub
 
   '''' <summary>Fills data into POD_Receipt, filtering on columns with equality</summary>
-  Friend Overloads Shared Sub Fill(dsDataSet As DataSet, ByVal ParamArray aspParams() As SqlParameter)
+  Friend Shared Sub Fill(dsDataSet As DataSet, ByVal ParamArray aspParams() As SqlParameter)
     ' Equality filter into the caller's dataset. With no parameters, this behaves like the
     ' unfiltered Fill.
     Try
@@ -434,7 +434,7 @@ Partial Friend NotInheritable Class clsDbPOD_Receipt
   End Sub
 
   '''' <summary>Fills data into POD_Receipt, filtering on columns with equality</summary>
-  Friend Overloads Shared Sub FillSort(dsDataSet As DataSet, strOrderBy As String, ByVal ParamArray aspParams() As SqlParameter)
+  Friend Shared Sub FillSort(dsDataSet As DataSet, strOrderBy As String, ByVal ParamArray aspParams() As SqlParameter)
     ' Equality filter plus sort into the caller's dataset. Rows are appended, or refreshed by
     ' primary key, as in Fill.
     Try
@@ -494,7 +494,7 @@ Partial Friend NotInheritable Class clsDbPOD_Receipt
   End Sub
 
   '  ''' <summary>Fills data into POD_Receipt, filtering on columns by like</summary>
-  Friend Overloads Shared Sub FillLike(dsDataSet As DataSet, ByVal ParamArray aspParams() As SqlParameter)
+  Friend Shared Sub FillLike(dsDataSet As DataSet, ByVal ParamArray aspParams() As SqlParameter)
     ' LIKE filter for String values and equality for all others, into the caller's dataset. The
     ' caller supplies any wildcards inside the values.
     Try
@@ -556,7 +556,7 @@ Partial Friend NotInheritable Class clsDbPOD_Receipt
   End Sub
 
   '''' <summary>Fills data into POD_Receipt, filtering on columns by like</summary>
-  Friend Overloads Shared Sub FillLikeSort(dsDataSet As DataSet, strOrderBy As String, ByVal ParamArray aspParams() As SqlParameter)
+  Friend Shared Sub FillLikeSort(dsDataSet As DataSet, strOrderBy As String, ByVal ParamArray aspParams() As SqlParameter)
     ' LIKE filter plus sort into the caller's dataset. The ordering only holds for rows added to
     ' an empty table.
     Try
@@ -621,7 +621,7 @@ Partial Friend NotInheritable Class clsDbPOD_Receipt
   End Sub
 
   '  ''' <summary>Fills data into POD_Receipt for specific rows</summary>
-  Friend Overloads Shared Sub Fill(dsDataSet As DataSet, intID As Integer)
+  Friend Shared Sub Fill(dsDataSet As DataSet, intID As Integer)
     ' Adds the receipt with this ID to the caller's dataset. An unknown ID adds nothing. Repeated
     ' calls append, or refresh when the table has a primary key.
     Try
@@ -665,7 +665,7 @@ Partial Friend NotInheritable Class clsDbPOD_Receipt
   End Sub
 
   '  ''' <summary>Fills data into POD_Receipt for specific rows</summary>
-  Friend Overloads Shared Sub FillSort(dsDataSet As DataSet, strOrderBy As String, intID As Integer)
+  Friend Shared Sub FillSort(dsDataSet As DataSet, strOrderBy As String, intID As Integer)
     ' Single-ID fill with a sort. strOrderBy is still spliced in as text and must form a valid
     ' ORDER BY list, or the statement is rejected before any row is read.
     Try

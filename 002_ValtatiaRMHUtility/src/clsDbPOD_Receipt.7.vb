@@ -13,7 +13,7 @@ Partial Friend NotInheritable Class clsDbPOD_Receipt
     ''' <returns>
     ''' The retrieved data row, or Nothing if the data row was not found.
     ''' </returns>
-    Friend Overloads Shared Function GetDataRow(ByVal ParamArray aspParams() As System.Data.SqlClient.SqlParameter) As clsDrPOD_Receipt
+    Friend Shared Function GetDataRow(ByVal ParamArray aspParams() As System.Data.SqlClient.SqlParameter) As clsDrPOD_Receipt
         ' Stays Nothing when no row matches the criteria, and that value is returned.
         Dim drRow As clsDrPOD_Receipt = Nothing
 
@@ -112,7 +112,7 @@ Partial Friend NotInheritable Class clsDbPOD_Receipt
     ''' <returns>
     ''' The retrieved data row, or Nothing if the data row was not found.
     ''' </returns>
-    Friend Overloads Shared Function GetDataRowLike(ByVal ParamArray aspParams() As System.Data.SqlClient.SqlParameter) As clsDrPOD_Receipt
+    Friend Shared Function GetDataRowLike(ByVal ParamArray aspParams() As System.Data.SqlClient.SqlParameter) As clsDrPOD_Receipt
         ' Only the first matching row is returned. A wildcard value can match many rows, and the
         ' query has no ORDER BY to decide which one comes first.
         Dim drRow As clsDrPOD_Receipt = Nothing
@@ -191,7 +191,7 @@ Partial Friend NotInheritable Class clsDbPOD_Receipt
     ''' <returns>
     ''' The retrieved data row, or Nothing if the data row was not found.
     ''' </returns>
-    Friend Overloads Shared Function GetDataRow(ByVal intID As System.Int32) As clsDrPOD_Receipt
+    Friend Shared Function GetDataRow(ByVal intID As System.Int32) As clsDrPOD_Receipt
         ' Stays Nothing when no row has this ID, and that is what the caller receives.
         Dim drRow As clsDrPOD_Receipt = Nothing
 
@@ -244,7 +244,7 @@ Partial Friend NotInheritable Class clsDbPOD_Receipt
     ''' <returns>
     ''' A data table containing the retrieved data rows.
     ''' </returns>
-    Friend Overloads Shared Function GetDataTable() As clsDtPOD_Receipt
+    Friend Shared Function GetDataTable() As clsDtPOD_Receipt
         ' dt is assigned only inside the Using blocks. Every failure path throws, so Return dt is
         ' reached only after dt has been created and filled.
         Dim dt As clsDtPOD_Receipt
@@ -297,7 +297,7 @@ Partial Friend NotInheritable Class clsDbPOD_Receipt
     ''' <returns>
     ''' A data table containing the retrieved data rows.
     ''' </returns>
-    Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As System.String) As clsDtPOD_Receipt
+    Friend Shared Function GetDataTableSort(ByVal strOrderBy As System.String) As clsDtPOD_Receipt
         ' strOrderBy is appended as raw SQL text after "ORDER BY", so it must be a sort list such
         ' as "[DatePosted] DESC, [ID]" without the keywords. An empty or Nothing value leaves
         ' "ORDER BY" with nothing after it, and the query fails with a wrapped error.
@@ -351,7 +351,7 @@ Partial Friend NotInheritable Class clsDbPOD_Receipt
     ''' <returns>
     ''' A data table containing the retrieved data rows.
     ''' </returns>
-    Friend Overloads Shared Function GetDataTable(ByVal ParamArray aspParams() As System.Data.SqlClient.SqlParameter) As clsDtPOD_Receipt
+    Friend Shared Function GetDataTable(ByVal ParamArray aspParams() As System.Data.SqlClient.SqlParameter) As clsDtPOD_Receipt
         ' Every criterion uses =, even for String values, so a value such as "PO%" matches only
         ' that literal text. GetDataTableLike is the variant that applies wildcards.
         Dim dt As clsDtPOD_Receipt
@@ -428,7 +428,7 @@ Partial Friend NotInheritable Class clsDbPOD_Receipt
     ''' <returns>
     ''' A data table containing the retrieved data rows.
     ''' </returns>
-    Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As System.String, ByVal ParamArray aspParams() As System.Data.SqlClient.SqlParameter) As clsDtPOD_Receipt
+    Friend Shared Function GetDataTableSort(ByVal strOrderBy As System.String, ByVal ParamArray aspParams() As System.Data.SqlClient.SqlParameter) As clsDtPOD_Receipt
         ' The WHERE clause is built first and ORDER BY is appended after it, because SQL requires
         ' that order. Criteria here always use =, even for String values.
         Dim dt As clsDtPOD_Receipt
@@ -502,7 +502,7 @@ Partial Friend NotInheritable Class clsDbPOD_Receipt
     ''' <returns>
     ''' A data table containing the retrieved data rows.
     ''' </returns>
-    Friend Overloads Shared Function GetDataTableLike(ByVal ParamArray aspParams() As System.Data.SqlClient.SqlParameter) As clsDtPOD_Receipt
+    Friend Shared Function GetDataTableLike(ByVal ParamArray aspParams() As System.Data.SqlClient.SqlParameter) As clsDtPOD_Receipt
         ' With no parameters no WHERE is added and every row is returned. Each parameter still
         ' needs the leading '@' and a name matching a column.
         Dim dt As clsDtPOD_Receipt
@@ -583,7 +583,7 @@ Partial Friend NotInheritable Class clsDbPOD_Receipt
     ''' <returns>
     ''' A data table containing the retrieved data rows.
     ''' </returns>
-    Friend Overloads Shared Function GetDataTableLikeSort(ByVal strOrderBy As System.String, ByVal ParamArray aspParams() As System.Data.SqlClient.SqlParameter) As clsDtPOD_Receipt
+    Friend Shared Function GetDataTableLikeSort(ByVal strOrderBy As System.String, ByVal ParamArray aspParams() As System.Data.SqlClient.SqlParameter) As clsDtPOD_Receipt
         ' The sort is applied to the rows left after the LIKE/= filter. An empty parameter list
         ' sorts the whole table.
         Dim dt As clsDtPOD_Receipt
@@ -660,7 +660,7 @@ Partial Friend NotInheritable Class clsDbPOD_Receipt
     ''' <returns>
     ''' A data table containing the retrieved data rows.
     ''' </returns>
-    Friend Overloads Shared Function GetDataTable(ByVal intID As System.Int32) As clsDtPOD_Receipt
+    Friend Shared Function GetDataTable(ByVal intID As System.Int32) As clsDtPOD_Receipt
         ' No receipt with this ID yields a table with zero rows rather than Nothing.
         Dim dt As clsDtPOD_Receipt
 
@@ -717,7 +717,7 @@ Partial Friend NotInheritable Class clsDbPOD_Receipt
     ''' <returns>
     ''' A data table containing the retrieved data rows.
     ''' </returns>
-    Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As System.String, ByVal intID As System.Int32) As clsDtPOD_Receipt
+    Friend Shared Function GetDataTableSort(ByVal strOrderBy As System.String, ByVal intID As System.Int32) As clsDtPOD_Receipt
         ' The sort applies only to the rows whose ID equals intID.
         Dim dt As clsDtPOD_Receipt
 
@@ -766,7 +766,7 @@ Partial Friend NotInheritable Class clsDbPOD_Receipt
     ''' <returns>
     ''' A data set containing the retrieved data rows.
     ''' </returns>
-    Friend Overloads Shared Function GetDataSet() As clsDsPOD_Receipt
+    Friend Shared Function GetDataSet() As clsDsPOD_Receipt
         ' Fill(ds, "POD_Receipt") loads the rows into the data set's table named POD_Receipt, and
         ' adds a table by that name if the data set has none.
         Dim ds As clsDsPOD_Receipt

@@ -14,7 +14,7 @@ Partial Friend Class clsDbPOD_ReceiptEntry
     '               intID           - The row's ID
     '               <other columns> - Other columns in the table
     'RETURNS:       Nothing
-    Friend Overloads Shared Sub Insert(ByVal scConnection As SqlConnection, _
+    Friend Shared Sub Insert(ByVal scConnection As SqlConnection, _
                              ByVal intID As Integer, _
                              ByVal intStoreID As Integer, _
                              ByVal intLinkID As Integer, _
@@ -413,7 +413,7 @@ Partial Friend Class clsDbPOD_ReceiptEntry
     'PARAMETERS:    scConnection          - The connection to the database
     '               <other columns>       - Other columns in the table
     'RETURNS:       The newly created ID
-    Friend Overloads Shared Function Insert(ByVal scConnection As SqlConnection, _
+    Friend Shared Function Insert(ByVal scConnection As SqlConnection, _
                                             ByVal stTransaction As SqlTransaction, _
                                             ByVal intStoreID As Integer, _
                                             ByVal intLinkID As Integer, _
@@ -563,7 +563,7 @@ Partial Friend Class clsDbPOD_ReceiptEntry
     '               intID           - The row's ID
     '               <other columns> - Other columns in the table
     'RETURNS:       Nothing
-    Friend Overloads Shared Sub Insert(ByVal scConnection As SqlConnection, _
+    Friend Shared Sub Insert(ByVal scConnection As SqlConnection, _
                              ByVal stTransaction As SqlTransaction, _
                              ByVal intID As Integer, _
                              ByVal intStoreID As Integer, _

@@ -14,7 +14,7 @@ Partial Friend NotInheritable Class clsDbPOD_ReceiptEntry
     ''' </summary>
     ''' <param name="strOrderBy">The column list to sort by (ie. "Column1, Column2"); " ORDER BY " is added</param>
     ''' <returns>A data table</returns>
-    Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, _
+    Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, _
                                                        ByVal scConnection As SqlClient.SqlConnection, _
                                                        ByVal stTransaction As SqlClient.SqlTransaction) As clsDtPOD_ReceiptEntry
       Try
@@ -55,7 +55,7 @@ Partial Friend NotInheritable Class clsDbPOD_ReceiptEntry
     ''' <param name="aspParams">The Parameter List</param>
     ''' <returns>A data table</returns>
     ''' <remarks>Parameter names must have a leading "@"</remarks>
-    Friend Overloads Shared Function GetDataTable(ByVal scConnection As SqlClient.SqlConnection, _
+    Friend Shared Function GetDataTable(ByVal scConnection As SqlClient.SqlConnection, _
                                                    ByVal stTransaction As SqlClient.SqlTransaction, _
                                                    ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDtPOD_ReceiptEntry
       Try
@@ -106,7 +106,7 @@ Partial Friend NotInheritable Class clsDbPOD_ReceiptEntry
     ''' <param name="aspParams">The Parameter List</param>
     ''' <returns>A data table</returns>
     ''' <remarks>Parameter names must have a leading "@"</remarks>
-    Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, _
+    Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, _
                                                        ByVal scConnection As SqlClient.SqlConnection, _
                                                        ByVal stTransaction As SqlClient.SqlTransaction, _
                                                        ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDtPOD_ReceiptEntry
@@ -159,7 +159,7 @@ Partial Friend NotInheritable Class clsDbPOD_ReceiptEntry
     ''' <remarks>Parameter names must have a leading "@"
     ''' Paramaters using strings are compared with LIKE
     ''' Others are compared with =</remarks>
-    Friend Overloads Shared Function GetDataTableLike(ByVal scConnection As SqlClient.SqlConnection, _
+    Friend Shared Function GetDataTableLike(ByVal scConnection As SqlClient.SqlConnection, _
                                                        ByVal stTransaction As SqlClient.SqlTransaction, _
                                                        ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDtPOD_ReceiptEntry
       Try
@@ -214,7 +214,7 @@ Partial Friend NotInheritable Class clsDbPOD_ReceiptEntry
     ''' <remarks>Parameter names must have a leading "@"
     ''' Parameters using strings are compared with LIKE
     ''' Others are compared with =</remarks>
-    Friend Overloads Shared Function GetDataTableLikeSort(ByVal strOrderBy As String, _
+    Friend Shared Function GetDataTableLikeSort(ByVal strOrderBy As String, _
                                                            ByVal scConnection As SqlClient.SqlConnection, _
                                                            ByVal stTransaction As SqlClient.SqlTransaction, _
                                                            ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDtPOD_ReceiptEntry
@@ -265,7 +265,7 @@ Partial Friend NotInheritable Class clsDbPOD_ReceiptEntry
     ''' </summary>
     ''' <param name="intID">The ID</param>
     ''' <returns>A data table</returns>
-    Friend Overloads Shared Function GetDataTable(ByVal scConnection As SqlClient.SqlConnection, _
+    Friend Shared Function GetDataTable(ByVal scConnection As SqlClient.SqlConnection, _
                                                    ByVal stTransaction As SqlClient.SqlTransaction, _
                                                    ByVal intID As Integer) As clsDtPOD_ReceiptEntry
       Try
@@ -295,7 +295,7 @@ Partial Friend NotInheritable Class clsDbPOD_ReceiptEntry
     ''' <param name="intID">The ID</param>
     ''' <param name="strOrderBy">The column list to sort by (ie. "Column1, Column2"); " ORDER BY " is added</param>
     ''' <returns>A data table</returns>
-    Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, _
+    Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, _
                                                        ByVal scConnection As SqlClient.SqlConnection, _
                                                        ByVal stTransaction As SqlClient.SqlTransaction, _
                                                        ByVal intID As Integer) As clsDtPOD_ReceiptEntry
@@ -329,7 +329,7 @@ Partial Friend NotInheritable Class clsDbPOD_ReceiptEntry
     '''  Get a data set for the POD_ReceiptEntry table
     ''' </summary>
     ''' <returns>A data set of POD_ReceiptEntry records</returns>
-    Friend Overloads Shared Function GetDataSet(ByVal scConnection As SqlClient.SqlConnection, _
+    Friend Shared Function GetDataSet(ByVal scConnection As SqlClient.SqlConnection, _
                                                  ByVal stTransaction As SqlClient.SqlTransaction) As clsDsPOD_ReceiptEntry
       Try
         ' There is no filter, so every row in the table is read into the data set.
@@ -358,7 +358,7 @@ Partial Friend NotInheritable Class clsDbPOD_ReceiptEntry
     ''' </summary>
     ''' <param name="strOrderBy">The column list to sort by (ie. "Column1, Column2"); " ORDER BY " is added</param>
     ''' <returns>A data set of POD_ReceiptEntry records</returns>
-    Friend Overloads Shared Function GetDataSetSort(ByVal strOrderBy As String, _
+    Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, _
                                                      ByVal scConnection As SqlClient.SqlConnection, _
                                                      ByVal stTransaction As SqlClient.SqlTransaction) As clsDsPOD_ReceiptEntry
       Try
@@ -391,7 +391,7 @@ Partial Friend NotInheritable Class clsDbPOD_ReceiptEntry
     ''' <param name="aspParams">The Parameter List</param>
     ''' <returns>A data set of POD_ReceiptEntry records</returns>
     ''' <remarks>Parameter names must have a leading "@"</remarks>
-    Friend Overloads Shared Function GetDataSet(ByVal scConnection As SqlClient.SqlConnection, _
+    Friend Shared Function GetDataSet(ByVal scConnection As SqlClient.SqlConnection, _
                                                  ByVal stTransaction As SqlClient.SqlTransaction, _
                                                  ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDsPOD_ReceiptEntry
       Try
@@ -432,7 +432,7 @@ Partial Friend NotInheritable Class clsDbPOD_ReceiptEntry
     ''' <param name="aspParams">The Parameter List</param>
     ''' <returns>A data set of POD_ReceiptEntry records</returns>
     ''' <remarks>Parameter names must have a leading "@"</remarks>
-    Friend Overloads Shared Function GetDataSetSort(ByVal strOrderBy As String, _
+    Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, _
                                                      ByVal scConnection As SqlClient.SqlConnection, _
                                                      ByVal stTransaction As SqlClient.SqlTransaction, _
                                                      ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDsPOD_ReceiptEntry
@@ -478,7 +478,7 @@ Partial Friend NotInheritable Class clsDbPOD_ReceiptEntry
     ''' <remarks>Parameter names must have a leading "@"
     ''' Paramaters using strings are compared with LIKE
     ''' Others are compared with =</remarks>
-    Friend Overloads Shared Function GetDataSetLike(ByVal scConnection As SqlClient.SqlConnection, _
+    Friend Shared Function GetDataSetLike(ByVal scConnection As SqlClient.SqlConnection, _
                                                      ByVal stTransaction As SqlClient.SqlTransaction, _
                                                      ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDsPOD_ReceiptEntry
       Try
@@ -526,7 +526,7 @@ Partial Friend NotInheritable Class clsDbPOD_ReceiptEntry
     ''' <remarks>Parameter names must have a leading "@"
     ''' Paramaters using strings are compared with LIKE
     ''' Others are compared with =</remarks>
-    Friend Overloads Shared Function GetDataSetLikeSort(ByVal strOrderBy As String, _
+    Friend Shared Function GetDataSetLikeSort(ByVal strOrderBy As String, _
                                                          ByVal scConnection As SqlClient.SqlConnection, _
                                                          ByVal stTransaction As SqlClient.SqlTransaction, _
                                                          ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDsPOD_ReceiptEntry

@@ -18,7 +18,7 @@ Partial Friend NotInheritable Class clsDbSupplier
     ''' <param name="stTransaction">SqlTransaction object.</param>
     ''' <returns>clsDtSupplier object if successful.</returns>
     ''' <exception cref="System.ApplicationException">Thrown in case of any error.</exception>
-    Friend Shared Overloads Function GetDataTableSort( _
+    Friend Shared Function GetDataTableSort( _
         ByVal strOrderBy As String, _
         ByVal scConnection As SqlConnection, _
         ByVal stTransaction As SqlTransaction) _
@@ -74,7 +74,7 @@ Partial Friend NotInheritable Class clsDbSupplier
     ''' <returns>clsDtSupplier object if successful.</returns>
     ''' <remarks>Uses equality condition (column = value).</remarks>
     ''' <exception cref="System.ApplicationException">Thrown in case of any error.</exception>
-    Friend Shared Overloads Function GetDataTable( _
+    Friend Shared Function GetDataTable( _
         ByVal scConnection As SqlConnection, _
         ByVal stTransaction As SqlTransaction, _
         ByVal ParamArray aspParams() As SqlParameter) _
@@ -133,7 +133,7 @@ Partial Friend NotInheritable Class clsDbSupplier
     ''' <returns>clsDtSupplier object if successful.</returns>
     ''' <remarks>Uses equality condition (column = value).</remarks>
     ''' <exception cref="System.ApplicationException">Thrown in case of any error.</exception>
-    Friend Shared Overloads Function GetDataTableSort( _
+    Friend Shared Function GetDataTableSort( _
         ByVal strOrderBy As String, _
         ByVal scConnection As SqlConnection, _
         ByVal stTransaction As SqlTransaction, _
@@ -310,7 +310,7 @@ Partial Friend NotInheritable Class clsDbSupplier
     ''' <param name="intID">Supplier.ID value to be used to retrieve associated data.</param>
     ''' <returns>clsDtSupplier object if successful.</returns>
     ''' <exception cref="System.ApplicationException">Thrown in case of any error.</exception>
-    Friend Shared Overloads Function GetDataTable( _
+    Friend Shared Function GetDataTable( _
         ByVal scConnection As SqlConnection, _
         ByVal stTransaction As SqlTransaction, _
         ByVal intID As Int32) _
@@ -347,7 +347,7 @@ Partial Friend NotInheritable Class clsDbSupplier
     ''' <param name="intID">Supplier.ID value to be used to retrieve associated data.</param>
     ''' <returns>clsDtSupplier object if successful.</returns>
     ''' <exception cref="System.ApplicationException">Thrown in case of any error.</exception>
-    Friend Shared Overloads Function GetDataTableSort( _
+    Friend Shared Function GetDataTableSort( _
         ByVal strOrderBy As String, _
         ByVal scConnection As SqlConnection, _
         ByVal stTransaction As SqlTransaction, _
@@ -397,7 +397,7 @@ Partial Friend NotInheritable Class clsDbSupplier
     ''' <param name="stTransaction">SqlTransaction object.</param>
     ''' <returns>clsDsSupplier object if successful.</returns>
     ''' <exception cref="System.ApplicationException">Thrown in case of any error.</exception>
-    Friend Shared Overloads Function GetDataSet( _
+    Friend Shared Function GetDataSet( _
         ByVal scConnection As SqlConnection, _
         ByVal stTransaction As SqlTransaction) _
         As clsDsSupplier
@@ -431,7 +431,7 @@ Partial Friend NotInheritable Class clsDbSupplier
     ''' <param name="stTransaction">SqlTransaction object.</param>
     ''' <returns>clsDsSupplier object if successful.</returns>
     ''' <exception cref="System.ApplicationException">Thrown in case of any error.</exception>
-    Friend Shared Overloads Function GetDataSetSort( _
+    Friend Shared Function GetDataSetSort( _
         ByVal strOrderBy As String, _
         ByVal scConnection As SqlConnection, _
         ByVal stTransaction As SqlTransaction) _
@@ -474,7 +474,7 @@ Partial Friend NotInheritable Class clsDbSupplier
     ''' <returns>clsDsSupplier object if successful.</returns>
     ''' <remarks>Uses equality condition (column = value).</remarks>
     ''' <exception cref="System.ApplicationException">Thrown in case of any error.</exception>
-    Friend Shared Overloads Function GetDataSet( _
+    Friend Shared Function GetDataSet( _
         ByVal scConnection As SqlConnection, _
         ByVal stTransaction As SqlTransaction, _
         ByVal ParamArray aspParams() As SqlParameter) _
@@ -526,7 +526,7 @@ Partial Friend NotInheritable Class clsDbSupplier
     ''' <returns>clsDsSupplier object if successful.</returns>
     ''' <remarks>Uses equality condition (column = value).</remarks>
     ''' <exception cref="System.ApplicationException">Thrown in case of any error.</exception>
-    Friend Shared Overloads Function GetDataSetSort( _
+    Friend Shared Function GetDataSetSort( _
         ByVal strOrderBy As String, _
         ByVal scConnection As SqlConnection, _
         ByVal stTransaction As SqlTransaction, _

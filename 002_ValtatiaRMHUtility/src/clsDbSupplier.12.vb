@@ -205,7 +205,7 @@ Partial Friend NotInheritable Class clsDbSupplier
     ''' transaction. Every supplier row goes into the caller's dataset under the table name
     ''' "Supplier".
     ''' </summary>
-    Friend Shared Sub Fill(ByVal dsDataSet As DataSet)
+    Friend Overloads Shared Sub Fill(ByVal dsDataSet As DataSet)
         Dim strSelect As String
 
         Try
@@ -237,7 +237,7 @@ Partial Friend NotInheritable Class clsDbSupplier
     ''' Same as Fill(dsDataSet) with an ORDER BY. The clause is checked before the query string is
     ''' built, so a refused clause never opens a connection.
     ''' </summary>
-    Friend Shared Sub FillSort(ByVal dsDataSet As DataSet, ByVal strOrderBy As String)
+    Friend Overloads Shared Sub FillSort(ByVal dsDataSet As DataSet, ByVal strOrderBy As String)
         Dim strSelect As String
 
         Try
@@ -265,7 +265,7 @@ Partial Friend NotInheritable Class clsDbSupplier
     ''' Exact match on every parameter, with conditions joined by AND, on a connection opened here.
     ''' No parameters reads the whole table.
     ''' </summary>
-    Friend Shared Sub Fill(ByVal dsDataSet As DataSet, ByVal ParamArray aspParams As SqlParameter())
+    Friend Overloads Shared Sub Fill(ByVal dsDataSet As DataSet, ByVal ParamArray aspParams As SqlParameter())
         Dim strSelect As String
         Dim spParam As SqlParameter
         Dim asWhere As New List(Of String)
@@ -308,7 +308,7 @@ Partial Friend NotInheritable Class clsDbSupplier
     ''' Exact-match filter and then ORDER BY, in that order, because SQL requires the WHERE clause
     ''' before the ORDER BY.
     ''' </summary>
-    Friend Shared Sub FillSort(ByVal dsDataSet As DataSet, ByVal strOrderBy As String, ByVal ParamArray aspParams As SqlParameter())
+    Friend Overloads Shared Sub FillSort(ByVal dsDataSet As DataSet, ByVal strOrderBy As String, ByVal ParamArray aspParams As SqlParameter())
         Dim strSelect As String
         Dim spParam As SqlParameter
         Dim asWhere As New List(Of String)
@@ -351,7 +351,7 @@ Partial Friend NotInheritable Class clsDbSupplier
     ''' Builds the same WHERE clause as GetRecordLike, but fills the caller's dataset on a
     ''' connection opened here.
     ''' </summary>
-    Friend Shared Sub FillLike(ByVal dsDataSet As DataSet, ByVal ParamArray aspParams As SqlParameter())
+    Friend Overloads Shared Sub FillLike(ByVal dsDataSet As DataSet, ByVal ParamArray aspParams As SqlParameter())
         Dim strSelect As String
         Dim spParam As SqlParameter
         Dim asWhere As New List(Of String)
@@ -396,7 +396,7 @@ Partial Friend NotInheritable Class clsDbSupplier
     ''' LIKE filter for strings and equality for other types, followed by the caller's ORDER BY. The
     ''' rows are added to the caller's dataset.
     ''' </summary>
-    Friend Shared Sub FillLikeSort(ByVal dsDataSet As DataSet, ByVal strOrderBy As String, ByVal ParamArray aspParams As SqlParameter())
+    Friend Overloads Shared Sub FillLikeSort(ByVal dsDataSet As DataSet, ByVal strOrderBy As String, ByVal ParamArray aspParams As SqlParameter())
         Dim strSelect As String
         Dim spParam As SqlParameter
         Dim asWhere As New List(Of String)
@@ -443,7 +443,7 @@ Partial Friend NotInheritable Class clsDbSupplier
     ''' Reads one ID on a connection opened here and adds the result to the caller's dataset. An
     ''' unknown ID adds no rows.
     ''' </summary>
-    Friend Shared Sub Fill(ByVal dsDataSet As DataSet, ByVal intID As Integer)
+    Friend Overloads Shared Sub Fill(ByVal dsDataSet As DataSet, ByVal intID As Integer)
         Dim strSelect As String
 
         Try
@@ -472,7 +472,7 @@ Partial Friend NotInheritable Class clsDbSupplier
     ''' Filters by ID and applies the given ORDER BY. The clause is checked before the query string
     ''' is built.
     ''' </summary>
-    Friend Shared Sub FillSort(ByVal dsDataSet As DataSet, ByVal strOrderBy As String, ByVal intID As Integer)
+    Friend Overloads Shared Sub FillSort(ByVal dsDataSet As DataSet, ByVal strOrderBy As String, ByVal intID As Integer)
         Dim strSelect As String
 
         Try

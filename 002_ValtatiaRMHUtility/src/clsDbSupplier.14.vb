@@ -9,7 +9,7 @@ Imports System.Runtime.Serialization
 Partial Friend NotInheritable Class clsDbSupplier
 
     'Fill Data
-    Friend Shared Sub Fill(ByVal dsDataSet As DataSet, _
+    Friend Overloads Shared Sub Fill(ByVal dsDataSet As DataSet, _
                            ByVal scConnection As SqlConnection, _
                            ByVal stTransaction As SqlTransaction, _
                            ByVal intID As Integer)

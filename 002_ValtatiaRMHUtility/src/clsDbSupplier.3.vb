@@ -11,7 +11,7 @@ Partial Friend NotInheritable Class clsDbSupplier
   ''' <param name="scConnection">The open cnnection to database</param>
   ''' <param name="drRow">DataRow being inserted</param>
   ''' -----------------------------------------------------------------------------
-  Friend Overloads Shared Sub InsertAutoKeys(ByVal scConnection As SqlConnection, ByVal drRow As clsDrSupplier)
+  Friend Shared Sub InsertAutoKeys(ByVal scConnection As SqlConnection, ByVal drRow As clsDrSupplier)
 
     ' Inserts one Supplier row and lets the database pick the key, then stores that key in the
     ' row's ID column. The connection must already be open and stays open. Only the commands are
@@ -179,7 +179,7 @@ Partial Friend NotInheritable Class clsDbSupplier
   ''' <param name="scConnection">The open cnnection to database</param>
   ''' <param name="drRow">DataRow being inserted</param>
   ''' -----------------------------------------------------------------------------
-  Friend Overloads Shared Sub InsertManualKeys(ByVal scConnection As SqlConnection, ByVal drRow As clsDrSupplier)
+  Friend Shared Sub InsertManualKeys(ByVal scConnection As SqlConnection, ByVal drRow As clsDrSupplier)
 
     ' Inserts one Supplier row using the ID already on the row. The connection must be open and
     ' must have no pending local transaction.
@@ -329,7 +329,7 @@ Partial Friend NotInheritable Class clsDbSupplier
   ''' </summary>
   ''' <param name="scConnection">The open cnnection to database</param>
   ''' -----------------------------------------------------------------------------
-  Friend Overloads Shared Function Insert(ByVal scConnection As SqlConnection, _
+  Friend Shared Function Insert(ByVal scConnection As SqlConnection, _
                                           ByVal stTransaction As SqlTransaction, _
                                           ByVal strCountry As String, _
                                           ByVal intHQID As Integer, _

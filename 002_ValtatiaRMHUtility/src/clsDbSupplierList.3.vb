@@ -3,7 +3,7 @@ Imports System.Collections.Generic
 
 Partial Friend NotInheritable Class clsDbSupplierList
   ' Get the Data Row
-  Friend Shared Shadows Function GetDataRowLike(ByVal ParamArray aspParams() As SqlParameter) As clsDrSupplierList
+  Friend Shared Function GetDataRowLike(ByVal ParamArray aspParams() As SqlParameter) As clsDrSupplierList
     ' Returns the first row that matches all filters, or Nothing when none match. String values
     ' use LIKE, so several rows can qualify, and with no ORDER BY the row that comes first is not
     ' fixed.
@@ -76,7 +76,7 @@ Partial Friend NotInheritable Class clsDbSupplierList
   End Function
 
   ' Get the Data Row
-  Friend Shared Shadows Function GetDataRow(ByVal intID As Integer) _
+  Friend Shared Function GetDataRow(ByVal intID As Integer) _
                             As clsDrSupplierList
     ' Looks up by [ID] and returns the first row found, or Nothing when the ID does not exist.
     Dim drData As clsDrSupplierList = Nothing
@@ -113,7 +113,7 @@ Partial Friend NotInheritable Class clsDbSupplierList
   End Function
 
   ' Get the complete data table
-  Friend Shared Shadows Function GetDataTable() As clsDtSupplierList
+  Friend Shared Function GetDataTable() As clsDtSupplierList
     ' On success this always returns a new table, empty when the database table has no rows. It is
     ' never Nothing, since any failure throws.
     Try
@@ -141,7 +141,7 @@ Partial Friend NotInheritable Class clsDbSupplierList
   End Function
 
   ' Get the complete data table
-  Friend Shared Shadows Function GetDataTableSort(ByVal strOrderBy As String) _
+  Friend Shared Function GetDataTableSort(ByVal strOrderBy As String) _
                              As clsDtSupplierList
     ' strOrderBy is appended verbatim after ORDER BY, so it must be a complete sort list such as
     ' "[ItemID], [Cost] DESC". An empty or invalid value fails at Fill and surfaces as the wrapped
@@ -172,7 +172,7 @@ Partial Friend NotInheritable Class clsDbSupplierList
   End Function
 
   ' Get the complete data table
-  Friend Shared Shadows Function GetDataTable(ByVal ParamArray aspParams() As SqlParameter) _
+  Friend Shared Function GetDataTable(ByVal ParamArray aspParams() As SqlParameter) _
                                  As clsDtSupplierList
     ' Exact-match filter. Every parameter, strings included, is compared with =, so % and _ in a
     ' string are literal characters rather than wildcards.
@@ -218,7 +218,7 @@ Partial Friend NotInheritable Class clsDbSupplierList
   End Function
 
   ' Get the complete data table
-  Friend Shared Shadows Function GetDataTableSort(ByVal strOrderBy As String, _
+  Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, _
                                     ByVal ParamArray aspParams() As SqlParameter) _
                              As clsDtSupplierList
     ' Same exact-match filter as GetDataTable(ParamArray), then sorted by strOrderBy under the
@@ -266,7 +266,7 @@ Partial Friend NotInheritable Class clsDbSupplierList
 
 
   ' Get the table with the "LIKE" filter
-  Friend Shared Shadows Function GetDataTableLike(ByVal ParamArray aspParams() As SqlParameter) _
+  Friend Shared Function GetDataTableLike(ByVal ParamArray aspParams() As SqlParameter) _
                                  As clsDtSupplierList
     ' Same per-type rule as GetDataRowLike, but returns every matching row instead of the first,
     ' in an empty table when none match.
@@ -316,7 +316,7 @@ Partial Friend NotInheritable Class clsDbSupplierList
 
 
   ' Get the table with the "LIKE" filter
-  Friend Shared Shadows Function GetDataTableLikeSort(ByVal strOrderBy As String, _
+  Friend Shared Function GetDataTableLikeSort(ByVal strOrderBy As String, _
                                     ByVal ParamArray aspParams() As SqlParameter) _
                                  As clsDtSupplierList
     ' LIKE filter followed by a sort. strOrderBy follows the same rules as in
@@ -368,7 +368,7 @@ Partial Friend NotInheritable Class clsDbSupplierList
 
 
   ' Get the complete data table
-  Friend Shared Shadows Function GetDataTable(ByVal intID As Integer) _
+  Friend Shared Function GetDataTable(ByVal intID As Integer) _
                              As clsDtSupplierList
     ' Same [ID] lookup as GetDataRow, but returns a table, which is empty rather than Nothing when
     ' the ID is not found.
@@ -398,7 +398,7 @@ Partial Friend NotInheritable Class clsDbSupplierList
   End Function
 
   ' Get the complete data table
-  Friend Shared Shadows Function GetDataTableSort(ByVal strOrderBy As String, ByVal intID As Integer) _
+  Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal intID As Integer) _
                              As clsDtSupplierList
     ' strOrderBy is placed after the fixed [ID] filter and must still be a valid sort list.
     Try
@@ -428,7 +428,7 @@ Partial Friend NotInheritable Class clsDbSupplierList
   End Function
 
   ' Get the complete data set
-  Friend Shared Shadows Function GetDataSet() As clsDsSupplierList
+  Friend Shared Function GetDataSet() As clsDsSupplierList
     ' Fill with a table name loads the rows into the DataTable named "SupplierList" in the data
     ' set, and adds one if the set has no table by that name. The name must match the table the
     ' caller reads.
@@ -457,7 +457,7 @@ Partial Friend NotInheritable Class clsDbSupplierList
   End Function
 
   ' Get the complete data set
-  Friend Shared Shadows Function GetDataSetSort(ByVal strOrderBy As String) As clsDsSupplierList
+  Friend Shared Function GetDataSetSort(ByVal strOrderBy As String) As clsDsSupplierList
     ' Data set form of GetDataTableSort(String), with the same strOrderBy rules and the same
     ' "SupplierList" table name.
     Try
@@ -486,7 +486,7 @@ Partial Friend NotInheritable Class clsDbSupplierList
   End Function
 
   ' Get the data set with the "=" filter
-  Friend Shared Shadows Function GetDataSet(ByVal ParamArray aspParams() As SqlParameter) _
+  Friend Shared Function GetDataSet(ByVal ParamArray aspParams() As SqlParameter) _
                                  As clsDsSupplierList
     ' Exact-match filter as in GetDataTable(ParamArray), loaded into the "SupplierList" table of a
     ' new data set.
@@ -530,7 +530,7 @@ Partial Friend NotInheritable Class clsDbSupplierList
   End Function
 
   ' Get the sorted data set with the "=" filter
-  Friend Shared Shadows Function GetDataSetSort(ByVal strOrderBy As String,
+  Friend Shared Function GetDataSetSort(ByVal strOrderBy As String,
                                  ByVal ParamArray aspParams() As SqlParameter) _
                                  As clsDsSupplierList
     ' Exact-match filter, then the sort, loaded into the "SupplierList" table of a new data set.
@@ -575,7 +575,7 @@ Partial Friend NotInheritable Class clsDbSupplierList
   End Function
 
   ' Get the data set with the "LIKE" filter
-  Friend Shared Shadows Function GetDataSetLike(ByVal ParamArray aspParams() As SqlParameter) _
+  Friend Shared Function GetDataSetLike(ByVal ParamArray aspParams() As SqlParameter) _
                                  As clsDsSupplierList
     ' Per-type LIKE or = filter as in GetDataTableLike, loaded into the "SupplierList" table of a
     ' new data set.

@@ -36,7 +36,7 @@ Partial Friend NotInheritable Class clsDbTransactionEntry
 	''' <param name="guidSyncGuid">A Guid value for the SyncGuid column.</param>
 	''' <returns>The newly inserted primary key values as a Int32 value.</returns>
 	''' <remarks>Insert</remarks>
-	Friend Overloads Shared Function Insert(ByVal scConnection As SqlConnection, ByVal decCommission As Decimal, ByVal decCost As Decimal, ByVal decFullPrice As Decimal, ByVal intStoreID As Integer, ByVal intTransactionNumber As Integer, ByVal intItemID As Integer, ByVal decPrice As Decimal, ByVal shtPriceSource As Short, ByVal dblQuantity As Double, ByVal intSalesRepID As Integer, ByVal blnTaxable As Boolean, ByVal intDetailID As Integer, ByVal strComment As String, ByVal intDiscountReasonCodeID As Integer, ByVal intReturnReasonCodeID As Integer, ByVal intTaxChangeReasonCodeID As Integer, ByVal decSalesTax As Decimal, ByVal intQuantityDiscountID As Integer, ByVal intItemType As Integer, ByVal dblComputedQuantity As Double?, ByVal dtTransactionTime As Date?, ByVal blnIsAddMoney As Boolean, ByVal intVoucherID As Integer, ByVal guidSyncGuid As System.Guid) As Integer
+	Friend Shared Function Insert(ByVal scConnection As SqlConnection, ByVal decCommission As Decimal, ByVal decCost As Decimal, ByVal decFullPrice As Decimal, ByVal intStoreID As Integer, ByVal intTransactionNumber As Integer, ByVal intItemID As Integer, ByVal decPrice As Decimal, ByVal shtPriceSource As Short, ByVal dblQuantity As Double, ByVal intSalesRepID As Integer, ByVal blnTaxable As Boolean, ByVal intDetailID As Integer, ByVal strComment As String, ByVal intDiscountReasonCodeID As Integer, ByVal intReturnReasonCodeID As Integer, ByVal intTaxChangeReasonCodeID As Integer, ByVal decSalesTax As Decimal, ByVal intQuantityDiscountID As Integer, ByVal intItemType As Integer, ByVal dblComputedQuantity As Double?, ByVal dtTransactionTime As Date?, ByVal blnIsAddMoney As Boolean, ByVal intVoucherID As Integer, ByVal guidSyncGuid As System.Guid) As Integer
 
 		' The connection must already be open. This method neither opens nor closes it, so a
 		' closed connection makes ExecuteNonQuery fail, and that failure reaches the caller
@@ -160,7 +160,7 @@ Partial Friend NotInheritable Class clsDbTransactionEntry
 	''' <param name="intVoucherID">A Int32 value for the VoucherID column.</param>
 	''' <param name="guidSyncGuid">A Guid value for the SyncGuid column.</param>
 	''' <remarks>Insert</remarks>
-	Friend Overloads Shared Sub Insert(ByVal scConnection As SqlConnection, ByVal decCommission As Decimal, ByVal decCost As Decimal, ByVal decFullPrice As Decimal, ByVal intStoreID As Integer, ByVal intID As Integer, ByVal intTransactionNumber As Integer, ByVal intItemID As Integer, ByVal decPrice As Decimal, ByVal shtPriceSource As Short, ByVal dblQuantity As Double, ByVal intSalesRepID As Integer, ByVal blnTaxable As Boolean, ByVal intDetailID As Integer, ByVal strComment As String, ByVal intDiscountReasonCodeID As Integer, ByVal intReturnReasonCodeID As Integer, ByVal intTaxChangeReasonCodeID As Integer, ByVal decSalesTax As Decimal, ByVal intQuantityDiscountID As Integer, ByVal intItemType As Integer, ByVal dblComputedQuantity As Double?, ByVal dtTransactionTime As Date?, ByVal blnIsAddMoney As Boolean, ByVal intVoucherID As Integer, ByVal guidSyncGuid As System.Guid)
+	Friend Shared Sub Insert(ByVal scConnection As SqlConnection, ByVal decCommission As Decimal, ByVal decCost As Decimal, ByVal decFullPrice As Decimal, ByVal intStoreID As Integer, ByVal intID As Integer, ByVal intTransactionNumber As Integer, ByVal intItemID As Integer, ByVal decPrice As Decimal, ByVal shtPriceSource As Short, ByVal dblQuantity As Double, ByVal intSalesRepID As Integer, ByVal blnTaxable As Boolean, ByVal intDetailID As Integer, ByVal strComment As String, ByVal intDiscountReasonCodeID As Integer, ByVal intReturnReasonCodeID As Integer, ByVal intTaxChangeReasonCodeID As Integer, ByVal decSalesTax As Decimal, ByVal intQuantityDiscountID As Integer, ByVal intItemType As Integer, ByVal dblComputedQuantity As Double?, ByVal dtTransactionTime As Date?, ByVal blnIsAddMoney As Boolean, ByVal intVoucherID As Integer, ByVal guidSyncGuid As System.Guid)
 
 		' This follows the same steps as the non-key overload, except that the caller supplies ID
 		' and no identity value is read back.
@@ -227,7 +227,7 @@ Partial Friend NotInheritable Class clsDbTransactionEntry
 	''' <param name="scConnection">A valid SqlConnection object.</param>
 	''' <param name="drRow">A clsDrTransactionEntry data row to use.</param>
 	''' <remarks>Insert</remarks>
-	Friend Overloads Shared Sub InsertAutoKeys(ByVal scConnection As SqlConnection, ByVal drRow As clsDbTransactionEntry.clsDrTransactionEntry)
+	Friend Shared Sub InsertAutoKeys(ByVal scConnection As SqlConnection, ByVal drRow As clsDbTransactionEntry.clsDrTransactionEntry)
 
 		' This is the row-based counterpart of the non-key Insert. The row supplies every column
 		' except ID, and the generated ID is written back into the row.
@@ -294,7 +294,7 @@ Partial Friend NotInheritable Class clsDbTransactionEntry
 	''' <param name="scConnection">A valid SqlConnection object.</param>
 	''' <param name="drRow">A clsDrTransactionEntry data row to use.</param>
 	''' <remarks>Insert</remarks>
-	Friend Overloads Shared Sub InsertManualKeys(ByVal scConnection As SqlConnection, ByVal drRow As clsDbTransactionEntry.clsDrTransactionEntry)
+	Friend Shared Sub InsertManualKeys(ByVal scConnection As SqlConnection, ByVal drRow As clsDbTransactionEntry.clsDrTransactionEntry)
 
 		' This is the row-based counterpart of the Insert overload that takes ID. ID is read from
 		' the row and sent as given, so the same identity-insert and key rules apply, and the row
@@ -373,7 +373,7 @@ Partial Friend NotInheritable Class clsDbTransactionEntry
 	''' <param name="guidSyncGuid">A Guid value for the SyncGuid column.</param>
 	''' <returns>The newly inserted primary key values as a Int32 value.</returns>
 	''' <remarks>Insert</remarks>
-	Friend Overloads Shared Function Insert(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal decCommission As Decimal, ByVal decCost As Decimal, ByVal decFullPrice As Decimal, ByVal intStoreID As Integer, ByVal intTransactionNumber As Integer, ByVal intItemID As Integer, ByVal decPrice As Decimal, ByVal shtPriceSource As Short, ByVal dblQuantity As Double, ByVal intSalesRepID As Integer, ByVal blnTaxable As Boolean, ByVal intDetailID As Integer, ByVal strComment As String, ByVal intDiscountReasonCodeID As Integer, ByVal intReturnReasonCodeID As Integer, ByVal intTaxChangeReasonCodeID As Integer, ByVal decSalesTax As Decimal, ByVal intQuantityDiscountID As Integer, ByVal intItemType As Integer, ByVal dblComputedQuantity As Double?, ByVal dtTransactionTime As Date?, ByVal blnIsAddMoney As Boolean, ByVal intVoucherID As Integer, ByVal guidSyncGuid As System.Guid) As Integer
+	Friend Shared Function Insert(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal decCommission As Decimal, ByVal decCost As Decimal, ByVal decFullPrice As Decimal, ByVal intStoreID As Integer, ByVal intTransactionNumber As Integer, ByVal intItemID As Integer, ByVal decPrice As Decimal, ByVal shtPriceSource As Short, ByVal dblQuantity As Double, ByVal intSalesRepID As Integer, ByVal blnTaxable As Boolean, ByVal intDetailID As Integer, ByVal strComment As String, ByVal intDiscountReasonCodeID As Integer, ByVal intReturnReasonCodeID As Integer, ByVal intTaxChangeReasonCodeID As Integer, ByVal decSalesTax As Decimal, ByVal intQuantityDiscountID As Integer, ByVal intItemType As Integer, ByVal dblComputedQuantity As Double?, ByVal dtTransactionTime As Date?, ByVal blnIsAddMoney As Boolean, ByVal intVoucherID As Integer, ByVal guidSyncGuid As System.Guid) As Integer
 
 		' This follows the same steps as the first Insert, but both commands join stTransaction.
 		' stTransaction must belong to scConnection and still be pending; SqlClient rejects a

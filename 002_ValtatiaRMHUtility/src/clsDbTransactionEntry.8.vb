@@ -6,7 +6,7 @@ Partial Friend NotInheritable Class clsDbTransactionEntry
 	''' Loads every row of TransactionEntry with no filter. Fill opens a closed connection and
 	''' closes it again afterwards, and leaves an already open connection open.
 	''' </summary>
-	Friend Overloads Shared Function GetDataSet(ByVal scConnection As SqlClient.SqlConnection) As clsDsTransactionEntry
+	Friend Shared Function GetDataSet(ByVal scConnection As SqlClient.SqlConnection) As clsDsTransactionEntry
 		Try
 			' This column list has to match the columns of the typed clsDsTransactionEntry table,
 			' since Fill maps result columns to it by name.
@@ -36,7 +36,7 @@ Partial Friend NotInheritable Class clsDbTransactionEntry
 	''' strOrderBy is appended as given after ORDER BY, so it must be a complete sort list such as
 	''' "[TransactionTime] DESC, [ID]". An empty string leaves a bare ORDER BY, and the query fails.
 	''' </summary>
-	Friend Overloads Shared Function GetDataSetSort( _
+	Friend Shared Function GetDataSetSort( _
 		ByVal strOrderBy As String, ByVal scConnection As SqlClient.SqlConnection) As clsDsTransactionEntry
 
 		Try
@@ -60,7 +60,7 @@ Partial Friend NotInheritable Class clsDbTransactionEntry
 	''' Each parameter becomes an equality test on the column named after it, and the tests are
 	''' joined with AND. With no parameters there is no WHERE clause and every row is returned.
 	''' </summary>
-	Friend Overloads Shared Function GetDataSet( _
+	Friend Shared Function GetDataSet( _
 		ByVal scConnection As SqlClient.SqlConnection, _
 		ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDsTransactionEntry
 
@@ -101,7 +101,7 @@ Partial Friend NotInheritable Class clsDbTransactionEntry
 	''' This uses the same filter as the parameter version of GetDataSet. The ORDER BY is appended
 	''' after the WHERE clause, as SQL requires.
 	''' </summary>
-	Friend Overloads Shared Function GetDataSetSort( _
+	Friend Shared Function GetDataSetSort( _
 		ByVal strOrderBy As String, ByVal scConnection As SqlClient.SqlConnection, _
 		ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDsTransactionEntry
 
@@ -137,7 +137,7 @@ Partial Friend NotInheritable Class clsDbTransactionEntry
 	''' This works like GetDataSet with parameters, but string values are matched with LIKE. The
 	''' caller puts any wildcards, such as '%' or '_', in the value itself.
 	''' </summary>
-	Friend Overloads Shared Function GetDataSetLike( _
+	Friend Shared Function GetDataSetLike( _
 		ByVal scConnection As SqlClient.SqlConnection, _
 		ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDsTransactionEntry
 
@@ -179,7 +179,7 @@ Partial Friend NotInheritable Class clsDbTransactionEntry
 	''' This filters with LIKE as in GetDataSetLike, then sorts by strOrderBy, which is appended as
 	''' given.
 	''' </summary>
-	Friend Overloads Shared Function GetDataSetLikeSort( _
+	Friend Shared Function GetDataSetLikeSort( _
 		ByVal strOrderBy As String, ByVal scConnection As SqlClient.SqlConnection, _
 		ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDsTransactionEntry
 
@@ -219,7 +219,7 @@ Partial Friend NotInheritable Class clsDbTransactionEntry
 	''' <summary>
 	''' Filters on [ID]. When no row has that ID, an empty dataset is returned rather than Nothing.
 	''' </summary>
-	Friend Overloads Shared Function GetDataSet( _
+	Friend Shared Function GetDataSet( _
 		ByVal scConnection As SqlClient.SqlConnection, ByVal intID As Integer) As clsDsTransactionEntry
 
 		Try
@@ -242,7 +242,7 @@ Partial Friend NotInheritable Class clsDbTransactionEntry
 		End Try
 	End Function
 
-	Friend Overloads Shared Function GetDataSetSort( _
+	Friend Shared Function GetDataSetSort( _
 		ByVal strOrderBy As String, ByVal scConnection As SqlClient.SqlConnection, _
 		ByVal intID As Integer) As clsDsTransactionEntry
 
@@ -273,7 +273,7 @@ Partial Friend NotInheritable Class clsDbTransactionEntry
 	''' Returns the whole typed dataset, not a row. Callers read the row from its TransactionEntry
 	''' table, which is empty when the ID is not found.
 	''' </summary>
-	Friend Overloads Shared Function GetRecord( _
+	Friend Shared Function GetRecord( _
 		ByVal scConnection As SqlClient.SqlConnection, _
 		ByVal intID As Integer) As clsDsTransactionEntry
 
@@ -299,7 +299,7 @@ Partial Friend NotInheritable Class clsDbTransactionEntry
 	''' Uses the equality filter from GetDataSet. Nothing limits the result to one row, so all
 	''' matches land in the dataset.
 	''' </summary>
-	Friend Overloads Shared Function GetRecord( _
+	Friend Shared Function GetRecord( _
 		ByVal scConnection As SqlClient.SqlConnection, _
 		ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDsTransactionEntry
 
@@ -333,7 +333,7 @@ Partial Friend NotInheritable Class clsDbTransactionEntry
 	''' <summary>
 	''' LIKE-filter variant of GetRecord. String parameter values carry their own wildcards.
 	''' </summary>
-	Friend Overloads Shared Function GetRecordLike( _
+	Friend Shared Function GetRecordLike( _
 		ByVal scConnection As SqlClient.SqlConnection, _
 		ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDsTransactionEntry
 
@@ -377,7 +377,7 @@ Partial Friend NotInheritable Class clsDbTransactionEntry
 	''' Returns the first row of the whole table, or Nothing when the table is empty. With no ORDER
 	''' BY, SQL Server does not promise which row comes first.
 	''' </summary>
-	Friend Overloads Shared Function GetDataRow( _
+	Friend Shared Function GetDataRow( _
 		ByVal scConnection As System.Data.SqlClient.SqlConnection, _
 		ByVal stTransaction As System.Data.SqlClient.SqlTransaction) As clsDrTransactionEntry
 
@@ -412,7 +412,7 @@ Partial Friend NotInheritable Class clsDbTransactionEntry
 	''' Returns the first row matching the equality filter, read inside the given transaction, or
 	''' Nothing when no row matches. Parameters follow the same '@' naming rule as GetDataSet.
 	''' </summary>
-	Friend Overloads Shared Function GetDataRow( _
+	Friend Shared Function GetDataRow( _
 		ByVal scConnection As System.Data.SqlClient.SqlConnection, _
 		ByVal stTransaction As System.Data.SqlClient.SqlTransaction, _
 		ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDrTransactionEntry

@@ -1,4 +1,5 @@
 Partial Friend NotInheritable Class clsDbTransactionHold
+	Private Const mc_strTableName As String = "TransactionHold"
 	#Region "Query methods"
 		''' <summary>Fills a table with records that meet the specified criteria, sorted as specified.</summary>
 		''' <param name="dsDataSet">The dataset to fill.</param>

@@ -21,7 +21,7 @@ Partial Friend NotInheritable Class clsDbTransactionHoldEntry
     End Function
 
     '''Returns a data row object by passing a record
-    Friend Overloads Shared Function GetDataRowLike(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDbTransactionHoldEntry.clsDrTransactionHoldEntry
+    Friend Shared Function GetDataRowLike(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDbTransactionHoldEntry.clsDrTransactionHoldEntry
 
         ' Stays Nothing when no row matches; errors throw instead of returning Nothing.
         GetDataRowLike = Nothing
@@ -87,7 +87,7 @@ Partial Friend NotInheritable Class clsDbTransactionHoldEntry
     End Function
 
     '''Returns a data row object by passing ID
-    Friend Overloads Shared Function GetDataRow(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal intID As Integer) As clsDbTransactionHoldEntry.clsDrTransactionHoldEntry
+    Friend Shared Function GetDataRow(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal intID As Integer) As clsDbTransactionHoldEntry.clsDrTransactionHoldEntry
 
         ' Stays Nothing when no row has this ID.
         GetDataRow = Nothing
@@ -117,7 +117,7 @@ Partial Friend NotInheritable Class clsDbTransactionHoldEntry
     End Function
 
     '''Returns a data table object  Without qualifiers
-    Friend Overloads Shared Function GetDataTable(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) As clsDbTransactionHoldEntry.clsDtTransactionHoldEntry
+    Friend Shared Function GetDataTable(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) As clsDbTransactionHoldEntry.clsDtTransactionHoldEntry
 
         Try
             Dim strCommand As String = "SELECT [ID], [EntryKey], [StoreID], [TransactionHoldID], [RecallID], [Description], [QuantityPurchased], [QuantityOnOrder], [QuantityRTD], [QuantityReserved], [Price], [FullPrice], [PriceSource], [Comment], [DetailID], [Taxable], [ItemID], [SalesRepID], [SerialNumber1], [SerialNumber2], [SerialNumber3], [VoucherNumber], [VoucherExpirationDate], [DBTimeStamp], [DiscountReasonCodeID], [ReturnReasonCodeID], [TaxChangeReasonCodeID], [ItemTaxID], [ComponentQuantityReserved], [TransactionTime], [IsAddMoney], [VoucherID], [SyncGuid] FROM [TransactionHoldEntry]"
@@ -141,7 +141,7 @@ Partial Friend NotInheritable Class clsDbTransactionHoldEntry
     ''' Returns every row, sorted by the checked strOrderBy. An invalid sort string throws before
     ''' any query is sent.
     ''' </summary>
-    Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) As clsDbTransactionHoldEntry.clsDtTransactionHoldEntry
+    Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) As clsDbTransactionHoldEntry.clsDtTransactionHoldEntry
 
         Try
             ' CheckedOrderBy runs inside the Try, so an invalid sort string reaches the caller as
@@ -164,7 +164,7 @@ Partial Friend NotInheritable Class clsDbTransactionHoldEntry
 
 
     '''Returns a data table object With qualifiers
-    Friend Overloads Shared Function GetDataTable(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDbTransactionHoldEntry.clsDtTransactionHoldEntry
+    Friend Shared Function GetDataTable(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDbTransactionHoldEntry.clsDtTransactionHoldEntry
 
         Try
             Dim strCommand As String
@@ -206,7 +206,7 @@ Partial Friend NotInheritable Class clsDbTransactionHoldEntry
     ''' Exact-match filter combined with a checked sort order. Conditions are joined with AND, so
     ''' every parameter must match.
     ''' </summary>
-    Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDbTransactionHoldEntry.clsDtTransactionHoldEntry
+    Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDbTransactionHoldEntry.clsDtTransactionHoldEntry
 
         Try
             Dim strCommand As String
@@ -250,7 +250,7 @@ Partial Friend NotInheritable Class clsDbTransactionHoldEntry
     ''' Filters like GetDataRowLike but returns all matching rows: strings use LIKE and other values
     ''' use "=".
     ''' </summary>
-    Friend Overloads Shared Function GetDataTableLike(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDbTransactionHoldEntry.clsDtTransactionHoldEntry
+    Friend Shared Function GetDataTableLike(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDbTransactionHoldEntry.clsDtTransactionHoldEntry
 
         Try
             Dim strCommand As String
@@ -294,7 +294,7 @@ Partial Friend NotInheritable Class clsDbTransactionHoldEntry
     ''' Pattern filter plus checked sort order. The sort string is validated only after the
     ''' parameter names, so a bad '@' name is reported first.
     ''' </summary>
-    Friend Overloads Shared Function GetDataTableLikeSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDbTransactionHoldEntry.clsDtTransactionHoldEntry
+    Friend Shared Function GetDataTableLikeSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDbTransactionHoldEntry.clsDtTransactionHoldEntry
 
         Try
             Dim strCommand As String
@@ -340,7 +340,7 @@ Partial Friend NotInheritable Class clsDbTransactionHoldEntry
     ''' <summary>
     ''' Returns a table rather than a row. The table is empty, not Nothing, when no row has this ID.
     ''' </summary>
-    Friend Overloads Shared Function GetDataTable(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal intID As Integer) As clsDbTransactionHoldEntry.clsDtTransactionHoldEntry
+    Friend Shared Function GetDataTable(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal intID As Integer) As clsDbTransactionHoldEntry.clsDtTransactionHoldEntry
 
         Try
             Dim strCommand As String = "SELECT [ID], [EntryKey], [StoreID], [TransactionHoldID], [RecallID], [Description], [QuantityPurchased], [QuantityOnOrder], [QuantityRTD], [QuantityReserved], [Price], [FullPrice], [PriceSource], [Comment], [DetailID], [Taxable], [ItemID], [SalesRepID], [SerialNumber1], [SerialNumber2], [SerialNumber3], [VoucherNumber], [VoucherExpirationDate], [DBTimeStamp], [DiscountReasonCodeID], [ReturnReasonCodeID], [TaxChangeReasonCodeID], [ItemTaxID], [ComponentQuantityReserved], [TransactionTime], [IsAddMoney], [VoucherID], [SyncGuid] FROM [TransactionHoldEntry] WHERE [ID] = @ID"
@@ -364,7 +364,7 @@ Partial Friend NotInheritable Class clsDbTransactionHoldEntry
     ''' Filters by ID and sorts by the checked strOrderBy. The ID goes in as a parameter, and only
     ''' the sort text is spliced into the SQL.
     ''' </summary>
-    Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal intID As Integer) As clsDbTransactionHoldEntry.clsDtTransactionHoldEntry
+    Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal intID As Integer) As clsDbTransactionHoldEntry.clsDtTransactionHoldEntry
 
         Try
             Dim strCommand As String = "SELECT [ID], [EntryKey], [StoreID], [TransactionHoldID], [RecallID], [Description], [QuantityPurchased], [QuantityOnOrder], [QuantityRTD], [QuantityReserved], [Price], [FullPrice], [PriceSource], [Comment], [DetailID], [Taxable], [ItemID], [SalesRepID], [SerialNumber1], [SerialNumber2], [SerialNumber3], [VoucherNumber], [VoucherExpirationDate], [DBTimeStamp], [DiscountReasonCodeID], [ReturnReasonCodeID], [TaxChangeReasonCodeID], [ItemTaxID], [ComponentQuantityReserved], [TransactionTime], [IsAddMoney], [VoucherID], [SyncGuid] FROM [TransactionHoldEntry] WHERE [ID] = @ID ORDER BY " & CheckedOrderBy(strOrderBy)

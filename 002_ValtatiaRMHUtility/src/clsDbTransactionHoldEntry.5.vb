@@ -13,7 +13,7 @@ Partial Friend NotInheritable Class clsDbTransactionHoldEntry
     ''' g_strConnectionString. Integer, Double, Decimal, Boolean and Guid values are always written
     ''' as values, so a 0 is stored as 0. Only the two dates can become NULL through this overload.
     ''' </summary>
-    Friend Overloads Shared Sub Update(ByVal intID As Integer, _
+    Friend Shared Sub Update(ByVal intID As Integer, _
                                         ByVal strEntryKey As String, _
                                         ByVal intStoreID As Integer, _
                                         ByVal intTransactionHoldID As Integer, _
@@ -155,7 +155,7 @@ Partial Friend NotInheritable Class clsDbTransactionHoldEntry
     ''' the error is wrapped below. DBNull values in the row are sent as NULL, so no HasValue checks
     ''' are needed here.
     ''' </summary>
-    Friend Overloads Shared Sub Update(ByVal drRow As clsDbTransactionHoldEntry.clsDrTransactionHoldEntry)
+    Friend Shared Sub Update(ByVal drRow As clsDbTransactionHoldEntry.clsDrTransactionHoldEntry)
 
         Try
             '---------------------------------------------------------------
@@ -231,7 +231,7 @@ Partial Friend NotInheritable Class clsDbTransactionHoldEntry
 
     End Sub
 
-    Friend Overloads Shared Sub Update(ByVal intID As Integer, ByVal ParamArray aspParams() As SqlClient.SqlParameter)
+    Friend Shared Sub Update(ByVal intID As Integer, ByVal ParamArray aspParams() As SqlClient.SqlParameter)
 
         '---------------------------------------------------------------
         ' Generate a list of column assignments from the parameter list
@@ -294,7 +294,7 @@ Partial Friend NotInheritable Class clsDbTransactionHoldEntry
     '   the Update method which accepts a DataRow.
     ' Inputs:               scConnection - Sql connection for the database
     '************************************************************************************
-    Friend Overloads Shared Sub Update(ByVal scConnection As SqlClient.SqlConnection, _
+    Friend Shared Sub Update(ByVal scConnection As SqlClient.SqlConnection, _
                                         ByVal intID As Integer, _
                                         ByVal strEntryKey As String, _
                                         ByVal intStoreID As Integer, _

@@ -515,54 +515,6 @@ Partial Friend NotInheritable Class clsDbTransactionHoldEntry
         End Try
         Return dsDataSet
     End Function
-
-    ''' <summary>Accepts only a comma separated list of known column names, each optionally followed by ASC or DESC.</summary>
-    ''' <param name="strOrderBy">Sort order to check.</param>
-    ''' <returns>The unchanged sort order.</returns>
-    Private Shared Function CheckOrderBy(ByVal strOrderBy As String) As String
-        ' Null or empty input skips every check and is returned as is.
-        If String.IsNullOrEmpty(strOrderBy) Then Return strOrderBy
-        ' This list must name the same columns as the SELECT lists above. A column added to
-        ' the queries cannot be sorted on until it is also added here.
-        Dim astrColumns() As String = {"ID", "EntryKey", "StoreID", "TransactionHoldID", _
-            "RecallID", "Description", "QuantityPurchased", "QuantityOnOrder", _
-            "QuantityRTD", "QuantityReserved", "Price", "FullPrice", _
-            "PriceSource", "Comment", "DetailID", "Taxable", "ItemID", _
-            "SalesRepID", "SerialNumber1", "SerialNumber2", "SerialNumber3", _
-            "VoucherNumber", "VoucherExpirationDate", "DBTimeStamp", _
-            "DiscountReasonCodeID", "ReturnReasonCodeID", "TaxChangeReasonCodeID", _
-            "ItemTaxID", "ComponentQuantityReserved", "TransactionTime", _
-            "IsAddMoney", "VoucherID", "SyncGuid"}
-        For Each strTerm As String In strOrderBy.Split(","c)
-            ' Each comma term is split on spaces and tabs with empty pieces dropped, so "Price
-            ' DESC" gives two parts. An empty term, as in "ID," or "ID,,Price", gives zero
-            ' parts and is rejected.
-            Dim astrParts() As String = strTerm.Split(New Char() {" "c, ControlChars.Tab}, StringSplitOptions.RemoveEmptyEntries)
-            ' A term may hold one column name and at most one direction word, so "Price DESC
-            ' NULLS" has three parts and fails.
-            Dim blnValid As Boolean = astrParts.Length >= 1 AndAlso astrParts.Length <= 2
-            If blnValid Then
-                Dim strColumn As String = astrParts(0)
-                ' Brackets are stripped only for the lookup, so "[Price]" matches Price. "[]"
-                ' is too short to strip and fails the lookup.
-                If strColumn.StartsWith("[") AndAlso strColumn.EndsWith("]") AndAlso strColumn.Length > 2 Then
-                    strColumn = strColumn.Substring(1, strColumn.Length - 2)
-                End If
-                ' Column matching ignores case, so "price" is accepted.
-                blnValid = astrColumns.Contains(strColumn, StringComparer.OrdinalIgnoreCase)
-            End If
-            If blnValid AndAlso astrParts.Length = 2 Then
-                blnValid = String.Equals(astrParts(1), "ASC", StringComparison.OrdinalIgnoreCase) OrElse _
-                    String.Equals(astrParts(1), "DESC", StringComparison.OrdinalIgnoreCase)
-            End If
-            ' The message quotes the whole sort string, not just the term that failed.
-            If Not blnValid Then Throw New ApplicationException("Invalid sort order: " & strOrderBy)
-        Next
-        ' The caller's original text is returned, not a rebuilt one, so brackets, case and
-        ' spacing reach the SQL exactly as given. Example: "[Price] desc, ID" passes and is
-        ' appended word for word.
-        Return strOrderBy
-    End Function
 #End Region
 
 End Class

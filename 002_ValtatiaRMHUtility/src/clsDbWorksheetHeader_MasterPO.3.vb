@@ -710,29 +710,6 @@ Partial Friend NotInheritable Class clsDbWorksheetHeader_MasterPO
 
 	End Function
 
-	''' <summary>
-	''' Returns the sort text unchanged once it has matched the pattern below, because it is
-	''' concatenated into ORDER BY and cannot be sent as a parameter.
-	''' </summary>
-	Private Shared Function CheckOrderBy( _
-	  strOrderBy As String) _
-	  As String
-
-		' Accepts only a comma-separated list of word-character column names, each optionally in
-		' brackets and optionally followed by ASC or DESC in any case. For example, "[MasterPO]
-		' DESC, ID" passes. Anything else, including Nothing and an empty string, throws before
-		' the text is joined into the SQL. Callers catch this ArgumentException wrapped in their
-		' own ApplicationException.
-		If strOrderBy Is Nothing OrElse Not Regex.IsMatch(strOrderBy, _
-			"^\s*\[?\w+\]?(\s+(ASC|DESC))?(\s*,\s*\[?\w+\]?(\s+(ASC|DESC))?)*\s*$", _
-			RegexOptions.IgnoreCase) Then
-			Throw New ArgumentException("Invalid sort expression: " & strOrderBy)
-		End If
-
-		Return strOrderBy
-
-	End Function
-
 #End Region
 
 #Region " Retrieve DataRow "

@@ -4,7 +4,7 @@ Partial Friend NotInheritable Class clsDbWorksheetHeader_PurchaseOrder
 
 		#Region " Update "
 			''' <summary>Updates a record in the WorksheetHeader_PurchaseOrder table using the specified SqlParameters.</summary>
-			Friend Shared Sub Update(ByVal scConnection As SqlClient.SqlConnection, ByVal intID As Integer, ByVal ParamArray aspParams() As SqlClient.SqlParameter)
+			Friend Overloads Shared Sub Update(ByVal scConnection As SqlClient.SqlConnection, ByVal intID As Integer, ByVal ParamArray aspParams() As SqlClient.SqlParameter)
 				' This sets only the columns named by the parameters on the row with the given ID;
 				' columns not passed keep their values.
 				Dim strSQL As String
@@ -51,7 +51,7 @@ Partial Friend NotInheritable Class clsDbWorksheetHeader_PurchaseOrder
 			End Sub
 
 			''' <summary>Updates a record in the WorksheetHeader_PurchaseOrder table.</summary>
-			Friend Shared Sub Update(ByVal scConnection As SqlClient.SqlConnection, _
+			Friend Overloads Shared Sub Update(ByVal scConnection As SqlClient.SqlConnection, _
 						ByVal stTransaction As SqlClient.SqlTransaction, _
 						ByVal intID As Integer, _
 						ByVal intWorksheetID As Nullable(Of Integer), _
@@ -213,7 +213,7 @@ Partial Friend NotInheritable Class clsDbWorksheetHeader_PurchaseOrder
 			End Sub
 
 			''' <summary>Updates a record in the WorksheetHeader_PurchaseOrder table using the values of a clsDrWorksheetHeader_PurchaseOrder row.</summary>
-			Friend Shared Sub Update(ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As SqlClient.SqlTransaction, ByVal drRow As clsDbWorksheetHeader_PurchaseOrder.clsDrWorksheetHeader_PurchaseOrder)
+			Friend Overloads Shared Sub Update(ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As SqlClient.SqlTransaction, ByVal drRow As clsDbWorksheetHeader_PurchaseOrder.clsDrWorksheetHeader_PurchaseOrder)
 				Dim strSQL As String
 				Try
 					' DBTimeStamp is read by the selects but is neither written nor compared here.
@@ -277,7 +277,7 @@ Partial Friend NotInheritable Class clsDbWorksheetHeader_PurchaseOrder
 			End Sub
 
 			''' <summary>Updates a record in the WorksheetHeader_PurchaseOrder table using the specified SqlParameters.</summary>
-			Friend Shared Sub Update(ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As SqlClient.SqlTransaction, ByVal intID As Integer, ByVal ParamArray aspParams() As SqlClient.SqlParameter)
+			Friend Overloads Shared Sub Update(ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As SqlClient.SqlTransaction, ByVal intID As Integer, ByVal ParamArray aspParams() As SqlClient.SqlParameter)
 				Dim strSQL As String
 				Dim aryFields As New System.Collections.Generic.List(Of String)
 				Try
@@ -310,7 +310,7 @@ Partial Friend NotInheritable Class clsDbWorksheetHeader_PurchaseOrder
 		#Region " GetDataRow "
 			''' <summary>Returns a clsDbWorksheetHeader_PurchaseOrder.clsDrWorksheetHeader_PurchaseOrder containing the first row from table WorksheetHeader_PurchaseOrder.</summary>
 			''' <remarks>If there are no rows, returns Nothing.</remarks>
-			Friend Overloads Shared Function GetDataRow() As clsDbWorksheetHeader_PurchaseOrder.clsDrWorksheetHeader_PurchaseOrder
+			Friend Shared Function GetDataRow() As clsDbWorksheetHeader_PurchaseOrder.clsDrWorksheetHeader_PurchaseOrder
 				Dim drFirstRow As clsDbWorksheetHeader_PurchaseOrder.clsDrWorksheetHeader_PurchaseOrder
 				Dim strSQL As String
 
@@ -349,7 +349,7 @@ Partial Friend NotInheritable Class clsDbWorksheetHeader_PurchaseOrder
 
 			''' <summary>Returns a clsDbWorksheetHeader_PurchaseOrder.clsDrWorksheetHeader_PurchaseOrder containing the first row from table WorksheetHeader_PurchaseOrder using the specified SqlParameters.</summary>
 			''' <remarks>If there are no rows, returns Nothing.</remarks>
-			Friend Overloads Shared Function GetDataRow(ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDbWorksheetHeader_PurchaseOrder.clsDrWorksheetHeader_PurchaseOrder
+			Friend Shared Function GetDataRow(ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDbWorksheetHeader_PurchaseOrder.clsDrWorksheetHeader_PurchaseOrder
 				' This returns the first row matching all given parameters by equality, or Nothing
 				' when none match.
 				Dim drFirstRow As clsDbWorksheetHeader_PurchaseOrder.clsDrWorksheetHeader_PurchaseOrder
@@ -406,7 +406,7 @@ Partial Friend NotInheritable Class clsDbWorksheetHeader_PurchaseOrder
 
 			''' <summary>Returns a clsDbWorksheetHeader_PurchaseOrder.clsDrWorksheetHeader_PurchaseOrder containing the first row from table WorksheetHeader_PurchaseOrder using the specified SqlParameters. Uses LIKE comparison for strings.</summary>
 			''' <remarks>If there are no rows, returns Nothing.</remarks>
-			Friend Overloads Shared Function GetDataRowLike(ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDbWorksheetHeader_PurchaseOrder.clsDrWorksheetHeader_PurchaseOrder
+			Friend Shared Function GetDataRowLike(ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDbWorksheetHeader_PurchaseOrder.clsDrWorksheetHeader_PurchaseOrder
 				Dim drFirstRow As clsDbWorksheetHeader_PurchaseOrder.clsDrWorksheetHeader_PurchaseOrder
 				Dim strSQL As String
 				Dim aryFields As New System.Collections.Generic.List(Of String)
@@ -462,7 +462,7 @@ Partial Friend NotInheritable Class clsDbWorksheetHeader_PurchaseOrder
 
 			''' <summary>Returns a clsDbWorksheetHeader_PurchaseOrder.clsDrWorksheetHeader_PurchaseOrder from table WorksheetHeader_PurchaseOrder for the specified ID.</summary>
 			''' <remarks>If no record could be found for the specified ID, returns Nothing.</remarks>
-			Friend Overloads Shared Function GetDataRow(ByVal intID As Integer) As clsDbWorksheetHeader_PurchaseOrder.clsDrWorksheetHeader_PurchaseOrder
+			Friend Shared Function GetDataRow(ByVal intID As Integer) As clsDbWorksheetHeader_PurchaseOrder.clsDrWorksheetHeader_PurchaseOrder
 				Dim drFirstRow As clsDbWorksheetHeader_PurchaseOrder.clsDrWorksheetHeader_PurchaseOrder
 				Dim strSQL As String
 

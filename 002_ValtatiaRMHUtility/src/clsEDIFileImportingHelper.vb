@@ -209,7 +209,7 @@ Public Class clsEDIFileImportingHelper
                         ' counts as a success and is copied to the processed folder.
                         If iRow = 0 Then
                             ' Must Verify if the Customer exists
-                            Dim dtCustomer As DataTable = clsDbCustomer.GetCustomerDataTable({New SqlClient.SqlParameter("@AccountNumber", strSO_CustomerID)})
+                            Dim dtCustomer As DataTable = clsDbCustomer.GetDataTable({New SqlClient.SqlParameter("@AccountNumber", strSO_CustomerID)})
                             If dtCustomer.Rows.Count > 0 Then
                                 Dim iShipToID As Integer = 0
                                 Dim iCustomerID As Integer = dtCustomer.Rows(0)("ID")

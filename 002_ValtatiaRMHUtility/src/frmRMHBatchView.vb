@@ -670,7 +670,7 @@ Public Class frmRMHBatchView
                     ' The others add their messages to the report.
                     If Not item.ValidationErrors Is Nothing AndAlso item.ValidationErrors.Count > 0 Then
                         m_strMessage &= "***Batch #" & strBatchNumber & " Validation Errors:" & vbCrLf
-                        For Each err In item.ValidationErrors
+                        For Each err As Xero.NetStandard.OAuth2.Model.Accounting.ValidationError In item.ValidationErrors
                             m_strMessage &= "    - " & err.Message & vbCrLf
                         Next
                     Else

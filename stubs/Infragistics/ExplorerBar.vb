@@ -165,7 +165,7 @@ Namespace Win.UltraWinExplorerBar
                     items.Controls.Add(b)
                 Next
             End If
-            For Each g In Groups.Where(Function(x) x.Visible).Reverse()
+            For Each g In Groups.Where(Function(x) x.Visible)
                 Dim gb As New Button With {.Text = g.Text, .Dock = DockStyle.Bottom, .Height = 30, .FlatStyle = FlatStyle.Flat,
                     .Font = New Font(Font, If(g Is current, FontStyle.Bold, FontStyle.Regular))}
                 Dim target = g

@@ -181,8 +181,6 @@ Namespace Win.UltraWinGrid
             Dim ov = DisplayLayout.Override
             RowHeadersVisible = ov.RowSelectors <> DefaultableBoolean.False
             SelectionMode = If(ov.CellClickAction = CellClickAction.RowSelect, DataGridViewSelectionMode.FullRowSelect, DataGridViewSelectionMode.RowHeaderSelect)
-            AutoSizeColumnsMode = If(DisplayLayout.AutoFitStyle = AutoFitStyle.ResizeAllColumns, DataGridViewAutoSizeColumnsMode.Fill, DataGridViewAutoSizeColumnsMode.None)
-            Dim lastVisible = Columns.Cast(Of DataGridViewColumn)().LastOrDefault(Function(c) Not CType(c.Tag, UltraGridColumn).Hidden)
             For Each dc As DataGridViewColumn In Columns
                 Dim col = CType(dc.Tag, UltraGridColumn)
                 dc.HeaderText = col.Header.Caption
@@ -196,17 +194,36 @@ Namespace Win.UltraWinGrid
                     Case HAlign.Right : dc.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
                 End Select
                 dc.MinimumWidth = Math.Max(2, col.MinWidth)
-                If col.AutoSizeMode = ColumnAutoSizeMode.AllRowsInBand Then
-                    dc.AutoSizeMode = DataGridViewAutoSizeColumnMode.DisplayedCells
-                ElseIf DisplayLayout.AutoFitStyle = AutoFitStyle.ExtendLastColumn AndAlso dc Is lastVisible Then
-                    dc.AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill
-                Else
-                    dc.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
-                End If
-                If col.MaxWidth > 0 AndAlso dc.Width > col.MaxWidth Then dc.Width = Math.Max(dc.MinimumWidth, col.MaxWidth)
+                dc.AutoSizeMode = If(col.AutoSizeMode = ColumnAutoSizeMode.AllRowsInBand, DataGridViewAutoSizeColumnMode.DisplayedCells, DataGridViewAutoSizeColumnMode.NotSet)
                 dc.HeaderCell.SortGlyphDirection = If(col Is m_sortColumn, If(m_sortDescending, SortOrder.Descending, SortOrder.Ascending), SortOrder.None)
             Next
+            FitColumns()
             Invalidate()
+        End Sub
+
+        ''' <summary>ResizeAllColumns shares the width among the visible columns; ExtendLastColumn widens the last one to the edge.</summary>
+        Private Sub FitColumns()
+            Dim visible = Columns.Cast(Of DataGridViewColumn)().Where(Function(c) c.Visible).ToList()
+            If visible.Count = 0 Then Return
+            Dim avail = ClientSize.Width - If(RowHeadersVisible, RowHeadersWidth, 0) - SystemInformation.VerticalScrollBarWidth - 2
+            Dim fit = DisplayLayout.AutoFitStyle
+            If fit = AutoFitStyle.ResizeAllColumns Then
+                For Each dc In visible
+                    dc.Width = Math.Max(dc.MinimumWidth, avail \ visible.Count)
+                Next
+            ElseIf fit = AutoFitStyle.ExtendLastColumn Then
+                Dim rest = avail - visible.Take(visible.Count - 1).Sum(Function(c) c.Width)
+                If rest > visible.Last().Width Then visible.Last().Width = rest
+            End If
+            For Each dc In visible
+                Dim max = CType(dc.Tag, UltraGridColumn).MaxWidth
+                If max > 0 AndAlso dc.Width > max Then dc.Width = Math.Max(dc.MinimumWidth, max)
+            Next
+        End Sub
+
+        Protected Overrides Sub OnSizeChanged(e As EventArgs)
+            MyBase.OnSizeChanged(e)
+            If Not m_binding AndAlso Band IsNot Nothing Then FitColumns()
         End Sub
 
         Private Function ColumnAt(index As Integer) As UltraGridColumn

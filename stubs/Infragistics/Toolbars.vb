@@ -152,7 +152,7 @@ Namespace Win.UltraWinToolbars
         Private m_manager As UltraToolbarsManager
         Private m_position As DockedPosition
         Private ReadOnly m_caption As New Label With {.Dock = DockStyle.Top, .Height = 22, .Padding = New Padding(6, 4, 0, 0), .Font = New Font(SystemFonts.DefaultFont, FontStyle.Bold)}
-        Private ReadOnly m_strip As New ToolStrip With {.Dock = DockStyle.Fill, .GripStyle = ToolStripGripStyle.Hidden, .ImageScalingSize = New Size(32, 32)}
+        Private ReadOnly m_strip As New ToolStrip With {.Dock = DockStyle.Top, .GripStyle = ToolStripGripStyle.Hidden, .ImageScalingSize = New Size(32, 32)}
 
         Public Sub New()
             Controls.Add(m_strip)
@@ -205,6 +205,19 @@ Namespace Win.UltraWinToolbars
                 Next
             Next
             m_caption.Text = String.Join("   ", captions)
+            Height = FitHeight
+        End Sub
+
+        Private ReadOnly Property FitHeight As Integer
+            Get
+                Return m_caption.Height + m_strip.PreferredSize.Height + 6
+            End Get
+        End Property
+
+        ''' <summary>The top area is as high as its ribbon, whatever height the designer gave it.</summary>
+        Protected Overrides Sub SetBoundsCore(x As Integer, y As Integer, width As Integer, height As Integer, specified As BoundsSpecified)
+            If m_position = DockedPosition.Top AndAlso m_manager IsNot Nothing Then height = FitHeight
+            MyBase.SetBoundsCore(x, y, width, height, specified)
         End Sub
     End Class
 End Namespace

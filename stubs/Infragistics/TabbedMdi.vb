@@ -50,7 +50,7 @@ Namespace Win.UltraWinTabbedMdi
             If child IsNot Nothing AndAlso m_known.Add(child) Then
                 ' Tabbed children have no frame of their own: the tab strip switches and closes them.
                 child.FormBorderStyle = FormBorderStyle.None
-                child.WindowState = FormWindowState.Maximized
+                child.Dock = DockStyle.Fill
                 AddHandler child.FormClosed, Sub()
                                                  m_known.Remove(child)
                                                  m_parent.BeginInvoke(New MethodInvoker(AddressOf RebuildTabs))

@@ -4,6 +4,9 @@ Partial Class frmWaitingStatus
 
     Protected Overrides Sub Dispose(ByVal disposing As Boolean)
         Try
+            ' The callers dispose the form while its ShowDialog still runs: closing it first ends the modal
+            ' loop the ordinary way, so the windows it disabled are enabled again (Mono skips that otherwise).
+            If disposing AndAlso Me.Modal AndAlso Me.Visible Then Me.Close()
             If disposing AndAlso components IsNot Nothing Then
                 components.Dispose()
             End If

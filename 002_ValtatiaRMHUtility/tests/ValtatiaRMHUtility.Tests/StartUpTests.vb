@@ -1,4 +1,5 @@
 Imports System.IO
+Imports System.Windows.Forms
 
 ' Issue "Program start": settings, connection string, the main window's menu and the Configuration dialog.
 Public Class StartUpTests
@@ -18,6 +19,51 @@ Public Class StartUpTests
     Public Sub BuildConnectionString_UsesIntegratedSecurity_OrTheSqlLoginWithItsTimeout()
         Assert.Equal("Data Source=srv; Initial Catalog=db; Integrated Security=true;", clsMethods.BuildConnectionString(True, "srv", "db", "30", "u", "p"))
         Assert.Equal("Data Source=srv; Initial Catalog=db; User ID=u; Password=p;Connection Timeout=30", clsMethods.BuildConnectionString(False, "srv", "db", "30", "u", "p"))
+    End Sub
+
+    <Fact>
+    Public Sub MainWindow_ShowsTheRmhItemsTheSettingsEnable_AndSelectsXeroWhenNoneIs()
+        g_AppSettings = New clsSettings With {.RMHEnableExternalSalesRepOrder = False, .RMHEnableItemReorderInformation = True, .RMHEnablePOPlannerFixup = False}
+        Using boxes As New MessageBoxWatcher, frm As New frmMain()
+            frm.Show()
+            Dim menu = frm.uebLeftMenu
+            Assert.Equal({False, True, False, True}, {menu.GetItemByKey("External Sales Rep Order").Visible, menu.GetItemByKey("Item Re-order Information").Visible, menu.GetItemByKey("PO Planner FixUp").Visible, menu.Groups("RMH").Visible})
+            Assert.Empty(boxes.Texts)
+        End Using
+        g_AppSettings.RMHEnableItemReorderInformation = False
+        Using frm As New frmMain()
+            frm.Show()
+            Assert.Equal({False, True}, {frm.uebLeftMenu.Groups("RMH").Visible, frm.uebLeftMenu.Groups("Xero").Selected})
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Configuration_SaveAndClose_StoresTheSettingsAndConnectionString_ButNothingWithAnEmptyTimeout()
+        Dim saved = KeepSettingsFile()
+        Try
+            File.Delete(clsSettings.SettingsFile)
+            g_AppSettings = New clsSettings
+            Using boxes As New MessageBoxWatcher, frm As New frmConfiguration()
+                frm.Show()
+                frm.rdbUseSQLAuth.Checked = True
+                frm.txtServerName.Text = " srv "
+                frm.txtDatabase.Text = "db"
+                frm.txtUserName.Text = "u"
+                frm.txtPassword.Text = "p"
+                frm.txtConnectionTimeout.Text = ""
+                ClickTool(frm._frmDBConnection_Toolbars_Dock_Area_Top, "Save And Close")
+                Assert.Equal({"Please enter Connection Timeout!"}, boxes.Texts)
+                Assert.False(File.Exists(clsSettings.SettingsFile))
+                frm.txtConnectionTimeout.Text = "15"
+                ClickTool(frm._frmDBConnection_Toolbars_Dock_Area_Top, "Save And Close")
+                Assert.Equal(DialogResult.OK, frm.DialogResult)
+            End Using
+            Dim stored = clsSettings.LoadSettings()
+            Assert.Equal({"srv", "db", False, "u", "p", "15"}, {stored.RMHSQLServerName, stored.RMHSQLDBName, stored.RMHSQLUseWindowAuth, stored.RMHSQLUserName, stored.RMHSQLUserPass, stored.RMHSQLConnectionTimeOut})
+            Assert.Equal("Data Source=srv; Initial Catalog=db; User ID=u; Password=p;Connection Timeout=15", g_strConnectionString)
+        Finally
+            RestoreSettingsFile(saved)
+        End Try
     End Sub
 
     ' The program's settings file is machine-wide; tests that write it put the old one back.

@@ -7,9 +7,9 @@ Public Class ServiceImportTests
     <Fact>
     Public Sub ImportWO_WritesAnOrderPerFile_AndSortsTheFilesIntoProcessedAndError()
         UseNewCatalog("edi")
-        Execute("INSERT INTO [Customer] ([AccountNumber], [Company]) VALUES ('C001', 'Acme Pty Ltd')")
-        Execute("INSERT INTO [Item] ([ItemLookupCode], [Description], [Cost], [Price], [Taxable]) VALUES ('TAX1', 'Taxed', 40, 60, 1)")
-        Execute("INSERT INTO [Item] ([ItemLookupCode], [Description], [Cost], [Price], [Taxable]) VALUES ('FREE1', 'Untaxed', 5, 8, 0)")
+        InsertRow(New clsDbCustomer.clsDtCustomer, "AccountNumber", "C001", "Company", "Acme Pty Ltd")
+        InsertRow(New clsDbItem.clsDtItem, "ItemLookupCode", "TAX1", "Description", "Taxed", "Cost", 40D, "Price", 60D, "Taxable", True)
+        InsertRow(New clsDbItem.clsDtItem, "ItemLookupCode", "FREE1", "Description", "Untaxed", "Cost", 5D, "Price", 8D, "Taxable", False)
         Dim root = Path.Combine(Path.GetTempPath(), "edi_" & Guid.NewGuid().ToString("N"))
         g_AppSettings.EDIRootFolder = root
         g_AppSettings.EDIMonitoringFolder = "in"
@@ -33,6 +33,22 @@ Public Class ServiceImportTests
         Assert.Empty(Directory.GetFiles(Path.Combine(root, "in")))
         Assert.Equal({"good.csv", "unknown.csv"}, Directory.GetFiles(Path.Combine(root, "done")).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(f) f))
         Assert.Equal({"bad.csv"}, Directory.GetFiles(Path.Combine(root, "error")).Select(Function(f) Path.GetFileName(f)))
+    End Sub
+
+    ' Test data: a row of the typed table's database table with the given column values; the other columns
+    ' (but ID and DBTimeStamp) get an empty value of their type, as the program's typed tables want no nulls.
+    Private Shared Sub InsertRow(dtTyped As DataTable, ParamArray aobjPairs() As Object)
+        Dim cols = dtTyped.Columns.Cast(Of DataColumn)().Where(Function(c) c.ColumnName <> "ID" AndAlso c.ColumnName <> "DBTimeStamp").ToList()
+        Using cn As New SqlClient.SqlConnection(g_strConnectionString)
+            Using cmd As New SqlClient.SqlCommand("INSERT INTO [" & dtTyped.TableName & "] (" & String.Join(", ", cols.Select(Function(c) "[" & c.ColumnName & "]")) & ") VALUES (" & String.Join(", ", cols.Select(Function(c) "@" & c.ColumnName)) & ")", cn)
+                For Each c In cols
+                    Dim i = Array.IndexOf(aobjPairs, c.ColumnName)
+                    cmd.Parameters.AddWithValue("@" & c.ColumnName, If(i >= 0, aobjPairs(i + 1), If(c.DataType Is GetType(String), "", If(c.DataType Is GetType(Date), New Date(2020, 1, 1), Activator.CreateInstance(c.DataType)))))
+                Next
+                cn.Open()
+                cmd.ExecuteNonQuery()
+            End Using
+        End Using
     End Sub
 
     <Fact>

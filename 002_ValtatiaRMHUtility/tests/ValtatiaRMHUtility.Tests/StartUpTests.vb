@@ -3,6 +3,18 @@ Imports System.Windows.Forms
 
 ' Issue "Program start": settings, connection string, the main window's menu and the Configuration dialog.
 Public Class StartUpTests
+    Implements IDisposable
+    ' Each test works on its own settings; the program's are put back afterwards.
+    Private ReadOnly m_savedSettings As clsSettings = g_AppSettings
+
+    Public Sub New()
+        g_AppSettings = New clsSettings
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        g_AppSettings = m_savedSettings
+    End Sub
+
     <Fact>
     Public Sub LoadSettings_GivesTheDefaults_WhenTheFileDoesNotLoad()
         Dim saved = KeepSettingsFile()
@@ -23,7 +35,8 @@ Public Class StartUpTests
 
     <Fact>
     Public Sub MainWindow_ShowsTheRmhItemsTheSettingsEnable_AndSelectsXeroWhenNoneIs()
-        g_AppSettings = New clsSettings With {.RMHEnableExternalSalesRepOrder = False, .RMHEnableItemReorderInformation = True, .RMHEnablePOPlannerFixup = False}
+        g_AppSettings.RMHEnableExternalSalesRepOrder = False
+        g_AppSettings.RMHEnablePOPlannerFixup = False
         Using boxes As New MessageBoxWatcher, frm As New frmMain()
             frm.Show()
             Dim menu = frm.uebLeftMenu
@@ -42,7 +55,6 @@ Public Class StartUpTests
         Dim saved = KeepSettingsFile()
         Try
             File.Delete(clsSettings.SettingsFile)
-            g_AppSettings = New clsSettings
             Using boxes As New MessageBoxWatcher, frm As New frmConfiguration()
                 frm.Show()
                 frm.rdbUseSQLAuth.Checked = True

@@ -167,6 +167,10 @@ Public Class SqlEngine
                         rdr.GetValues(row)
                         result.Rows.Add(row)
                     End While
+                    Dim items = SelectItems(st)
+                    For i = 0 To rdr.FieldCount - 1
+                        If Not KnownType(declared(i)) AndAlso items IsNot Nothing AndAlso items.Count = rdr.FieldCount Then declared(i) = ItemType(items(i), st)
+                    Next
                     result.Columns = New List(Of ColumnInfo)
                     For i = 0 To rdr.FieldCount - 1
                         result.Columns.Add(ColumnFor(rdr.GetName(i), declared(i), result.Rows, i))
@@ -181,6 +185,57 @@ Public Class SqlEngine
             End Using
             Return result
         End Using
+    End Function
+
+    Private Shared Function KnownType(declared As String) As Boolean
+        Select Case If(declared, "").ToUpperInvariant()
+            Case "", "INTEGER", "REAL", "TEXT", "BLOB", "NUMERIC" : Return False
+        End Select
+        Return True
+    End Function
+
+    ''' <summary>The items of the outer SELECT list, or Nothing (not a SELECT, or it has *).</summary>
+    Private Shared Function SelectItems(st As List(Of Tok)) As List(Of List(Of Tok))
+        If Not st(0).IsWord("SELECT") Then Return Nothing
+        Dim i = 1
+        If st(i).IsWord("DISTINCT") Then i += 1
+        If st(i).IsWord("TOP") Then i += If(st(i + 1).IsOp("("), MatchParen(st, i + 1) - i + 1, 2)
+        Dim depth = 0
+        Dim e = i
+        While e < st.Count
+            If st(e).IsOp("(") Then depth += 1
+            If st(e).IsOp(")") Then depth -= 1
+            If depth = 0 AndAlso st(e).IsWord("FROM") Then Exit While
+            e += 1
+        End While
+        Dim items = SplitCommas(st.GetRange(i, e - i))
+        If items.Any(Function(x) x.Count = 0 OrElse x.Last().IsOp("*")) Then Return Nothing
+        Return items
+    End Function
+
+    ''' <summary>Declared type of a select item that is SUM/MIN/MAX/ISNULL/COALESCE of one column (as SQL Server
+    ''' types those), looked up by column name among the statement's tables.</summary>
+    Private Function ItemType(item As List(Of Tok), st As List(Of Tok)) As String
+        If item.Count >= 2 AndAlso item(item.Count - 2).IsWord("AS") Then item = item.GetRange(0, item.Count - 2)
+        If item.Count < 4 OrElse Not item(0).IsWord("SUM", "MIN", "MAX", "ISNULL", "COALESCE", "IFNULL") OrElse Not item(1).IsOp("(") Then Return ""
+        If MatchParen(item, 1) <> item.Count - 1 Then Return ""
+        Dim arg = SplitCommas(item.GetRange(2, item.Count - 3))(0)
+        If arg.Count = 0 OrElse Not (arg.Last().Kind = TokKind.QId OrElse arg.Last().Kind = TokKind.Word) Then Return ""
+        If arg.Count <> 1 AndAlso Not (arg.Count = 3 AndAlso arg(1).IsOp(".")) Then Return ""
+        Dim col = arg.Last().Name
+        Dim tables = st.Where(Function(t) t.Kind = TokKind.QId OrElse t.Kind = TokKind.Word).Select(Function(t) t.Name).ToList()
+        Using cmd = NewCommand("SELECT tbl, data_type FROM __columns WHERE col = @c")
+            cmd.Parameters.AddWithValue("@c", col)
+            Using rdr = cmd.ExecuteReader()
+                While rdr.Read()
+                    If tables.Contains(rdr.GetString(0), StringComparer.OrdinalIgnoreCase) Then
+                        Dim t = rdr.GetString(1).ToUpperInvariant()
+                        Return If(t = "REAL", "SQLREAL", t)
+                    End If
+                End While
+            End Using
+        End Using
+        Return ""
     End Function
 
     Private Shared ReadOnly s_dateText As New Regex("^\d{4}-\d\d-\d\d \d\d:\d\d:\d\d(\.\d+)?$")
@@ -485,6 +540,10 @@ Public Class SqlEngine
         Dim msg = ex.Message
         Dim m = Regex.Match(msg, "no such table: (?:main\.)?([^'\s]+)")
         If m.Success Then Return New SqlError(208, "Invalid object name '" & m.Groups(1).Value & "'.")
+        m = Regex.Match(msg, "has no column named ([^'\s]+)")
+        If m.Success Then Return New SqlError(207, "Invalid column name '" & m.Groups(1).Value & "'.")
+        m = Regex.Match(msg, "ambiguous column name: ([^'\s]+)")
+        If m.Success Then Return New SqlError(209, "Ambiguous column name '" & m.Groups(1).Value.Split("."c).Last() & "'.")
         m = Regex.Match(msg, "no such column: ([^'\s]+)")
         If m.Success Then Return New SqlError(207, "Invalid column name '" & m.Groups(1).Value.Split("."c).Last() & "'.")
         m = Regex.Match(msg, "UNIQUE constraint failed: ([^.'\s]+)")

@@ -1,6 +1,6 @@
 -- SQL Server stand-in: the headquarters schema (SQL Server DDL as the stand-in accepts it), applied to every
 -- new catalog. Columns and types follow the data-access code (each family's SELECT list and the SqlDbType its
--- Insert/Update bind); ValtatiaConfig and the ValtatiaExported columns are left to the program's own upgrade.
+-- Insert/Update bind; [Order] from clsDbOrder); ValtatiaConfig and the ValtatiaExported columns are left to the program's own upgrade.
 
 CREATE TABLE [Batch] (
     [CustomerDepositMade] MONEY NULL DEFAULT 0,
@@ -584,8 +584,41 @@ CREATE TABLE [Worksheet_PurchaseOrder] (
     [SyncGuid] UNIQUEIDENTIFIER NULL DEFAULT NEWID()
 );
 
+CREATE TABLE [Order] (
+    [ID] INT IDENTITY(1,1) PRIMARY KEY,
+    [StoreID] INT NULL DEFAULT 0,
+    [Closed] BIT NULL DEFAULT 0,
+    [Time] DATETIME NULL,
+    [Type] INT NULL DEFAULT 0,
+    [Comment] NVARCHAR(255) NULL DEFAULT '',
+    [CustomerID] INT NULL DEFAULT 0,
+    [ShipToID] INT NULL DEFAULT 0,
+    [DepositOverride] BIT NULL DEFAULT 0,
+    [Deposit] MONEY NULL DEFAULT 0,
+    [Tax] MONEY NULL DEFAULT 0,
+    [Total] MONEY NULL DEFAULT 0,
+    [DBTimeStamp] TIMESTAMP NULL,
+    [LastUpdated] DATETIME NULL,
+    [ExpirationOrDueDate] DATETIME NULL,
+    [Taxable] BIT NULL DEFAULT 0,
+    [SalesRepID] INT NULL DEFAULT 0,
+    [ReferenceNumber] NVARCHAR(255) NULL DEFAULT '',
+    [ShippingChargeOnOrder] MONEY NULL DEFAULT 0,
+    [ShippingChargeOverride] BIT NULL DEFAULT 0,
+    [ShippingServiceID] INT NULL DEFAULT 0,
+    [ShippingTrackingNumber] NVARCHAR(255) NULL DEFAULT '',
+    [ShippingNotes] NVARCHAR(255) NULL DEFAULT '',
+    [ReasonCodeID] INT NULL DEFAULT 0,
+    [ExchangeID] INT NULL DEFAULT 0,
+    [ChannelType] INT NULL DEFAULT 0,
+    [DefaultDiscountReasonCodeID] INT NULL DEFAULT 0,
+    [DefaultReturnReasonCodeID] INT NULL DEFAULT 0,
+    [DefaultTaxChangeReasonCodeID] INT NULL DEFAULT 0,
+    [BatchNumber] INT NULL DEFAULT 0,
+    [SyncGuid] UNIQUEIDENTIFIER NULL DEFAULT NEWID()
+);
+
 -- Tables that only the hand-written queries read.
-CREATE TABLE [Order] ([ID] INT IDENTITY(1,1) PRIMARY KEY, [StoreID] INT NULL DEFAULT 0, [Time] DATETIME NULL, [CustomerID] INT NULL DEFAULT 0, [Comment] NVARCHAR(255) NULL DEFAULT '', [Total] MONEY NULL DEFAULT 0, [DBTimeStamp] TIMESTAMP NULL, [SyncGuid] UNIQUEIDENTIFIER NULL DEFAULT NEWID());
 CREATE TABLE [Accounting] ([ID] INT IDENTITY(1,1) PRIMARY KEY, [TableName] NVARCHAR(50) NULL, [FieldName] NVARCHAR(50) NULL, [DetailID] INT NULL DEFAULT 0, [DebitAccount] NVARCHAR(50) NULL DEFAULT '', [CreditAccount] NVARCHAR(50) NULL DEFAULT '');
 CREATE TABLE [Store] ([ID] INT IDENTITY(1,1) PRIMARY KEY, [Name] NVARCHAR(50) NULL DEFAULT '');
 CREATE TABLE [Register] ([ID] INT IDENTITY(1,1) PRIMARY KEY, [Number] INT NULL DEFAULT 0, [Description] NVARCHAR(50) NULL DEFAULT '');

@@ -1,9 +1,12 @@
 Imports System.Data.SqlClient
 
+' The program keeps one connection string (g_strConnectionString) for the whole process, so tests
+' that point it at their own catalog must not run at the same time.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
 ''' The data-access layer (clsDb* classes) against the SQL Server stand-in, each test on a new catalog.
 ''' </summary>
-<Collection("StandInDatabase")>
 Public Class DataAccessTests
 
     Public Sub New()
@@ -66,13 +69,13 @@ Public Class DataAccessTests
         AddRow(dt, "LastName", "Adams")
         AddRow(dt, "LastName", "Young")
         Dim ds As New DataSet
-        clsDbCustomer.FillSort(ds, "[LastName] DESC, ID")
+        clsDbCustomer.FillSort(ds, "[LastName] DESC, ID", New SqlParameter("@Company", ""))
         Assert.Equal("Young", ds.Tables("Customer").Rows(0)("LastName"))
 
         ' The one CheckOrderBy kept in each class that had several copies.
         Const strBad As String = "ID; DELETE FROM [Customer]"
         For Each actCall As Action In {
-                Sub() clsDbCustomer.FillSort(New DataSet, strBad),
+                Sub() clsDbCustomer.FillSort(New DataSet, strBad, New SqlParameter("@Company", "")),
                 Sub() clsDbOrderEntry.GetDataTableSort(strBad),
                 Sub() clsDbTransactionHoldEntry.GetDataSetSort(strBad),
                 Sub() clsDbWorksheetHeader_MasterPO.GetDataTableSort(strBad)}

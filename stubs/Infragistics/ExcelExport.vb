@@ -41,8 +41,7 @@ Namespace Win.UltraWinGrid.ExcelExport
                     For i = 0 To columns.Count - 1
                         Dim value = r.GetCellValue(columns(i))
                         If columns(i).IsCheckBox AndAlso (value Is Nothing OrElse value Is DBNull.Value) Then value = False
-                        Dim cell = ValueCell(i, rowIndex, value, columns(i))
-                        If cell IsNot Nothing Then row.Append(cell)
+                        row.Append(ValueCell(i, rowIndex, value, columns(i)))
                     Next
                     sheetData.Append(row)
                 Next
@@ -68,12 +67,12 @@ Namespace Win.UltraWinGrid.ExcelExport
                                     .InlineString = New InlineString(New Text(If(text, "")) With {.Space = SpaceProcessingModeValues.Preserve})}
         End Function
 
-        ''' <summary>Numbers, dates and booleans keep their type; other values go as text; empty values write no cell.</summary>
+        ''' <summary>Numbers, dates and booleans keep their type; other values, and empty ones, go as text, so every shown cell is in the file.</summary>
         Private Shared Function ValueCell(col As Integer, row As UInteger, value As Object, column As UltraGridColumn) As Cell
             Dim inv = Globalization.CultureInfo.InvariantCulture
             Select Case True
                 Case value Is Nothing OrElse value Is DBNull.Value
-                    Return Nothing
+                    Return TextCell(col, row, "")
                 Case TypeOf value Is Boolean
                     Return New Cell() With {.CellReference = Ref(col, row), .DataType = CellValues.Boolean, .CellValue = New CellValue(If(CBool(value), "1", "0"))}
                 Case TypeOf value Is Date

@@ -63,18 +63,22 @@ Namespace Win.UltraWinGrid
             Try
                 RowCount = 0
                 Columns.Clear()
-                m_sortColumn = Nothing
-                DisplayLayout.Bands.Clear()
                 m_all = New List(Of UltraGridRow)
                 m_shown = {}
                 If table Is Nothing Then Return
-                Dim band As New UltraGridBand(DisplayLayout)
-                For Each dc As DataColumn In table.Columns
-                    Dim col As New UltraGridColumn(band, dc.ColumnName, dc.DataType, True)
-                    band.Columns.Add(col)
-                    band.DisplayOrder.Add(col)
-                Next
-                DisplayLayout.Bands.Add(band)
+                ' A table with the same columns keeps band 0 (settings, unbound columns, filters, sort), as the forms expect on a reload.
+                Dim band = Me.Band
+                If band Is Nothing OrElse Not band.Columns.Where(Function(c) c.IsBound).Select(Function(c) c.Key).SequenceEqual(table.Columns.Cast(Of DataColumn)().Select(Function(c) c.ColumnName)) Then
+                    m_sortColumn = Nothing
+                    DisplayLayout.Bands.Clear()
+                    band = New UltraGridBand(DisplayLayout)
+                    For Each dc As DataColumn In table.Columns
+                        Dim col As New UltraGridColumn(band, dc.ColumnName, dc.DataType, True)
+                        band.Columns.Add(col)
+                        band.DisplayOrder.Add(col)
+                    Next
+                    DisplayLayout.Bands.Add(band)
+                End If
                 m_view = New DataView(table)
                 For Each drv As DataRowView In m_view
                     m_all.Add(New UltraGridRow(Me, band, drv))
@@ -343,6 +347,13 @@ Namespace Win.UltraWinGrid
                 RefreshRows()
                 SyncColumns()
             End If
+        End Sub
+
+        ''' <summary>A value the column cannot take is refused with a message, and the cell keeps its old value.</summary>
+        Protected Overrides Sub OnDataError(displayErrorDialogIfNoHandler As Boolean, e As DataGridViewDataErrorEventArgs)
+            e.ThrowException = False
+            e.Cancel = True
+            MessageBox.Show(FindForm(), "Unable to update the data value: " & e.Exception.Message, "Data Error")
         End Sub
 
         Protected Overrides Sub OnCellDoubleClick(e As DataGridViewCellEventArgs)

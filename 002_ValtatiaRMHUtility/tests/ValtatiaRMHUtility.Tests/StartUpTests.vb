@@ -51,6 +51,27 @@ Public Class StartUpTests
     End Sub
 
     <Fact>
+    Public Sub LeftMenu_OpensEachScreenAsAChild_AndASecondClickBringsTheSameOneForward()
+        ' As at start: the database is upgraded before the main window opens.
+        DoUpgradeDatabase(UseNewCatalog("menu"), GetUpgradeDatabase())
+        Using boxes As New MessageBoxWatcher, frm As New frmMain()
+            frm.Show()
+            frm.Activate()
+            For Each caption In {"External Sales Rep Order", "Item Re-order Information", "PO Planner FixUp", "Xero", "API Integration", "Batches", "PO Receipts"}
+                ClickButton(frm.uebLeftMenu, caption)
+                Application.DoEvents()
+            Next
+            Assert.Equal({"RMH Importing", "Items Re-order Information", "Worksheets", "Xero API Integration", "RMH Batches", "RMH PO"}, frm.MdiChildren.Select(Function(f) f.Text))
+            Assert.Equal("Total records: 0", frm.tssTotalRecords.Text)
+            ClickButton(frm.uebLeftMenu, "Batches")
+            Application.DoEvents()
+            Assert.Equal(6, frm.MdiChildren.Length)
+            Assert.Equal("RMH Batches", frm.ActiveMdiChild.Text)
+            Assert.Empty(boxes.Texts)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Configuration_SaveAndClose_StoresTheSettingsAndConnectionString_ButNothingWithAnEmptyTimeout()
         Dim saved = KeepSettingsFile()
         Try

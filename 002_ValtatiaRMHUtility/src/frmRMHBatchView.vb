@@ -152,9 +152,9 @@ Public Class frmRMHBatchView
             band.Columns("RegisterNumber").Header.Caption = "Register Number"
             band.Columns("RegisterName").Header.Caption = "Register Name"
             band.Columns("OpeningTime").Header.Caption = "Opening Time"
-            band.Columns("OpeningTime").Format = "dd/MM/yyyy HH:hh:ss"
+            band.Columns("OpeningTime").Format = "dd/MM/yyyy HH:mm:ss"
             band.Columns("ClosingTime").Header.Caption = "Closing Time"
-            band.Columns("ClosingTime").Format = "dd/MM/yyyy HH:hh:ss"
+            band.Columns("ClosingTime").Format = "dd/MM/yyyy HH:mm:ss"
 
             band.Columns("OpeningTotal").Header.Caption = "Opening Total"
             band.Columns("OpeningTotal").Style = Infragistics.Win.UltraWinGrid.ColumnStyle.Currency

@@ -42,7 +42,7 @@ namespace Valtatia.Utils
 		/// <param name="strFilePath">CSV file path.</param>
 		public CsvWriter(string strFilePath)
 		{
-			m_swDest = new StreamWriter(strFilePath);
+			m_swDest = new StreamWriter(strFilePath) { NewLine = "\r\n" };
 		}
 
 		/// <summary>
@@ -51,7 +51,7 @@ namespace Valtatia.Utils
 		/// <param name="sStream">CSV data stream.</param>
 		public CsvWriter(Stream sStream)
 		{
-			m_swDest = new StreamWriter(sStream);
+			m_swDest = new StreamWriter(sStream) { NewLine = "\r\n" };
 		}
 		#endregion
 
@@ -63,9 +63,9 @@ namespace Valtatia.Utils
 		public void WriteRow(string[] astrRow)
 		{
 			// Every field must be non-null, because EscapeCsvField calls Contains on it. Each row
-			// ends with WriteLine, which writes CRLF on Windows; that is the line ending ReadRow
-			// splits on.
-			m_swDest.WriteLine(string.Join(",", from strField in astrRow.Cast<string>() select EscapeCsvField(strField)));
+			// ends with WriteLine, which writes CRLF (NewLine is set so in the constructors on every
+			// platform); that is the line ending ReadRow splits on.
+			m_swDest.WriteLine(string.Join(FieldDelimiter.ToString(), from strField in astrRow.Cast<string>() select EscapeCsvField(strField)));
 		}
 
 		/// <summary>
@@ -74,14 +74,14 @@ namespace Valtatia.Utils
 		/// <param name="astrRow">A string[] representing the row.</param>
 		public async Task WriteRowAsync(string[] astrRow)
 		{
-			await m_swDest.WriteLineAsync(string.Join(",", from strField in astrRow.Cast<string>() select EscapeCsvField(strField)));
+			await m_swDest.WriteLineAsync(string.Join(FieldDelimiter.ToString(), from strField in astrRow.Cast<string>() select EscapeCsvField(strField)));
 		}
 
 		/// <summary>
 		/// Encloses the field within quotation marks, if necessary
 		/// </summary>
 		/// <returns>Returns the escaped CSV version of the field, if necessary</returns>
-		private static string EscapeCsvField(string strField)
+		private string EscapeCsvField(string strField)
 		{
 			bool blnEscapingNeeded = false;
 
@@ -97,7 +97,7 @@ namespace Valtatia.Utils
 			{
 				//String does not contain quotes, but may require escaping
 				//due to the presence of delimiters or line breaks.
-				blnEscapingNeeded = strField.Contains(",") || strField.Contains("\r") || strField.Contains("\n");
+				blnEscapingNeeded = strField.Contains(FieldDelimiter.ToString()) || strField.Contains("\r") || strField.Contains("\n");
 			}
 
 			if (blnEscapingNeeded)

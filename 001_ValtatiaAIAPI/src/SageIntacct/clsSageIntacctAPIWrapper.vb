@@ -89,10 +89,12 @@ Namespace SageIntacct
                 Dim objReadMore As New ReadMore
                 objReadMore.ResultId = objResult.ResultId
                 objOnlineResponse = Await m_OnlineClient.Execute(objReadMore)
+                objOnlineResponse.Results(0).Data.InsertRange(0, objResult.Data)
                 objResult = objOnlineResponse.Results(0)
 
                 objInfo = JsonConvert.DeserializeObject(JsonConvert.SerializeObject(objResult.Data)).ToString()
             Loop
+            Return objOnlineResponse
         End Function
 
         Private Async Function GetContactByID(objContactType As ContactType, strID As String) As Task(Of Object)

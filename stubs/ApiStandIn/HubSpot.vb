@@ -102,7 +102,7 @@ Public Class HubSpotStandIn
                     Dim jAssoc As New JObject
                     For Each strTo In assocs
                         jAssoc(strTo) = New JObject From {{"results", New JArray(objs(strId)("associations").Where(Function(a) CStr(a("toObjectType")) = strTo).
-                            Select(Function(a) New JObject From {{"id", a("id")}, {"type", strType.TrimEnd("s"c) & "_to_" & strTo.TrimEnd("s"c)}}))}}
+                            Select(Function(a) New JObject From {{"id", a("id")}, {"type", Singular(strType) & "_to_" & Singular(strTo)}}))}}
                     Next
                     jView("associations") = jAssoc
                 End If
@@ -111,6 +111,10 @@ Public Class HubSpotStandIn
                 Return False
         End Select
         Return True
+    End Function
+
+    Private Shared Function Singular(strType As String) As String
+        Return If(strType.EndsWith("ies"), strType.Substring(0, strType.Length - 3) & "y", strType.TrimEnd("s"c))
     End Function
 
     ''' <summary>Deals need a name, and associations must point at objects that exist.</summary>

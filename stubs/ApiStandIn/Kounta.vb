@@ -39,7 +39,7 @@ Public Class KountaStandIn
         Dim m As Match
 
         If strPath = "/companies/me.json" Then OAuthCodeFlow.Redirect(resp, strBase & ".json") : Return True
-        m = Regex.Match(strPath, "^/companies/(\d+)(/.*)?$")
+        m = Regex.Match(strPath, "^/companies/(\d+)(\.json|/.*)$")
         If Not m.Success Then Return False
         If m.Groups(1).Value <> strCompany Then Reply(resp, 403, "{""error"":""forbidden"",""error_description"":""not your company""}") : Return True
         Dim strRest = m.Groups(2).Value

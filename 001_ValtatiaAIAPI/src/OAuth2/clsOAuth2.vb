@@ -118,6 +118,8 @@ Public Class clsOAuth2
             Dim wrResponse As HttpWebResponse = CType(wrWebRequest.GetResponse(), HttpWebResponse)
             If wrResponse.StatusCode = HttpStatusCode.Found Then
                 strUrl = wrResponse.Headers(HttpResponseHeader.Location)
+                ' Frees the connection of the redirect reply; two unclosed replies hold the host's two connections.
+                wrResponse.Close()
             Else
                 If wrResponse.StatusCode = HttpStatusCode.OK Then
                     Dim sStream As Stream = wrResponse.GetResponseStream()

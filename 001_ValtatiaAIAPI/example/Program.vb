@@ -184,7 +184,7 @@ Module Program
         Dim strCode As String = Nothing
         Dim t As New Threading.Thread(Sub() strCode = New OAuth2.clsOAuthLogin().GetAuthorizationCode(cfg))
         t.Start()
-        If Not t.Join(15000) Then
+        If Not t.Join(5000) Then
             ' The login form waits for a page holding "code="; close it when the browser shows none.
             For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
                 f.BeginInvoke(New MethodInvoker(AddressOf f.Close))

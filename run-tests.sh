@@ -3,6 +3,7 @@
 # (net48 under Mono, inside xvfb-run for the WinForms ones). Output of the runs goes to test-output.log.
 set -u
 cd "$(dirname "$0")"
+rm -f test-output.log
 export MONO_IOMAP=all
 export VALTATIA_SQL_PORT=${VALTATIA_SQL_PORT:-14333}
 export VALTATIA_API_PORT=${VALTATIA_API_PORT:-5080}

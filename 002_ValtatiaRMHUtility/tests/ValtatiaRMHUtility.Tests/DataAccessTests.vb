@@ -1,8 +1,5 @@
 Imports System.Data.SqlClient
 
-' The program keeps one connection string (g_strConnectionString) for the whole process, so tests
-' that point it at their own catalog must not run at the same time.
-<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 ''' <summary>
 ''' The data-access layer (clsDb* classes) against the SQL Server stand-in, each test on a new catalog.

@@ -56,6 +56,8 @@ Namespace Win.UltraWinTabbedMdi
                                                  m_parent.BeginInvoke(New MethodInvoker(AddressOf RebuildTabs))
                                              End Sub
                 AddHandler child.TextChanged, Sub() RebuildTabs()
+                ' Focusing a child (as the left menu does on a second click) brings its tab forward.
+                AddHandler child.GotFocus, Sub() If m_parent.ActiveMdiChild IsNot child Then child.Activate()
             End If
             RebuildTabs()
         End Sub

@@ -1,4 +1,4 @@
-' Stand-in replacement for Infragistics.Win.UltraWinTabbedMdi and UltraWinTabs: MDI children shown maximised, with a tab strip to switch between them and close them.
+' Stand-in replacement for Infragistics.Win.UltraWinTabbedMdi and UltraWinTabs: MDI children fill the MDI area, with a tab strip to switch between them and close them.
 Namespace Win.UltraWinTabs
     Public Enum TabCloseButtonLocation
         [Default]

@@ -1,0 +1,122 @@
+''' <summary>
+''' Test helper: drives the program's forms as a user would, on a WinForms UI thread of its own (so that the
+''' BackgroundWorkers report back to it), answering the message boxes and file dialogs that the forms open
+''' and recording what they said.
+''' </summary>
+Public Class FormDriver
+    ''' <summary>Every message box shown, as "caption: text".</summary>
+    Public ReadOnly Messages As New List(Of String)
+    ''' <summary>The answer given to a Yes/No box (OK boxes are always closed with OK).</summary>
+    Public Property Answer As DialogResult = DialogResult.Yes
+    ''' <summary>The path typed into the next file dialog.</summary>
+    Public Property FilePath As String
+    Private WithEvents m_timer As Timer
+    Private m_dialogActions As New List(Of KeyValuePair(Of Type, Action(Of Form)))
+    Private m_fileDialogs As New List(Of FileDialog)
+
+    ''' <summary>Runs the action on a new STA thread with a WinForms synchronization context.</summary>
+    Public Shared Sub Run(action As Action(Of FormDriver))
+        Dim failure As Exception = Nothing
+        Dim t As New Threading.Thread(
+            Sub()
+                Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
+                Dim d As New FormDriver()
+                d.m_timer = New Timer With {.Interval = 100}
+                d.m_timer.Start()
+                Try
+                    action(d)
+                Catch ex As Exception
+                    failure = ex
+                Finally
+                    d.m_timer.Stop()
+                    For Each f In Application.OpenForms.Cast(Of Form).ToList()
+                        f.Dispose()
+                    Next
+                End Try
+            End Sub)
+        t.SetApartmentState(Threading.ApartmentState.STA)
+        t.Start()
+        If Not t.Join(TimeSpan.FromMinutes(3)) Then Throw New TimeoutException("The form run did not finish")
+        If failure IsNot Nothing Then Throw New Exception(failure.Message, failure)
+    End Sub
+
+    ''' <summary>Opens a child form inside a main window, as the left menu does.</summary>
+    Public Function OpenChild(Of T As Form)(child As T) As T
+        Dim main As New frmMain()
+        child.MdiParent = main
+        child.Show()
+        Return child
+    End Function
+
+    ''' <summary>Lets the file dialog of a form be answered with FilePath.</summary>
+    Public Sub Watch(dlg As FileDialog)
+        m_fileDialogs.Add(dlg)
+    End Sub
+
+    ''' <summary>Runs the action once on the next visible form of type T (a modal dialog that the form opens).</summary>
+    Public Sub InDialog(Of T As Form)(action As Action(Of T))
+        m_dialogActions.Add(New KeyValuePair(Of Type, Action(Of Form))(GetType(T), Sub(f) action(CType(f, T))))
+    End Sub
+
+    Private Sub m_timer_Tick(sender As Object, e As EventArgs) Handles m_timer.Tick
+        For Each f In Application.OpenForms.Cast(Of Form).ToList()
+            Dim pending = m_dialogActions.FirstOrDefault(Function(p) p.Key Is f.GetType())
+            If pending.Value IsNot Nothing AndAlso f.Visible Then
+                m_dialogActions.Remove(pending)
+                pending.Value(f)
+            End If
+            If f.GetType().Name = "MessageBoxForm" AndAlso f.Visible Then
+                Dim text = CStr(f.GetType().GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(f))
+                Messages.Add(f.Text & ": " & text)
+                Dim buttons = CType(f.GetType().GetField("msgbox_buttons", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(f), MessageBoxButtons)
+                f.DialogResult = If(buttons = MessageBoxButtons.YesNo, Answer, DialogResult.OK)
+            End If
+        Next
+        For Each dlg In m_fileDialogs
+            Dim ok = CType(GetType(FileDialog).GetField("openSaveButton", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(dlg), Button)
+            If ok IsNot Nothing AndAlso ok.FindForm() IsNot Nothing AndAlso ok.FindForm().Visible Then
+                CType(GetType(FileDialog).GetField("fileNameComboBox", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(dlg), ComboBox).Text = FilePath
+                ok.PerformClick()
+            End If
+        Next
+    End Sub
+
+    ''' <summary>Calls a form's private handler or member by name.</summary>
+    Public Shared Function CallPrivate(target As Object, name As String, ParamArray args() As Object) As Object
+        Dim m = target.GetType().GetMethods(Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public).
+            First(Function(x) x.Name = name AndAlso x.GetParameters().Length = args.Length)
+        Try
+            Return m.Invoke(target, args)
+        Catch ex As Reflection.TargetInvocationException
+            Throw ex.InnerException
+        End Try
+    End Function
+
+    Public Shared Function GetPrivate(target As Object, name As String) As Object
+        Return target.GetType().GetField(name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(target)
+    End Function
+
+    ''' <summary>Clicks a ribbon tool of the form (raises its ToolClick with the tool's key).</summary>
+    Public Shared Sub ClickTool(form As Object, key As String)
+        Dim manager As Infragistics.Win.UltraWinToolbars.UltraToolbarsManager = form.UltraToolbarsManager1
+        Dim tool = manager.Tools(key)
+        CallPrivate(form, "UltraToolbarsManager1_ToolClick", manager, New Infragistics.Win.UltraWinToolbars.ToolClickEventArgs(tool, Nothing))
+    End Sub
+
+    ''' <summary>Double-clicks a grid row (it becomes the active row first, as a click makes it).</summary>
+    Public Shared Sub DoubleClickRow(form As Object, row As Infragistics.Win.UltraWinGrid.UltraGridRow)
+        Dim grid As Infragistics.Win.UltraWinGrid.UltraGrid = form.gvData
+        grid.ActiveRow = row
+        CallPrivate(form, "gvData_DoubleClickRow", grid, New Infragistics.Win.UltraWinGrid.DoubleClickRowEventArgs(row, Infragistics.Win.UltraWinGrid.RowArea.Cell))
+    End Sub
+
+    ''' <summary>The rows that the grid shows (after its filter).</summary>
+    Public Shared Function Rows(grid As Infragistics.Win.UltraWinGrid.UltraGrid) As Infragistics.Win.UltraWinGrid.UltraGridRow()
+        Return grid.Rows.GetFilteredInNonGroupByRows()
+    End Function
+
+    ''' <summary>The values of one column over the rows that the grid shows.</summary>
+    Public Shared Function Column(grid As Infragistics.Win.UltraWinGrid.UltraGrid, key As String) As List(Of String)
+        Return Rows(grid).Select(Function(r) CStr(r.Cells(key).Value & "")).ToList()
+    End Function
+End Class

@@ -100,14 +100,14 @@ Public Class FormDriver
     Public Shared Sub ClickTool(form As Object, key As String)
         Dim manager As Infragistics.Win.UltraWinToolbars.UltraToolbarsManager = form.UltraToolbarsManager1
         Dim tool = manager.Tools(key)
-        CallPrivate(form, "UltraToolbarsManager1_ToolClick", manager, New Infragistics.Win.UltraWinToolbars.ToolClickEventArgs(tool, Nothing))
+        CallPrivate(form, "UltraToolbarsManager1_ToolClick", manager, New Infragistics.Win.UltraWinToolbars.ToolClickEventArgs(tool))
     End Sub
 
     ''' <summary>Double-clicks a grid row (it becomes the active row first, as a click makes it).</summary>
     Public Shared Sub DoubleClickRow(form As Object, row As Infragistics.Win.UltraWinGrid.UltraGridRow)
         Dim grid As Infragistics.Win.UltraWinGrid.UltraGrid = form.gvData
         grid.ActiveRow = row
-        CallPrivate(form, "gvData_DoubleClickRow", grid, New Infragistics.Win.UltraWinGrid.DoubleClickRowEventArgs(row, Infragistics.Win.UltraWinGrid.RowArea.Cell))
+        CallPrivate(form, "gvData_DoubleClickRow", grid, Activator.CreateInstance(GetType(Infragistics.Win.UltraWinGrid.DoubleClickRowEventArgs), Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public, Nothing, {row}, Nothing))
     End Sub
 
     ''' <summary>The rows that the grid shows (after its filter).</summary>

@@ -5,18 +5,8 @@
 <Collection("Screens")>
 Public Class RmhScreensTests
     ''' <summary>A sales rep's sheet: the customer in the first cell, then reorder numbers and quantities.</summary>
-    Private Shared Function RepSheet() As String
-        Dim path = IO.Path.Combine(IO.Path.GetTempPath(), "rep-order-" & Guid.NewGuid().ToString("N").Substring(0, 6) & ".xlsx")
-        Using wb As New ClosedXML.Excel.XLWorkbook()
-            Dim ws = wb.Worksheets.Add("Order")
-            ws.Cell(1, 1).Value = "ProductID" : ws.Cell(1, 2).Value = "Quantity"
-            ws.Cell(2, 1).Value = "Acme Hardware Ltd"
-            ws.Cell(3, 1).Value = "R-100" : ws.Cell(3, 2).Value = 3
-            ws.Cell(4, 1).Value = "R-200" : ws.Cell(4, 2).Value = 5
-            ws.Cell(5, 1).Value = "R-999" : ws.Cell(5, 2).Value = 1
-            wb.SaveAs(path)
-        End Using
-        Return path
+    Private Shared Function RepOrder() As String
+        Return RepSheet.Write({"ProductID", "Quantity"}, {"Acme Hardware Ltd"}, {"R-100", 3}, {"R-200", 5}, {"R-999", 1})
     End Function
 
     Private Shared Function Priced(grid As Infragistics.Win.UltraWinGrid.UltraGrid) As List(Of String)
@@ -27,7 +17,7 @@ Public Class RmhScreensTests
     <Fact>
     Public Sub ExternalSalesRepOrder_LoadSheetDetectsCustomerAndItems_CreatesOnHoldTransaction()
         ScreensData.NewSeededCatalog()
-        Dim sheet = RepSheet()
+        Dim sheet = RepOrder()
         Dim messages As List(Of String) = Nothing
         FormDriver.Run(
             Sub(d)
@@ -52,7 +42,7 @@ Public Class RmhScreensTests
     <Fact>
     Public Sub ItemPrice_FollowsThePickedCustomersLevel_AndAPickedItemTakesItsBasePrice()
         ScreensData.NewSeededCatalog()
-        Dim sheet = RepSheet()
+        Dim sheet = RepOrder()
         FormDriver.Run(
             Sub(d)
                 Dim f = d.OpenChild(New frmRMHImporting())

@@ -665,7 +665,7 @@ Public Class frmRMHBatchView
                     ' The reference was built as batch number plus store initial, and removing the
                     ' initial recovers the batch number. Replace strips every occurrence, so the
                     ' initial must not appear inside a batch number.
-                    Dim strBatchNumber As String = item.Reference.Replace(m_strStoreNameInitial, "")
+                    Dim strBatchNumber As String = If(m_strStoreNameInitial = "", item.Reference, item.Reference.Replace(m_strStoreNameInitial, ""))
                     ' Only invoices returned without validation errors flag their batch exported.
                     ' The others add their messages to the report.
                     If Not item.ValidationErrors Is Nothing AndAlso item.ValidationErrors.Count > 0 Then

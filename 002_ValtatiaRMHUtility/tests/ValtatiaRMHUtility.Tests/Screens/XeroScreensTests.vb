@@ -17,6 +17,7 @@ Public Class XeroScreensTests
     Public Sub Batches_SearchThenUploadMarksTheTickedBatchExported()
         ScreensData.NewSeededCatalog()
         XeroStandIn.Prepare()
+        g_AppSettings.XeroStoreInitialName = "" ' the default: the reference is the batch number alone
         Dim messages As List(Of String) = Nothing
         FormDriver.Run(
             Sub(d)

@@ -63,7 +63,7 @@ Public Class FormDriver
             Dim pending = m_dialogActions.FirstOrDefault(Function(p) p.Key Is f.GetType())
             If pending.Value IsNot Nothing AndAlso f.Visible Then
                 m_dialogActions.Remove(pending)
-                pending.Value(f)
+                pending.Value.Invoke(f)
             End If
             If f.GetType().Name = "MessageBoxForm" AndAlso f.Visible Then
                 Dim text = CStr(f.GetType().GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(f))
@@ -103,11 +103,14 @@ Public Class FormDriver
         CallPrivate(form, "UltraToolbarsManager1_ToolClick", manager, New Infragistics.Win.UltraWinToolbars.ToolClickEventArgs(tool))
     End Sub
 
-    ''' <summary>Double-clicks a grid row (it becomes the active row first, as a click makes it).</summary>
+    ''' <summary>Double-clicks a grid row: its first visible cell becomes current, then the grid gets the double click.</summary>
     Public Shared Sub DoubleClickRow(form As Object, row As Infragistics.Win.UltraWinGrid.UltraGridRow)
-        Dim grid As Infragistics.Win.UltraWinGrid.UltraGrid = form.gvData
-        grid.ActiveRow = row
-        CallPrivate(form, "gvData_DoubleClickRow", grid, Activator.CreateInstance(GetType(Infragistics.Win.UltraWinGrid.DoubleClickRowEventArgs), Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public, Nothing, {row}, Nothing))
+        Dim grid As DataGridView = form.gvData
+        Dim index = Array.IndexOf(Rows(form.gvData), row)
+        Dim column = grid.Columns.Cast(Of DataGridViewColumn).Where(Function(c) c.Visible).OrderBy(Function(c) c.DisplayIndex).First().Index
+        grid.CurrentCell = grid.Rows(index).Cells(column)
+        GetType(DataGridView).GetMethod("OnCellDoubleClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).
+            Invoke(grid, {New DataGridViewCellEventArgs(column, index)})
     End Sub
 
     ''' <summary>The rows that the grid shows (after its filter).</summary>

@@ -15,6 +15,7 @@ Public Module RepSheet
             Dim strings = wbPart.AddNewPart(Of SharedStringTablePart)()
             strings.SharedStringTable = New SharedStringTable()
             Dim data As New SheetData()
+            Dim count = 0
             For r = 0 To rows.Length - 1
                 Dim row As New Row With {.RowIndex = CUInt(r + 1)}
                 For c = 0 To rows(r).Length - 1
@@ -24,7 +25,8 @@ Public Module RepSheet
                     If TypeOf value Is String Then
                         strings.SharedStringTable.AppendChild(New SharedStringItem(New Text(CStr(value))))
                         cell.DataType = CellValues.SharedString
-                        cell.CellValue = New CellValue((strings.SharedStringTable.Count() - 1).ToString())
+                        cell.CellValue = New CellValue(count.ToString())
+                        count += 1
                     Else
                         cell.CellValue = New CellValue(Convert.ToString(value, Globalization.CultureInfo.InvariantCulture))
                     End If

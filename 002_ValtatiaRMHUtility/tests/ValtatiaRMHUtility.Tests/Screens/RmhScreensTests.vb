@@ -10,7 +10,7 @@ Public Class RmhScreensTests
     End Function
 
     Private Shared Function Priced(grid As Infragistics.Win.UltraWinGrid.UltraGrid) As List(Of String)
-        Return FormDriver.Rows(grid).Select(Function(r) r.Cells("ProductID").Value & " " & r.Cells("RMHItemID").Value & " " &
+        Return FormDriver.Rows(grid).Select(Function(r) CStr(r.Cells("ProductID").Value & " " & r.Cells("RMHItemID").Value & " ") &
             CDec(r.Cells("RMHItemPrice").Value).ToString("0.00", Globalization.CultureInfo.InvariantCulture)).ToList()
     End Function
 

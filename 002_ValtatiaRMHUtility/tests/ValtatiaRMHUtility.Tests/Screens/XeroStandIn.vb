@@ -22,7 +22,7 @@ Public Module XeroStandIn
             Dim signIn = http.GetAsync(client.BuildLoginUri()).Result
             Dim code = Web.HttpUtility.ParseQueryString(signIn.Headers.Location.Query)("code")
             Dim token = client.RequestAccessTokenAsync(code).Result
-            Dim store As New clsXeroOAuthKeyService("XeroOAuth20Tokens.json")
+            Dim store As New Valtatia.AI.API.clsXeroOAuthKeyService("XeroOAuth20Tokens.json")
             store.OAuthResponse = New Xero.NetStandard.OAuth2.Token.XeroOAuth2Token With {
                 .AccessToken = token.AccessToken, .RefreshToken = token.RefreshToken, .ExpiresAtUtc = token.ExpiresAtUtc}
             Dim tenant = CStr(org("OrganisationID"))

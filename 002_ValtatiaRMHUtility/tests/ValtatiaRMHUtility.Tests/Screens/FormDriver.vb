@@ -14,13 +14,34 @@ Public Class FormDriver
     Private m_dialogActions As New List(Of KeyValuePair(Of Type, Action(Of Form)))
     Private m_fileDialogs As New List(Of FileDialog)
 
-    ''' <summary>Runs the action on a new STA thread with a WinForms synchronization context.</summary>
+    ''' <summary>The one UI thread of the test run (Mono's WinForms serves a single UI thread well), with its pump form.</summary>
+    Private Shared s_pump As Form
+
+    Private Shared Function Pump() As Form
+        If s_pump Is Nothing Then
+            Dim ready As New Threading.ManualResetEvent(False)
+            Dim t As New Threading.Thread(
+                Sub()
+                    s_pump = New Form()
+                    Dim unused = s_pump.Handle
+                    ready.Set()
+                    Application.Run()
+                End Sub) With {.IsBackground = True}
+            t.SetApartmentState(Threading.ApartmentState.STA)
+            t.Start()
+            ready.WaitOne()
+        End If
+        Return s_pump
+    End Function
+
+    ''' <summary>Runs the action on the UI thread, then closes every form that it left open.</summary>
     Public Shared Sub Run(action As Action(Of FormDriver))
         Dim failure As Exception = Nothing
-        Dim t As New Threading.Thread(
+        Dim d As New FormDriver()
+        Dim done As New Threading.ManualResetEvent(False)
+        Dim pumpForm = Pump()
+        pumpForm.BeginInvoke(New MethodInvoker(
             Sub()
-                Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
-                Dim d As New FormDriver()
                 d.m_timer = New Timer With {.Interval = 100}
                 d.m_timer.Start()
                 Try
@@ -29,20 +50,20 @@ Public Class FormDriver
                     failure = ex
                 Finally
                     d.m_timer.Stop()
-                    For Each f In Application.OpenForms.Cast(Of Form).ToList()
+                    For Each f In Application.OpenForms.Cast(Of Form).Where(Function(x) x IsNot pumpForm).ToList()
                         f.Dispose()
                     Next
+                    done.Set()
                 End Try
-            End Sub)
-        t.SetApartmentState(Threading.ApartmentState.STA)
-        t.Start()
-        If Not t.Join(TimeSpan.FromMinutes(3)) Then Throw New TimeoutException("The form run did not finish")
-        If failure IsNot Nothing Then Throw New Exception(failure.Message, failure)
+            End Sub))
+        If Not done.WaitOne(TimeSpan.FromSeconds(90)) Then Throw New TimeoutException("The form run did not finish (messages shown: " & String.Join(" | ", d.Messages) & ")")
+        If failure IsNot Nothing Then Throw New Exception(failure.Message & " (messages shown: " & String.Join(" | ", d.Messages) & ")", failure)
     End Sub
 
     ''' <summary>Opens a child form inside a main window, as the left menu does.</summary>
     Public Function OpenChild(Of T As Form)(child As T) As T
         Dim main As New frmMain()
+        main.Show()
         child.MdiParent = main
         child.Show()
         Return child
@@ -92,21 +113,26 @@ Public Class FormDriver
         End Try
     End Function
 
+    Private Shared Function Member(target As Object, name As String) As Object
+        Return target.GetType().GetProperty(name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(target)
+    End Function
+
     Public Shared Function GetPrivate(target As Object, name As String) As Object
         Return target.GetType().GetField(name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(target)
     End Function
 
     ''' <summary>Clicks a ribbon tool of the form (raises its ToolClick with the tool's key).</summary>
     Public Shared Sub ClickTool(form As Object, key As String)
-        Dim manager As Infragistics.Win.UltraWinToolbars.UltraToolbarsManager = form.UltraToolbarsManager1
+        Dim manager = CType(Member(form, "UltraToolbarsManager1"), Infragistics.Win.UltraWinToolbars.UltraToolbarsManager)
         Dim tool = manager.Tools(key)
         CallPrivate(form, "UltraToolbarsManager1_ToolClick", manager, New Infragistics.Win.UltraWinToolbars.ToolClickEventArgs(tool))
     End Sub
 
     ''' <summary>Double-clicks a grid row: its first visible cell becomes current, then the grid gets the double click.</summary>
     Public Shared Sub DoubleClickRow(form As Object, row As Infragistics.Win.UltraWinGrid.UltraGridRow)
-        Dim grid As DataGridView = form.gvData
-        Dim index = Array.IndexOf(Rows(form.gvData), row)
+        Dim ugrid = CType(Member(form, "gvData"), Infragistics.Win.UltraWinGrid.UltraGrid)
+        Dim grid As DataGridView = ugrid
+        Dim index = Array.IndexOf(Rows(ugrid), row)
         Dim column = grid.Columns.Cast(Of DataGridViewColumn).Where(Function(c) c.Visible).OrderBy(Function(c) c.DisplayIndex).First().Index
         grid.CurrentCell = grid.Rows(index).Cells(column)
         GetType(DataGridView).GetMethod("OnCellDoubleClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).

@@ -5,10 +5,11 @@ Public Module ScreensData
     Public Sub NewSeededCatalog()
         StandInDatabase.UseNewCatalog("screens")
         mdlUpgrade.DoUpgradeDatabase(g_strConnectionString, modDbUpgrade.GetUpgradeDatabase())
-        Dim path = IO.Path.Combine(IO.Path.GetDirectoryName(GetType(ScreensData).Assembly.Location), "Screens", "screens-seed.sql")
-        For Each line In IO.File.ReadAllLines(path)
-            If line.StartsWith("INSERT") Then StandInDatabase.Execute(line)
-        Next
+        Using reader As New IO.StreamReader(GetType(ScreensData).Assembly.GetManifestResourceStream("screens-seed.sql"))
+            For Each line In reader.ReadToEnd().Split({vbLf}, StringSplitOptions.RemoveEmptyEntries)
+                If Not line.StartsWith("--") Then StandInDatabase.Execute(line)
+            Next
+        End Using
     End Sub
 
     Public Function Scalar(sql As String) As Object

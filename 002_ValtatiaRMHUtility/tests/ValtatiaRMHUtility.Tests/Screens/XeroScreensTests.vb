@@ -22,6 +22,8 @@ Public Class XeroScreensTests
         FormDriver.Run(
             Sub(d)
                 Dim f = d.OpenChild(New frmRMHBatchView())
+                Assert.Empty(FormDriver.Rows(f.gvData)) ' it opens on the batches closed today
+                f.chkClosingDate.Checked = False : f.btnSearch.PerformClick()
                 Assert.Equal({"102", "101"}, FormDriver.Column(f.gvData, "BatchNumber"))
                 f.txtBatchNumber.Text = "101" : f.btnSearch.PerformClick()
                 Assert.Equal({"101"}, FormDriver.Column(f.gvData, "BatchNumber"))
@@ -53,6 +55,7 @@ Public Class XeroScreensTests
         FormDriver.Run(
             Sub(d)
                 Dim f = d.OpenChild(New frmRMHBatchView())
+                f.chkClosingDate.Checked = False : f.btnSearch.PerformClick()
                 Ticked(f.gvData, "BatchNumber", "101")
                 FormDriver.ClickTool(f, "Upload To Xero")
                 sent = FormDriver.GetPrivate(f, "m_lstReturnInvoices")
@@ -64,9 +67,9 @@ Public Class XeroScreensTests
         Assert.Equal(New Date(2026, 12, 1, 17, 30, 0), CDate(inv.Date))
         Assert.Equal("RMH 01/12/2026 Reg#1 Batch#101", inv.LineItems(0).Description)
         ' paid on/to account, deposits made/redeemed; cash shift error; collected per tender; COGS pair per department
-        ' (Garden, Hardware); revenue per department; rounding to the batch's rounding-error account
+        ' (Garden, Hardware); revenue per department; rounding (a positive TenderRoundingError takes the credit GL account)
         Assert.Equal({"611 -5.00", "620 20.00", "640 30.00", "641 -10.00", "870 1.50", "090 -101.50", "091 -44.98",
-                      "631 15.00", "501 -15.00", "630 28.00", "500 -28.00", "201 30.00", "200 70.00", "860 -0.02"},
+                      "631 15.00", "501 -15.00", "630 28.00", "500 -28.00", "201 30.00", "200 70.00", "861 -0.02"},
                      inv.LineItems.Select(Function(l) l.AccountCode & " " & CDec(l.LineAmount).ToString("0.00", Globalization.CultureInfo.InvariantCulture)))
         Assert.Equal(New Decimal() {3D, 7D}, inv.LineItems.Skip(11).Take(2).Select(Function(l) CDec(l.TaxAmount)).ToArray())
         Assert.Equal(0D, inv.LineItems.Sum(Function(l) CDec(l.LineAmount) + CDec(If(l.TaxAmount, 0D))))

@@ -407,7 +407,7 @@ Public Class frmRMHImporting
             m_frmWatingStatus.Dispose()
             m_frmWatingStatus.Close()
         End If
-        MessageBox.Show("Done", "Information")
+        Me.BeginInvoke(New MethodInvoker(Sub() MessageBox.Show("Done", "Information")))
     End Sub
 
     '---------------------------------------------------------------------------------------------

@@ -325,6 +325,6 @@ Public Class frmRMHItemReOrderInfo
             m_frmWatingStatus.Dispose()
             m_frmWatingStatus.Close()
         End If
-        MessageBox.Show("Done", "Information")
+        Me.BeginInvoke(New MethodInvoker(Sub() MessageBox.Show("Done", "Information")))
     End Sub
 End Class

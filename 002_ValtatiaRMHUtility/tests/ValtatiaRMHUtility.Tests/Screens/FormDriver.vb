@@ -69,6 +69,15 @@ Public Class FormDriver
         Return child
     End Function
 
+    ''' <summary>Lets the UI thread run until a message box with this "caption: text" was shown (at most 20 s).</summary>
+    Public Sub WaitFor(message As String)
+        Dim until = DateTime.Now.AddSeconds(20)
+        While Not Messages.Contains(message) AndAlso DateTime.Now < until
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        End While
+    End Sub
+
     ''' <summary>Lets the file dialog of a form be answered with FilePath.</summary>
     Public Sub Watch(dlg As FileDialog)
         m_fileDialogs.Add(dlg)
@@ -84,7 +93,7 @@ Public Class FormDriver
             Dim pending = m_dialogActions.FirstOrDefault(Function(p) p.Key Is f.GetType())
             If pending.Value IsNot Nothing AndAlso f.Visible Then
                 m_dialogActions.Remove(pending)
-                pending.Value.Invoke(f)
+                f.BeginInvoke(New MethodInvoker(Sub() pending.Value.Invoke(f))) ' after this tick, so that the ticks go on under its own message boxes
             End If
             If f.GetType().Name = "MessageBoxForm" AndAlso f.Visible Then
                 Dim text = CStr(f.GetType().GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(f))

@@ -27,6 +27,7 @@ Public Class RmhScreensTests
                 Assert.Equal("C001 - Acme Hardware Ltd", f.lblCustomer.Text)
                 Assert.True(f.btnCreateOnHoldTransaction.Enabled)
                 f.btnCreateOnHoldTransaction.PerformClick()
+                d.WaitFor("Information: Done")
                 messages = d.Messages
             End Sub)
         Assert.Equal("Information: Done", messages.Last())
@@ -82,6 +83,7 @@ Public Class RmhScreensTests
                 d.FilePath = export : d.Watch(f.SaveFileDialog1)
                 FormDriver.ClickTool(f, "Export Excel")
                 FormDriver.ClickTool(f, "Fix ReStock Level")
+                d.WaitFor("Information: Done")
                 f.btnResetFilter.PerformClick()
                 Assert.Equal(6, FormDriver.Rows(f.gvData).Length)
                 Assert.Equal({"Information: Exported Successfully!", "Information: Done"}, d.Messages.Where(Function(m) m.StartsWith("Information")))

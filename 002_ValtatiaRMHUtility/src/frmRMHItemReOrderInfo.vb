@@ -248,7 +248,7 @@ Public Class frmRMHItemReOrderInfo
 
     Private Sub btnResetFilter_Click(sender As Object, e As EventArgs) Handles btnResetFilter.Click
         Try
-            For Each intIndex As Integer In chkSupplierList.CheckedIndices
+            For Each intIndex As Integer In chkSupplierList.CheckedIndices.Cast(Of Integer).ToList()
                 chkSupplierList.SetItemCheckState(intIndex, CheckState.Unchecked)
             Next            
             LoadData(New List(Of Integer))            

@@ -248,7 +248,7 @@ Public Class frmRMHItemReOrderInfo
 
     Private Sub btnResetFilter_Click(sender As Object, e As EventArgs) Handles btnResetFilter.Click
         Try
-            For Each intIndex As Integer In chkSupplierList.CheckedIndices
+            For Each intIndex As Integer In chkSupplierList.CheckedIndices.Cast(Of Integer).ToList()
                 chkSupplierList.SetItemCheckState(intIndex, CheckState.Unchecked)
             Next            
             LoadData(New List(Of Integer))            
@@ -325,6 +325,6 @@ Public Class frmRMHItemReOrderInfo
             m_frmWatingStatus.Dispose()
             m_frmWatingStatus.Close()
         End If
-        MessageBox.Show("Done", "Information")
+        Me.BeginInvoke(New MethodInvoker(Sub() MessageBox.Show("Done", "Information")))
     End Sub
 End Class

@@ -11,7 +11,7 @@ Imports Xero.NetStandard.OAuth2.Config
 ''' that made one, so it is switched off). A timer answers every message box (Yes, else OK) and keeps its text
 ''' (Mono's message box holds it in msgbox_text); any other modal dialog is handed to Answer.
 ''' </summary>
-Public Class FormDriver
+Public Class XeroFormDriver
     Public ReadOnly Messages As New List(Of String)
     Public Answer As Action(Of Form)
     Private ReadOnly m_seen As New HashSet(Of Form)
@@ -94,7 +94,7 @@ End Class
 ''' </summary>
 Public Class XeroFormTests
     Private Shared ReadOnly BaseUrl As String = "http://127.0.0.1:" & If(Environment.GetEnvironmentVariable("VALTATIA_API_PORT"), "5080")
-    Private ReadOnly m_driver As New FormDriver()
+    Private ReadOnly m_driver As New XeroFormDriver()
 
     Public Sub New()
         For Each name In {"XERO_LOGIN_URL", "XERO_IDENTITY_URL", "XERO_API_URL"}
@@ -129,7 +129,7 @@ Public Class XeroFormTests
     Public Sub Save_StoresTheXeroSettings()
         OnForm(Sub(frm)
                    frm.txtStoreInitial.Text = "ST" & m_driver.GetHashCode()
-                   FormDriver.Tool(frm, "Save").PerformClick()
+                   XeroFormDriver.Tool(frm, "Save").PerformClick()
                    m_driver.WaitUntil(Function() m_driver.Messages.Count > 0)
                End Sub)
         Assert.Equal("Save Successfully!", m_driver.Messages.Single())

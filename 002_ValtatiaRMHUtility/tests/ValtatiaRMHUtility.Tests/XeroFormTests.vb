@@ -1,92 +1,6 @@
-Imports System.Reflection
-Imports System.Threading
 Imports Microsoft.Win32
-Imports System.Windows.Forms
 Imports Valtatia.AI.API
 Imports Xero.NetStandard.OAuth2.Config
-
-''' <summary>
-''' Test helper: runs a form scenario on its own STA thread. Awaits in the forms resume on that thread through a
-''' queue that the helper drains while it pumps messages (Mono's WinForms context stays bound to the first thread
-''' that made one, so it is switched off). A timer answers every message box (Yes, else OK) and keeps its text
-''' (Mono's message box holds it in msgbox_text); any other modal dialog is handed to Answer.
-''' </summary>
-Public Class XeroFormDriver
-    Public ReadOnly Messages As New List(Of String)
-    Public Answer As Action(Of Form)
-    Private ReadOnly m_seen As New HashSet(Of Form)
-    Private ReadOnly m_context As New QueueContext()
-
-    Private Class QueueContext
-        Inherits SynchronizationContext
-        Public ReadOnly Work As New Concurrent.ConcurrentQueue(Of Action)
-        Public Overrides Sub Post(d As SendOrPostCallback, state As Object)
-            Work.Enqueue(Sub() d(state))
-        End Sub
-        Public Sub Drain()
-            Dim a As Action = Nothing
-            While Work.TryDequeue(a)
-                a()
-            End While
-        End Sub
-    End Class
-
-    Public Sub Run(scenario As Action)
-        Dim err As Exception = Nothing
-        Dim th As New Thread(Sub()
-                                 Try
-                                     WindowsFormsSynchronizationContext.AutoInstall = False
-                                     SynchronizationContext.SetSynchronizationContext(m_context)
-                                     Using timer As New Windows.Forms.Timer With {.Interval = 100}
-                                         AddHandler timer.Tick, AddressOf Tick
-                                         timer.Start()
-                                         scenario()
-                                     End Using
-                                 Catch ex As Exception
-                                     err = ex
-                                 End Try
-                             End Sub)
-        th.SetApartmentState(ApartmentState.STA)
-        th.Start()
-        If Not th.Join(TimeSpan.FromMinutes(2)) Then Throw New TimeoutException("the form scenario did not end")
-        If err IsNot Nothing Then Throw New Exception(err.Message, err)
-    End Sub
-
-    Private Sub Tick(sender As Object, e As EventArgs)
-        m_context.Drain()
-        For Each f In Application.OpenForms.Cast(Of Form)().ToList()
-            If f.GetType().Name = "MessageBoxForm" Then
-                If Not m_seen.Add(f) Then Continue For
-                Messages.Add(CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)))
-                Dim buttons = f.Controls.OfType(Of Button)()
-                Dim answer = If(buttons.FirstOrDefault(Function(b) b.Text.Replace("&", "") = "Yes"), buttons.First())
-                answer.PerformClick()
-            ElseIf Answer IsNot Nothing AndAlso f.Modal AndAlso m_seen.Add(f) Then
-                Answer(f)
-            End If
-        Next
-    End Sub
-
-    ''' <summary>The ribbon button of a tool (the Infragistics replacement shows tools as ToolStrip buttons).</summary>
-    Public Shared Function Tool(parent As Control, caption As String) As ToolStripItem
-        For Each c As Control In parent.Controls
-            Dim found = If(TypeOf c Is ToolStrip, CType(c, ToolStrip).Items.OfType(Of ToolStripItem)().FirstOrDefault(Function(i) i.Text = caption), Tool(c, caption))
-            If found IsNot Nothing Then Return found
-        Next
-        Return Nothing
-    End Function
-
-    ''' <summary>Pumps messages until the condition holds; fails after a minute.</summary>
-    Public Sub WaitUntil(cond As Func(Of Boolean))
-        Dim watch = Stopwatch.StartNew()
-        While Not cond()
-            If watch.Elapsed.TotalSeconds > 60 Then Throw New TimeoutException("waited in vain; messages: " & String.Join(" | ", Messages))
-            Application.DoEvents()
-            m_context.Drain()
-            Thread.Sleep(20)
-        End While
-    End Sub
-End Class
 
 ''' <summary>
 ''' frmXeroAPIIntegration against the API stand-in on VALTATIA_API_PORT (default 5080): the Xero hosts point there and
@@ -94,7 +8,6 @@ End Class
 ''' </summary>
 Public Class XeroFormTests
     Private Shared ReadOnly BaseUrl As String = "http://127.0.0.1:" & If(Environment.GetEnvironmentVariable("VALTATIA_API_PORT"), "5080")
-    Private ReadOnly m_driver As New XeroFormDriver()
 
     Public Sub New()
         For Each name In {"XERO_LOGIN_URL", "XERO_IDENTITY_URL", "XERO_API_URL"}
@@ -116,33 +29,37 @@ Public Class XeroFormTests
         Return name
     End Function
 
-    Private Sub OnForm(scenario As Action(Of frmXeroAPIIntegration))
-        m_driver.Run(Sub()
-                         Using frm As New frmXeroAPIIntegration()
-                             frm.Show()
-                             scenario(frm)
-                         End Using
-                     End Sub)
-    End Sub
+    ''' <summary>Runs the scenario on the form, shown, on the tests' UI thread; gives the message boxes it showed.</summary>
+    Private Function OnForm(scenario As Action(Of FormDriver, frmXeroAPIIntegration)) As List(Of String)
+        Dim messages As List(Of String) = Nothing
+        FormDriver.Run(Sub(d)
+                           Dim frm As New frmXeroAPIIntegration()
+                           frm.Show()
+                           scenario(d, frm)
+                           messages = d.Messages
+                       End Sub)
+        Return messages
+    End Function
 
     <Fact>
     Public Sub Save_StoresTheXeroSettings()
-        OnForm(Sub(frm)
-                   frm.txtStoreInitial.Text = "ST" & m_driver.GetHashCode()
-                   XeroFormDriver.Tool(frm, "Save").PerformClick()
-                   m_driver.WaitUntil(Function() m_driver.Messages.Count > 0)
-               End Sub)
-        Assert.Equal("Save Successfully!", m_driver.Messages.Single())
-        Assert.Equal("ST" & m_driver.GetHashCode(), clsSettings.LoadSettings().XeroStoreInitialName)
+        Dim store = "ST" & Guid.NewGuid().ToString("N").Substring(0, 6)
+        Dim messages = OnForm(Sub(d, frm)
+                                  frm.txtStoreInitial.Text = store
+                                  FormDriver.ClickTool(frm, "Save")
+                                  d.WaitUntil(Function() d.Messages.Count > 0)
+                              End Sub)
+        Assert.Equal("Information: Save Successfully!", messages.Single())
+        Assert.Equal(store, clsSettings.LoadSettings().XeroStoreInitialName)
     End Sub
 
     <Fact>
     Public Sub GrantAccess_SignsInAndStoresTheTokens()
-        OnForm(Sub(frm)
-                   frm.btnGrandAccessToXero.PerformClick()
-                   m_driver.WaitUntil(Function() m_driver.Messages.Count > 1)
-               End Sub)
-        Assert.Equal("Granted Sucessfully!", m_driver.Messages.Last())
+        Dim messages = OnForm(Sub(d, frm)
+                                  frm.btnGrandAccessToXero.PerformClick()
+                                  d.WaitUntil(Function() d.Messages.Count > 1)
+                              End Sub)
+        Assert.Equal(": Granted Sucessfully!", messages.Last())
         Assert.NotNull(New clsXeroOAuthKeyService("XeroOAuth20Tokens.json").OAuthResponse)
     End Sub
 
@@ -153,16 +70,15 @@ Public Class XeroFormTests
         Dim api As New clsXeroAPI(config, "XeroOAuth20Tokens.json")
         api.ConnectToXero(True).Wait()
         Dim tenant = api.GetOrganisations(api.GetTenants(False).Result).Result.Single(Function(o) o.Name = name).OrganisationID.ToString()
-        m_driver.Answer = Sub(dlg)
-                              If Not TypeOf dlg Is frmXeroCompanyList Then Return
-                              Dim list = dlg.Controls.OfType(Of ListBox)().Single()
-                              list.SelectedItem = list.Items.Cast(Of Object)().Single(Function(o) o.Name = name)
-                              dlg.AcceptButton.PerformClick()
-                          End Sub
         Dim id = "", label = ""
-        OnForm(Sub(frm)
+        OnForm(Sub(d, frm)
+                   d.InDialog(Of frmXeroCompanyList)(Sub(dlg)
+                                                         Dim list = dlg.Controls.OfType(Of ListBox)().Single()
+                                                         list.SelectedItem = list.Items.Cast(Of Object)().Single(Function(o) o.Name = name)
+                                                         dlg.AcceptButton.PerformClick()
+                                                     End Sub)
                    frm.btnXeroBrowseCompany.PerformClick()
-                   m_driver.WaitUntil(Function() frm.txtCompanyID.Text = tenant OrElse m_driver.Messages.Count > 0)
+                   d.WaitUntil(Function() frm.txtCompanyID.Text = tenant OrElse d.Messages.Count > 0)
                    id = frm.txtCompanyID.Text : label = frm.lblCompanyName.Text
                End Sub)
         Assert.Equal(tenant, id)

@@ -71,8 +71,13 @@ Public Class FormDriver
 
     ''' <summary>Lets the UI thread run until a message box with this "caption: text" was shown (at most 20 s).</summary>
     Public Sub WaitFor(message As String)
+        WaitUntil(Function() Messages.Contains(message))
+    End Sub
+
+    ''' <summary>Lets the UI thread run until the condition holds (at most 20 s).</summary>
+    Public Sub WaitUntil(condition As Func(Of Boolean))
         Dim until = DateTime.Now.AddSeconds(20)
-        While Not Messages.Contains(message) AndAlso DateTime.Now < until
+        While Not condition() AndAlso DateTime.Now < until
             Application.DoEvents()
             Threading.Thread.Sleep(20)
         End While

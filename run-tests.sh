@@ -9,7 +9,7 @@ export VALTATIA_SQL_PORT=${VALTATIA_SQL_PORT:-14333}
 export VALTATIA_API_PORT=${VALTATIA_API_PORT:-5080}
 dotnet build Valtatia.sln -nologo -v q || exit 1
 pids=()
-trap 'kill "${pids[@]}" 2>/dev/null' EXIT
+trap 'kill "${pids[@]}" 2>/dev/null; wait 2>/dev/null' EXIT
 if [ -f stubs/SqlServerStandIn/bin/Debug/net10.0/SqlServerStandIn.dll ]; then
   data=$(mktemp -d)
   dotnet stubs/SqlServerStandIn/bin/Debug/net10.0/SqlServerStandIn.dll "$VALTATIA_SQL_PORT" "$data" > sql-standin.log 2>&1 & pids+=($!)

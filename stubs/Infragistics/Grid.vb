@@ -66,19 +66,27 @@ Namespace Win.UltraWinGrid
                 m_all = New List(Of UltraGridRow)
                 m_shown = {}
                 If table Is Nothing Then Return
-                ' A table with the same columns keeps band 0 (settings, unbound columns, filters, sort), as the forms expect on a reload.
+                ' A new data source keeps band 0 as the forms expect on a reload: its columns keep their settings and positions,
+                ' unbound columns, filters and sort stay; bound columns the table lacks are dropped and its new columns go last.
                 Dim band = Me.Band
-                If band Is Nothing OrElse Not band.Columns.Where(Function(c) c.IsBound).Select(Function(c) c.Key).SequenceEqual(table.Columns.Cast(Of DataColumn)().Select(Function(c) c.ColumnName)) Then
-                    m_sortColumn = Nothing
-                    DisplayLayout.Bands.Clear()
+                If band Is Nothing Then
                     band = New UltraGridBand(DisplayLayout)
-                    For Each dc As DataColumn In table.Columns
+                    DisplayLayout.Bands.Add(band)
+                End If
+                For Each col In band.Columns.Where(Function(c) c.IsBound AndAlso Not table.Columns.Contains(c.Key)).ToList()
+                    band.Columns.Remove(col)
+                    band.DisplayOrder.Remove(col)
+                    If m_sortColumn Is col Then m_sortColumn = Nothing
+                Next
+                For Each dc As DataColumn In table.Columns
+                    If band.Columns.Exists(dc.ColumnName) Then
+                        If band.Columns(dc.ColumnName).DataType IsNot dc.DataType Then band.Columns(dc.ColumnName).DataType = dc.DataType
+                    Else
                         Dim col As New UltraGridColumn(band, dc.ColumnName, dc.DataType, True)
                         band.Columns.Add(col)
                         band.DisplayOrder.Add(col)
-                    Next
-                    DisplayLayout.Bands.Add(band)
-                End If
+                    End If
+                Next
                 m_view = New DataView(table)
                 For Each drv As DataRowView In m_view
                     m_all.Add(New UltraGridRow(Me, band, drv))
@@ -362,6 +370,26 @@ Namespace Win.UltraWinGrid
             If r IsNot Nothing Then RaiseEvent DoubleClickRow(Me, New DoubleClickRowEventArgs(r))
         End Sub
 
+        Private m_lastMouseDown As DateTime
+
+        ''' <summary>A click on the current cell of an editable column starts editing, so the second click of a double click
+        ''' reaches the editing control; that (or a double click inside it) still double-clicks the row, as in the original grid.</summary>
+        Protected Overrides Sub OnEditingControlShowing(e As DataGridViewEditingControlShowingEventArgs)
+            MyBase.OnEditingControlShowing(e)
+            RemoveHandler e.Control.MouseDown, AddressOf OnEditorMouseDown
+            AddHandler e.Control.MouseDown, AddressOf OnEditorMouseDown
+        End Sub
+
+        Private Sub OnEditorMouseDown(sender As Object, e As MouseEventArgs)
+            If e.Button <> MouseButtons.Left OrElse (e.Clicks < 2 AndAlso (DateTime.Now - m_lastMouseDown).TotalMilliseconds > SystemInformation.DoubleClickTime) Then Return
+            m_lastMouseDown = DateTime.MinValue
+            Dim cell = CurrentCellAddress
+            BeginInvoke(New MethodInvoker(Sub()
+                                              CommitEdit()
+                                              OnCellDoubleClick(New DataGridViewCellEventArgs(cell.X, cell.Y))
+                                          End Sub))
+        End Sub
+
         ''' <summary>The Del key deletes the active row from the bound table when AllowDelete is True.</summary>
         Protected Overrides Sub OnKeyDown(e As KeyEventArgs)
             If e.KeyCode = Keys.Delete AndAlso DisplayLayout.Override.AllowDelete = DefaultableBoolean.True AndAlso Not IsCurrentCellInEditMode AndAlso ActiveRow IsNot Nothing Then
@@ -390,6 +418,7 @@ Namespace Win.UltraWinGrid
 
         Protected Overrides Sub OnMouseDown(e As MouseEventArgs)
             TrackElement(e.X, e.Y)
+            m_lastMouseDown = DateTime.Now
             MyBase.OnMouseDown(e)
         End Sub
 

@@ -449,9 +449,9 @@ Namespace Win.UltraWinGrid
             m_band.Layout.Grid.RefreshRows()
         End Sub
 
-        ''' <summary>A row passes when every condition of every column filter matches it.</summary>
+        ''' <summary>A row passes when every condition of every column filter matches it (a column dropped on a rebind no longer filters).</summary>
         Friend Function Passes(row As UltraGridRow) As Boolean
-            Return m_filters.Values.All(Function(f) f.FilterConditions.All(Function(c) c.Matches(row.GetCellValue(f.Column))))
+            Return m_filters.Values.All(Function(f) Not m_band.Columns.Contains(f.Column) OrElse f.FilterConditions.All(Function(c) c.Matches(row.GetCellValue(f.Column))))
         End Function
     End Class
 

@@ -1,26 +1,6 @@
 Imports System.Windows.Forms
-Imports System.Reflection
 
-''' <summary>
-''' Test helper: answers the message boxes that a form action shows (Mono's MessageBox form), keeping their texts.
-''' </summary>
-Friend Class MessageBoxWatcher
-    Implements IDisposable
-    Public ReadOnly Texts As New List(Of String)
-    Private WithEvents m_timer As New Timer With {.Interval = 100, .Enabled = True}
-
-    Private Sub m_timer_Tick(sender As Object, e As EventArgs) Handles m_timer.Tick
-        For Each box In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.GetType().Name = "MessageBoxForm").ToList()
-            Texts.Add(CStr(box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box)))
-            box.Close()
-        Next
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        m_timer.Dispose()
-    End Sub
-End Class
-
+' Test helpers: clicks on the Infragistics replacement's ribbon buttons and left-menu buttons.
 Friend Module FormTestHelpers
     ''' <summary>Clicks the ribbon button with this caption, as a user would.</summary>
     Public Sub ClickTool(dockArea As Control, caption As String)

@@ -37,38 +37,42 @@ Public Class StartUpTests
     Public Sub MainWindow_ShowsTheRmhItemsTheSettingsEnable_AndSelectsXeroWhenNoneIs()
         g_AppSettings.RMHEnableExternalSalesRepOrder = False
         g_AppSettings.RMHEnablePOPlannerFixup = False
-        Using boxes As New MessageBoxWatcher, frm As New frmMain()
-            frm.Show()
-            Dim menu = frm.uebLeftMenu
-            Assert.Equal({False, True, False, True}, {menu.GetItemByKey("External Sales Rep Order").Visible, menu.GetItemByKey("Item Re-order Information").Visible, menu.GetItemByKey("PO Planner FixUp").Visible, menu.Groups("RMH").Visible})
-            Assert.Empty(boxes.Texts)
-        End Using
-        g_AppSettings.RMHEnableItemReorderInformation = False
-        Using frm As New frmMain()
-            frm.Show()
-            Assert.Equal({False, True}, {frm.uebLeftMenu.Groups("RMH").Visible, frm.uebLeftMenu.Groups("Xero").Selected})
-        End Using
+        FormDriver.Run(Sub(d)
+                           Using frm As New frmMain()
+                               frm.Show()
+                               Dim menu = frm.uebLeftMenu
+                               Assert.Equal({False, True, False, True}, {menu.GetItemByKey("External Sales Rep Order").Visible, menu.GetItemByKey("Item Re-order Information").Visible, menu.GetItemByKey("PO Planner FixUp").Visible, menu.Groups("RMH").Visible})
+                               Assert.Empty(d.Messages)
+                           End Using
+                           g_AppSettings.RMHEnableItemReorderInformation = False
+                           Using frm As New frmMain()
+                               frm.Show()
+                               Assert.Equal({False, True}, {frm.uebLeftMenu.Groups("RMH").Visible, frm.uebLeftMenu.Groups("Xero").Selected})
+                           End Using
+                       End Sub)
     End Sub
 
     <Fact>
     Public Sub LeftMenu_OpensEachScreenAsAChild_AndASecondClickBringsTheSameOneForward()
         ' As at start: the database is upgraded before the main window opens.
         DoUpgradeDatabase(UseNewCatalog("menu"), GetUpgradeDatabase())
-        Using boxes As New MessageBoxWatcher, frm As New frmMain()
-            frm.Show()
-            frm.Activate()
-            For Each caption In {"External Sales Rep Order", "Item Re-order Information", "PO Planner FixUp", "Xero", "API Integration", "Batches", "PO Receipts"}
-                ClickButton(frm.uebLeftMenu, caption)
-                Application.DoEvents()
-            Next
-            Assert.Equal({"RMH Importing", "Items Re-order Information", "Worksheets", "Xero API Integration", "RMH Batches", "RMH PO"}, frm.MdiChildren.Select(Function(f) f.Text))
-            Assert.Equal("Total records: 0", frm.tssTotalRecords.Text)
-            ClickButton(frm.uebLeftMenu, "Batches")
-            Application.DoEvents()
-            Assert.Equal(6, frm.MdiChildren.Length)
-            Assert.Equal("RMH Batches", frm.ActiveMdiChild.Text)
-            Assert.Empty(boxes.Texts)
-        End Using
+        FormDriver.Run(Sub(d)
+                           Using frm As New frmMain()
+                               frm.Show()
+                               frm.Activate()
+                               For Each caption In {"External Sales Rep Order", "Item Re-order Information", "PO Planner FixUp", "Xero", "API Integration", "Batches", "PO Receipts"}
+                                   ClickButton(frm.uebLeftMenu, caption)
+                                   Application.DoEvents()
+                               Next
+                               Assert.Equal({"RMH Importing", "Items Re-order Information", "Worksheets", "Xero API Integration", "RMH Batches", "RMH PO"}, frm.MdiChildren.Select(Function(f) f.Text))
+                               Assert.Equal("Total records: 0", frm.tssTotalRecords.Text)
+                               ClickButton(frm.uebLeftMenu, "Batches")
+                               Application.DoEvents()
+                               Assert.Equal(6, frm.MdiChildren.Length)
+                               Assert.Equal("RMH Batches", frm.ActiveMdiChild.Text)
+                               Assert.Empty(d.Messages)
+                           End Using
+                       End Sub)
     End Sub
 
     <Fact>
@@ -76,21 +80,23 @@ Public Class StartUpTests
         Dim saved = KeepSettingsFile()
         Try
             File.Delete(clsSettings.SettingsFile)
-            Using boxes As New MessageBoxWatcher, frm As New frmConfiguration()
-                frm.Show()
-                frm.rdbUseSQLAuth.Checked = True
-                frm.txtServerName.Text = " srv "
-                frm.txtDatabase.Text = "db"
-                frm.txtUserName.Text = "u"
-                frm.txtPassword.Text = "p"
-                frm.txtConnectionTimeout.Text = ""
-                ClickTool(frm._frmDBConnection_Toolbars_Dock_Area_Top, "Save And Close")
-                Assert.Equal({"Please enter Connection Timeout!"}, boxes.Texts)
-                Assert.False(File.Exists(clsSettings.SettingsFile))
-                frm.txtConnectionTimeout.Text = "15"
-                ClickTool(frm._frmDBConnection_Toolbars_Dock_Area_Top, "Save And Close")
-                Assert.Equal(DialogResult.OK, frm.DialogResult)
-            End Using
+            FormDriver.Run(Sub(d)
+                               Using frm As New frmConfiguration()
+                                   frm.Show()
+                                   frm.rdbUseSQLAuth.Checked = True
+                                   frm.txtServerName.Text = " srv "
+                                   frm.txtDatabase.Text = "db"
+                                   frm.txtUserName.Text = "u"
+                                   frm.txtPassword.Text = "p"
+                                   frm.txtConnectionTimeout.Text = ""
+                                   ClickTool(frm._frmDBConnection_Toolbars_Dock_Area_Top, "Save And Close")
+                                   Assert.Equal({": Please enter Connection Timeout!"}, d.Messages)
+                                   Assert.False(File.Exists(clsSettings.SettingsFile))
+                                   frm.txtConnectionTimeout.Text = "15"
+                                   ClickTool(frm._frmDBConnection_Toolbars_Dock_Area_Top, "Save And Close")
+                                   Assert.Equal(DialogResult.OK, frm.DialogResult)
+                               End Using
+                           End Sub)
             Dim stored = clsSettings.LoadSettings()
             Assert.Equal({"srv", "db", False, "u", "p", "15"}, {stored.RMHSQLServerName, stored.RMHSQLDBName, stored.RMHSQLUseWindowAuth, stored.RMHSQLUserName, stored.RMHSQLUserPass, stored.RMHSQLConnectionTimeOut})
             Assert.Equal("Data Source=srv; Initial Catalog=db; User ID=u; Password=p;Connection Timeout=15", g_strConnectionString)

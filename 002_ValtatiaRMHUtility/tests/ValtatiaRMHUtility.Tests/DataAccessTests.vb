@@ -49,9 +49,9 @@ Public Class DataAccessTests
     <Fact>
     Public Sub GetDataTableAndGetDataTableLikeFilterByTheirParameters()
         Dim dt As New clsDbCustomer.clsDtCustomer
-        AddRow(dt, "AccountNumber", "C1", "Company", "Acme Hardware Ltd")
-        AddRow(dt, "AccountNumber", "C2", "Company", "Acme Tools")
-        AddRow(dt, "AccountNumber", "C3", "Company", "Bolt Supplies")
+        InsertRow(dt, "AccountNumber", "C1", "Company", "Acme Hardware Ltd")
+        InsertRow(dt, "AccountNumber", "C2", "Company", "Acme Tools")
+        InsertRow(dt, "AccountNumber", "C3", "Company", "Bolt Supplies")
 
         Dim dtExact = clsDbCustomer.GetDataTable({New SqlParameter("@AccountNumber", "C2")})
         Dim dtLike = clsDbCustomer.GetDataTableLike(New SqlParameter("@Company", "Acme%"))
@@ -63,8 +63,8 @@ Public Class DataAccessTests
     <Fact>
     Public Sub OrderByCheckPassesAColumnListAndRejectsOtherText()
         Dim dt As New clsDbCustomer.clsDtCustomer
-        AddRow(dt, "LastName", "Adams")
-        AddRow(dt, "LastName", "Young")
+        InsertRow(dt, "LastName", "Adams")
+        InsertRow(dt, "LastName", "Young")
         Dim ds As New DataSet
         clsDbCustomer.FillSort(ds, "[LastName] DESC, ID", New SqlParameter("@Company", ""))
         Assert.Equal("Young", ds.Tables("Customer").Rows(0)("LastName"))
@@ -83,9 +83,9 @@ Public Class DataAccessTests
 
     <Fact>
     Public Sub TypedDataSetsFillTheirTypedTableUnderTheTableName()
-        AddRow(New clsDbSupplierList.clsDtSupplierList)
-        AddRow(New clsDbSupplier.clsDtSupplier)
-        AddRow(New clsDbPOD_Receipt.clsDtPOD_Receipt)
+        InsertRow(New clsDbSupplierList.clsDtSupplierList)
+        InsertRow(New clsDbSupplier.clsDtSupplier)
+        InsertRow(New clsDbPOD_Receipt.clsDtPOD_Receipt)
 
         For Each pair In {New Tuple(Of DataSet, String, Type)(clsDbSupplierList.GetDataSet(), "SupplierList", GetType(clsDbSupplierList.clsDtSupplierList)),
                           New Tuple(Of DataSet, String, Type)(clsDbSupplier.GetDataSet(), "Supplier", GetType(clsDbSupplier.clsDtSupplier)),
@@ -96,23 +96,5 @@ Public Class DataAccessTests
         Next
     End Sub
 
-    ' Test data: one row in the typed table's database table, every column but ID and DBTimeStamp
-    ' given a value (the name/value pairs, else an empty value of the column's type).
-    Private Shared Sub AddRow(dtTyped As DataTable, ParamArray aobjPairs() As Object)
-        Dim lstParams As New List(Of SqlParameter)
-        For Each dc As DataColumn In dtTyped.Columns
-            If dc.ColumnName = "ID" OrElse dc.ColumnName = "DBTimeStamp" Then Continue For
-            Dim i = Array.IndexOf(aobjPairs, dc.ColumnName)
-            Dim objValue As Object = If(i >= 0, aobjPairs(i + 1), If(dc.DataType Is GetType(String), "", If(dc.DataType Is GetType(Guid), Guid.NewGuid(), If(dc.DataType Is GetType(Date), New Date(2020, 1, 1), Activator.CreateInstance(dc.DataType)))))
-            lstParams.Add(New SqlParameter("@" & dc.ColumnName, objValue))
-        Next
-        Using cn As New SqlConnection(g_strConnectionString)
-            Using cmd As New SqlCommand("INSERT INTO [" & dtTyped.TableName & "] (" & String.Join(", ", lstParams.Select(Function(p) "[" & p.ParameterName.Substring(1) & "]")) & ") VALUES (" & String.Join(", ", lstParams.Select(Function(p) p.ParameterName)) & ")", cn)
-                cmd.Parameters.AddRange(lstParams.ToArray())
-                cn.Open()
-                cmd.ExecuteNonQuery()
-            End Using
-        End Using
-    End Sub
 
 End Class

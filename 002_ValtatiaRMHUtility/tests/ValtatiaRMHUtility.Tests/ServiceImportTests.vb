@@ -47,21 +47,6 @@ Public Class ServiceImportTests
         Assert.Equal({"bad.csv"}, Directory.GetFiles(Path.Combine(root, "error")).Select(Function(f) Path.GetFileName(f)))
     End Sub
 
-    ' Test data: a row of the typed table's database table with the given column values; the other columns
-    ' (but ID and DBTimeStamp) get an empty value of their type, as the program's typed tables want no nulls.
-    Private Shared Sub InsertRow(dtTyped As DataTable, ParamArray aobjPairs() As Object)
-        Dim cols = dtTyped.Columns.Cast(Of DataColumn)().Where(Function(c) c.ColumnName <> "ID" AndAlso c.ColumnName <> "DBTimeStamp").ToList()
-        Using cn As New SqlClient.SqlConnection(g_strConnectionString)
-            Using cmd As New SqlClient.SqlCommand("INSERT INTO [" & dtTyped.TableName & "] (" & String.Join(", ", cols.Select(Function(c) "[" & c.ColumnName & "]")) & ") VALUES (" & String.Join(", ", cols.Select(Function(c) "@" & c.ColumnName)) & ")", cn)
-                For Each c In cols
-                    Dim i = Array.IndexOf(aobjPairs, c.ColumnName)
-                    cmd.Parameters.AddWithValue("@" & c.ColumnName, If(i >= 0, aobjPairs(i + 1), If(c.DataType Is GetType(String), "", If(c.DataType Is GetType(Date), New Date(2020, 1, 1), Activator.CreateInstance(c.DataType)))))
-                Next
-                cn.Open()
-                cmd.ExecuteNonQuery()
-            End Using
-        End Using
-    End Sub
 
     <Fact>
     Public Sub GetCompleteFolderPath_PutsAFolderNameUnderTheRoot_AndKeepsAFullPath()

@@ -27,4 +27,23 @@ Public Module StandInDatabase
             Return dt
         End Using
     End Function
+
+    ''' <summary>Test data: a row of the typed table's database table with the given column values; the other columns
+    ''' (but ID and DBTimeStamp) get an empty value of their type, as the program's typed tables want no nulls.</summary>
+    Public Sub InsertRow(dtTyped As DataTable, ParamArray aobjPairs() As Object)
+        Dim lstParams As New List(Of SqlClient.SqlParameter)
+        For Each dc As DataColumn In dtTyped.Columns
+            If dc.ColumnName = "ID" OrElse dc.ColumnName = "DBTimeStamp" Then Continue For
+            Dim i = Array.IndexOf(aobjPairs, dc.ColumnName)
+            Dim objValue As Object = If(i >= 0, aobjPairs(i + 1), If(dc.DataType Is GetType(String), "", If(dc.DataType Is GetType(Guid), Guid.NewGuid(), If(dc.DataType Is GetType(Date), New Date(2020, 1, 1), Activator.CreateInstance(dc.DataType)))))
+            lstParams.Add(New SqlClient.SqlParameter("@" & dc.ColumnName, objValue))
+        Next
+        Using cn As New SqlClient.SqlConnection(g_strConnectionString)
+            Using cmd As New SqlClient.SqlCommand("INSERT INTO [" & dtTyped.TableName & "] (" & String.Join(", ", lstParams.Select(Function(p) "[" & p.ParameterName.Substring(1) & "]")) & ") VALUES (" & String.Join(", ", lstParams.Select(Function(p) p.ParameterName)) & ")", cn)
+                cmd.Parameters.AddRange(lstParams.ToArray())
+                cn.Open()
+                cmd.ExecuteNonQuery()
+            End Using
+        End Using
+    End Sub
 End Module

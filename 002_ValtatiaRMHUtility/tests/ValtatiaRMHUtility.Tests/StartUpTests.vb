@@ -105,6 +105,27 @@ Public Class StartUpTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub Configuration_TestDatabaseConnection_SaysSuccessOrFailure()
+        Dim messages As List(Of String) = Nothing
+        FormDriver.Run(Sub(d)
+                           Using frm As New frmConfiguration()
+                               frm.Show()
+                               frm.rdbUseSQLAuth.Checked = True
+                               frm.txtDatabase.Text = "conntest"
+                               frm.txtUserName.Text = "sa"
+                               frm.txtPassword.Text = "x"
+                               frm.txtConnectionTimeout.Text = "5"
+                               For Each strPort In {StandInDatabase.Port, "1"}
+                                   frm.txtServerName.Text = "127.0.0.1," & strPort
+                                   frm.btnTestDBConnection.PerformClick()
+                               Next
+                           End Using
+                           messages = d.Messages
+                       End Sub)
+        Assert.Equal({"RMH Utility: Database Connection Successful!", "RMH Utility: Database Connection Failure!"}, messages)
+    End Sub
+
     ' The program's settings file is machine-wide; tests that write it put the old one back.
     Private Shared Function KeepSettingsFile() As String
         Directory.CreateDirectory(Path.GetDirectoryName(New FileInfo(clsSettings.SettingsFile).FullName))

@@ -83,8 +83,9 @@ Public Class FormDriver
         End While
     End Sub
 
-    ''' <summary>Lets the file dialog of a form be answered with FilePath.</summary>
+    ''' <summary>Lets the file dialog of a form be answered with FilePath, opened in its folder.</summary>
     Public Sub Watch(dlg As FileDialog)
+        dlg.InitialDirectory = IO.Path.GetDirectoryName(FilePath)
         m_fileDialogs.Add(dlg)
     End Sub
 

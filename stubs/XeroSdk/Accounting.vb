@@ -32,7 +32,6 @@ Namespace Model.Accounting
     Public Class Contact
         Public Property ContactID As Guid?
         Public Property Name As String
-        Public Property AccountNumber As String
     End Class
 
     Public Class Contacts
@@ -111,7 +110,6 @@ Namespace Model.Accounting
     End Class
 
     Public Class Attachment
-        Public Property AttachmentID As Guid?
         Public Property FileName As String
         Public Property ContentLength As Long?
     End Class
@@ -139,7 +137,6 @@ Namespace Model.Accounting
     End Class
 
     Public Class TrackingOption
-        Public Property TrackingOptionID As Guid?
         Public Property Name As String
     End Class
 
@@ -158,7 +155,6 @@ Namespace Model.Accounting
     End Class
 
     Public Class Item
-        Public Property Code As String
         Public Property Name As String
     End Class
 

@@ -34,7 +34,6 @@ End Namespace
 Namespace Models
     Public Class Tenant
         Public Property TenantId As Guid
-        Public Property TenantName As String
     End Class
 End Namespace
 

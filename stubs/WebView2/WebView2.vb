@@ -7,10 +7,6 @@ Imports System.Windows.Forms
 Namespace Core
     Public Class CoreWebView2SourceChangedEventArgs
         Inherits EventArgs
-        Public ReadOnly Property IsNewDocument As Boolean
-        Public Sub New(isNewDocument As Boolean)
-            Me.IsNewDocument = isNewDocument
-        End Sub
     End Class
 End Namespace
 
@@ -91,7 +87,7 @@ Namespace WinForms
         Private Sub SetSource(u As Uri, isNewDocument As Boolean)
             Dim changed = m_uSource Is Nothing OrElse m_uSource.AbsoluteUri <> u.AbsoluteUri OrElse isNewDocument
             m_uSource = u
-            If changed Then RaiseEvent SourceChanged(Me, New Core.CoreWebView2SourceChangedEventArgs(isNewDocument))
+            If changed Then RaiseEvent SourceChanged(Me, New Core.CoreWebView2SourceChangedEventArgs())
         End Sub
     End Class
 End Namespace

@@ -38,7 +38,7 @@ Public Class KountaStandIn
         Dim strPath = req.Path.Substring(Api.Length)
         Dim m As Match
 
-        If strPath = "/companies/me.json" Then OAuthCodeFlow.Redirect(resp, strBase & ".json") : Return True
+        If strPath = "/companies/me.json" Then Redirect(resp, strBase & ".json") : Return True
         m = Regex.Match(strPath, "^/companies/(\d+)(\.json|/.*)$")
         If Not m.Success Then Return False
         If m.Groups(1).Value <> strCompany Then Reply(resp, 403, "{""error"":""forbidden"",""error_description"":""not your company""}") : Return True
@@ -48,7 +48,7 @@ Public Class KountaStandIn
         If req.Method = "GET" AndAlso strRest = ".json" Then
             Reply(resp, 200, New JObject From {{"id", jCompany("id")}, {"name", jCompany("name")}, {"timezone", jCompany("timezone")}}.ToString())
         ElseIf req.Method = "GET" AndAlso strRest = "/staff/me/sites.json" Then
-            OAuthCodeFlow.Redirect(resp, strBase & "/staff/" & CStr(jCompany("staff_id")) & "/sites.json")
+            Redirect(resp, strBase & "/staff/" & CStr(jCompany("staff_id")) & "/sites.json")
         ElseIf req.Method = "GET" AndAlso strRest = "/staff/" & CStr(jCompany("staff_id")) & "/sites.json" Then
             Reply(resp, 200, sites.ToString())
         ElseIf req.Method = "POST" AndAlso strRest = "/sites.json" Then

@@ -107,11 +107,6 @@ Public Class OAuthCodeFlow
         strClientId = objToken.ClientId
         Return Nothing
     End Function
-
-    Public Shared Sub Redirect(resp As HttpListenerResponse, strLocation As String)
-        resp.Headers("Location") = strLocation
-        Reply(resp, 302, "", "text/html")
-    End Sub
 End Class
 
 ''' <summary>The app's own redirect page: puts the code into the path, or shows the error.</summary>
@@ -122,9 +117,9 @@ Public Class AppRedirectPage
         If req.Method <> "GET" OrElse Not req.Path.StartsWith("/apps/") Then Return False
         If req.Path = "/apps/oauth-callback" Then
             If Not String.IsNullOrEmpty(req.Query("code")) Then
-                OAuthCodeFlow.Redirect(resp, req.BaseUrl & "/apps/code/" & Uri.EscapeDataString(req.Query("code")))
+                Redirect(resp, req.BaseUrl & "/apps/code/" & Uri.EscapeDataString(req.Query("code")))
             Else
-                OAuthCodeFlow.Redirect(resp, req.BaseUrl & "/apps/error?error=" & Uri.EscapeDataString(If(req.Query("error"), "no_code")))
+                Redirect(resp, req.BaseUrl & "/apps/error?error=" & Uri.EscapeDataString(If(req.Query("error"), "no_code")))
             End If
         ElseIf req.Path.StartsWith("/apps/code/") Then
             Reply(resp, 200, "<html><head><title>Signed in</title></head><body>" & vbLf & "code=" & WebUtility.HtmlEncode(Uri.UnescapeDataString(req.Path.Substring(11))) & "<br>" & vbLf & "</body></html>", "text/html")

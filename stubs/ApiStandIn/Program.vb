@@ -34,6 +34,11 @@ Public Module Program
         resp.OutputStream.Write(b, 0, b.Length)
     End Sub
 
+    Public Sub Redirect(resp As HttpListenerResponse, location As String)
+        resp.Headers("Location") = location
+        Reply(resp, 302, "", "text/html")
+    End Sub
+
     Public Sub Main(args As String())
         Dim port = If(args.Length > 0, Integer.Parse(args(0)), 5080)
         Dim handlers = Assembly.GetExecutingAssembly().GetTypes().

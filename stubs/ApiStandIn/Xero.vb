@@ -97,11 +97,6 @@ Public Class XeroStandIn
         End If
     End Sub
 
-    Private Shared Sub Redirect(resp As HttpListenerResponse, location As String)
-        resp.Headers("Location") = location
-        Program.Reply(resp, 302, "", "text/html")
-    End Sub
-
     Private Sub Token(req As StandInRequest, resp As HttpListenerResponse)
         Dim form = Web.HttpUtility.ParseQueryString(req.Body)
         Dim clientId As String = Nothing, secret As String = Nothing

@@ -141,7 +141,6 @@ Public Class HubSpotStandIn
                     {"category", jType("associationCategory")}, {"typeId", jType("associationTypeId")}, {"label", jType("label")}})
             Next
         Next
-        If Not objects.ContainsKey(strType) Then objects(strType) = New Dictionary(Of String, JObject)
         objects(strType)(m_lngNextId.ToString()) = jObj
         Return jObj
     End Function

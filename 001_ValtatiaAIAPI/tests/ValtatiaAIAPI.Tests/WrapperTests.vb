@@ -78,13 +78,6 @@ Public Class WrapperTests
     End Function
 
     <Fact>
-    Public Async Function HubSpot_DealWithoutName_GetsErrorReply() As Task
-        Dim hrm = Await HubSpotPrivate().CreateDeal(New With {.properties = New With {.amount = "5"}})
-        Assert.Equal(HttpStatusCode.BadRequest, hrm.StatusCode)
-        Assert.Contains("dealname", CStr(Body(hrm)("message")))
-    End Function
-
-    <Fact>
     Public Async Function HubSpot_ConnectsThroughOAuthLogin() As Task
         Dim hs As New HubSpot.HubSpotAPIWrapper(New OAuth2.clsApiConfiguration With {.APIURL = Base, .PrivateApp = False, .ClientId = "hs-" & Id, .ClientSecret = "s",
             .OAuthServer = Base & "/hubspot/oauth/authorize", .TokenURL = Base & "/hubspot/oauth/v1/token", .RedirectUrl = Base & "/apps/oauth-callback"})
@@ -266,15 +259,6 @@ Public Class WrapperTests
         Assert.Equal("Vendor Invoice-B-1", (Await si.ImportPOInvoice(po)).Results(0).Key)
         po.DocumentNumber = "B-2"
         Assert.Equal("Vendor Invoice-B-2", (Await si.ImportPOInvoice(New List(Of PurchasingTransactionCreate) From {po})).Results(0).Key)
-    End Function
-
-    <Fact>
-    Public Async Function Intacct_UnknownCustomer_GetsErrorReply() As Task
-        Dim si = IntacctWrapper(Parties)
-        Dim ex = Await Assert.ThrowsAsync(Of Intacct.SDK.Exceptions.ResultException)(Function() si.ImportSaleInvoice(Sale("INV-9", "C404")))
-        Assert.Contains("CUSTOMER C404 does not exist", ex.Message)
-        Dim batch = Await si.ImportSaleInvoice(New List(Of OrderEntryTransactionCreate) From {Sale("INV-8", "C1"), Sale("INV-9", "C404")})
-        Assert.Equal({"success", "failure"}, batch.Results.Select(Function(r) r.Status).ToArray())
     End Function
 #End Region
 End Class

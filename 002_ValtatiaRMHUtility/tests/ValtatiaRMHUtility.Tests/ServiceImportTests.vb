@@ -2,17 +2,7 @@ Imports System.IO
 
 ' Issue "The service": the EDI import that RMHUtilityService runs on its timer, and the clsMethods rules it rests on.
 Public Class ServiceImportTests
-    Implements IDisposable
-    ' Each test works on its own settings; the program's are put back afterwards.
-    Private ReadOnly m_savedSettings As clsSettings = g_AppSettings
-
-    Public Sub New()
-        g_AppSettings = New clsSettings
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        g_AppSettings = m_savedSettings
-    End Sub
+    Inherits OwnSettings
 
     Private Const Header As String = "CustCode,Address,Code,Description,Qty,Price,CustOrder,dbo_ShipToName,dbo_ShipToCompany,dbo_ShipToAddress,dbo_ShipToCity,dbo_ShipToState"
 

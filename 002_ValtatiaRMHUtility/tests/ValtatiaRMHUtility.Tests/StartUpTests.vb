@@ -3,17 +3,7 @@ Imports System.Windows.Forms
 
 ' Issue "Program start": settings, connection string, the main window's menu and the Configuration dialog.
 Public Class StartUpTests
-    Implements IDisposable
-    ' Each test works on its own settings; the program's are put back afterwards.
-    Private ReadOnly m_savedSettings As clsSettings = g_AppSettings
-
-    Public Sub New()
-        g_AppSettings = New clsSettings
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        g_AppSettings = m_savedSettings
-    End Sub
+    Inherits OwnSettings
 
     <Fact>
     Public Sub LoadSettings_GivesTheDefaults_WhenTheFileDoesNotLoad()

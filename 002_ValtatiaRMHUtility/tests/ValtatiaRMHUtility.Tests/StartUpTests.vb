@@ -51,12 +51,12 @@ Public Class StartUpTests
                                frm.Show()
                                frm.Activate()
                                For Each caption In {"External Sales Rep Order", "Item Re-order Information", "PO Planner FixUp", "Xero", "API Integration", "Batches", "PO Receipts"}
-                                   ClickButton(frm.uebLeftMenu, caption)
+                                   FormDriver.ClickButton(frm.uebLeftMenu, caption)
                                    Application.DoEvents()
                                Next
                                Assert.Equal({"RMH Importing", "Items Re-order Information", "Worksheets", "Xero API Integration", "RMH Batches", "RMH PO"}, frm.MdiChildren.Select(Function(f) f.Text))
                                Assert.Equal("Total records: 0", frm.tssTotalRecords.Text)
-                               ClickButton(frm.uebLeftMenu, "Batches")
+                               FormDriver.ClickButton(frm.uebLeftMenu, "Batches")
                                Application.DoEvents()
                                Assert.Equal(6, frm.MdiChildren.Length)
                                Assert.Equal("RMH Batches", frm.ActiveMdiChild.Text)
@@ -79,11 +79,11 @@ Public Class StartUpTests
                                    frm.txtUserName.Text = "u"
                                    frm.txtPassword.Text = "p"
                                    frm.txtConnectionTimeout.Text = ""
-                                   ClickTool(frm._frmDBConnection_Toolbars_Dock_Area_Top, "Save And Close")
+                                   FormDriver.ClickTool(frm, "Save And Close")
                                    Assert.Equal({": Please enter Connection Timeout!"}, d.Messages)
                                    Assert.False(File.Exists(clsSettings.SettingsFile))
                                    frm.txtConnectionTimeout.Text = "15"
-                                   ClickTool(frm._frmDBConnection_Toolbars_Dock_Area_Top, "Save And Close")
+                                   FormDriver.ClickTool(frm, "Save And Close")
                                    Assert.Equal(DialogResult.OK, frm.DialogResult)
                                End Using
                            End Sub)

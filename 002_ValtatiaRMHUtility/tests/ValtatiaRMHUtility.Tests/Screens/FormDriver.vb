@@ -136,12 +136,27 @@ Public Class FormDriver
         Return target.GetType().GetField(name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(target)
     End Function
 
-    ''' <summary>Clicks a ribbon tool of the form (raises its ToolClick with the tool's key).</summary>
-    Public Shared Sub ClickTool(form As Object, key As String)
-        Dim manager = CType(Member(form, "UltraToolbarsManager1"), Infragistics.Win.UltraWinToolbars.UltraToolbarsManager)
-        Dim tool = manager.Tools(key)
-        CallPrivate(form, "UltraToolbarsManager1_ToolClick", manager, New Infragistics.Win.UltraWinToolbars.ToolClickEventArgs(tool))
+    ''' <summary>Clicks the form's ribbon button with this caption, as a user would.</summary>
+    Public Shared Sub ClickTool(form As Form, caption As String)
+        form.Controls.OfType(Of Infragistics.Win.UltraWinToolbars.UltraToolbarsDockArea)().SelectMany(Function(a) a.Controls.OfType(Of ToolStrip)()).
+            SelectMany(Function(s) s.Items.OfType(Of ToolStripItem)()).First(Function(i) i.Text = caption).PerformClick()
     End Sub
+
+    ''' <summary>Clicks the first button with this text anywhere inside the control (e.g. a left-menu item or group).</summary>
+    Public Shared Sub ClickButton(parent As Control, text As String)
+        Dim found = FindButton(parent, text)
+        If found Is Nothing Then Throw New InvalidOperationException("No button '" & text & "'")
+        found.PerformClick()
+    End Sub
+
+    Private Shared Function FindButton(parent As Control, text As String) As Button
+        For Each c As Control In parent.Controls
+            If TypeOf c Is Button AndAlso c.Text = text Then Return DirectCast(c, Button)
+            Dim inner = FindButton(c, text)
+            If inner IsNot Nothing Then Return inner
+        Next
+        Return Nothing
+    End Function
 
     ''' <summary>Double-clicks a grid row: its first visible cell becomes current, then the grid gets the double click.</summary>
     Public Shared Sub DoubleClickRow(form As Object, row As Infragistics.Win.UltraWinGrid.UltraGridRow)

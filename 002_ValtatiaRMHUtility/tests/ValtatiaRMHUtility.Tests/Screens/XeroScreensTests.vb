@@ -38,7 +38,7 @@ Public Class XeroScreensTests
                 FormDriver.ClickTool(f, "Upload To Xero")
                 Assert.Equal({"101"}, FormDriver.Column(f.gvData, "BatchNumber"))
                 f.txtBatchNumber.Text = "999" : f.btnSearch.PerformClick()
-                FormDriver.ClickTool(f, "ExportExcel")
+                FormDriver.ClickTool(f, "Export Excel")
                 messages = d.Messages
             End Sub)
         Assert.Equal({"Error: Please select a record", "Confirmation: Uploading data to Xero!" & vbCrLf & vbCrLf & "Are you sure you want to continue?",

@@ -6,8 +6,6 @@
 Public Class FormDriver
     ''' <summary>Every message box shown, as "caption: text".</summary>
     Public ReadOnly Messages As New List(Of String)
-    ''' <summary>The answer given to a Yes/No box (OK boxes are always closed with OK).</summary>
-    Public Property Answer As DialogResult = DialogResult.Yes
     ''' <summary>The path typed into the next file dialog.</summary>
     Public Property FilePath As String
     Private WithEvents m_timer As Timer
@@ -105,7 +103,7 @@ Public Class FormDriver
                 Dim text = CStr(f.GetType().GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(f))
                 Messages.Add(f.Text & ": " & text)
                 Dim buttons = CType(f.GetType().GetField("msgbox_buttons", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(f), MessageBoxButtons)
-                f.DialogResult = If(buttons = MessageBoxButtons.YesNo, Answer, DialogResult.OK)
+                f.DialogResult = If(buttons = MessageBoxButtons.YesNo, DialogResult.Yes, DialogResult.OK)
             End If
         Next
         For Each dlg In m_fileDialogs

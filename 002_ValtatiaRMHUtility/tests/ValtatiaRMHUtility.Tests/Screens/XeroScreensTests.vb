@@ -6,12 +6,11 @@ Imports Xero.NetStandard.OAuth2.Model.Accounting
 ''' </summary>
 <Collection("Screens")>
 Public Class XeroScreensTests
-    Private Shared Function Ticked(grid As Infragistics.Win.UltraWinGrid.UltraGrid, key As String, ParamArray values() As String) As Integer
+    Private Shared Sub Ticked(grid As Infragistics.Win.UltraWinGrid.UltraGrid, key As String, ParamArray values() As String)
         For Each r In FormDriver.Rows(grid).Where(Function(x) values.Contains(CStr(x.Cells(key).Value)))
             r.Cells("colSelect").Value = True
         Next
-        Return values.Length
-    End Function
+    End Sub
 
     <Fact>
     Public Sub Batches_SearchThenUploadMarksTheTickedBatchExported()

@@ -1,7 +1,6 @@
 ''' <summary>
 ''' The database upgrade of mdlUpgrade/modDbUpgrade against a new catalog of the SQL Server stand-in.
 ''' </summary>
-<Collection("StandInDatabase")>
 Public Class DatabaseUpgradeTests
     Private Shared Function Schema() As String
         Dim dt = Query("SELECT TABLE_NAME, COLUMN_NAME, DATA_TYPE, IS_NULLABLE FROM INFORMATION_SCHEMA.COLUMNS " &

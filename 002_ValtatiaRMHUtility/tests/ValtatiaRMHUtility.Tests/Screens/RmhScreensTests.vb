@@ -2,7 +2,6 @@
 ''' External Sales Rep Order, Item Re-order Information, PO Planner FixUp and the pickers (issue 9, jobs 3 to 6):
 ''' the forms' own handlers and workers against the SQL Server stand-in.
 ''' </summary>
-<Collection("Screens")>
 Public Class RmhScreensTests
     ''' <summary>A sales rep's sheet: the customer in the first cell, then reorder numbers and quantities.</summary>
     Private Shared Function RepOrder() As String

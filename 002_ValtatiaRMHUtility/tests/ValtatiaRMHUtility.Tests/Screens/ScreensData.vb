@@ -16,7 +16,3 @@ Public Module ScreensData
         Return StandInDatabase.Query(sql).Rows(0)(0)
     End Function
 End Module
-
-<CollectionDefinition("Screens", DisableParallelization:=True)>
-Public Class ScreensCollection
-End Class

@@ -4,7 +4,6 @@ Imports Xero.NetStandard.OAuth2.Model.Accounting
 ''' Batches and PO Receipts (issue 9, jobs 1 and 2): the forms' own search, upload workers and completion
 ''' handlers against the SQL Server stand-in and the Xero routes of the API stand-in.
 ''' </summary>
-<Collection("Screens")>
 Public Class XeroScreensTests
     Private Shared Sub Ticked(grid As Infragistics.Win.UltraWinGrid.UltraGrid, key As String, ParamArray values() As String)
         For Each r In FormDriver.Rows(grid).Where(Function(x) values.Contains(CStr(x.Cells(key).Value)))

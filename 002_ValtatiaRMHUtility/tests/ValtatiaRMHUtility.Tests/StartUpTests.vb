@@ -1,5 +1,4 @@
 Imports System.IO
-Imports System.Windows.Forms
 
 ' Issue "Program start": settings, connection string, the main window's menu and the Configuration dialog.
 Public Class StartUpTests

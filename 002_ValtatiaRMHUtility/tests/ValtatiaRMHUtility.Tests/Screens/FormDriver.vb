@@ -6,8 +6,6 @@
 Public Class FormDriver
     ''' <summary>Every message box shown, as "caption: text".</summary>
     Public ReadOnly Messages As New List(Of String)
-    ''' <summary>The answer given to a Yes/No box (OK boxes are always closed with OK).</summary>
-    Public Property Answer As DialogResult = DialogResult.Yes
     ''' <summary>The path typed into the next file dialog.</summary>
     Public Property FilePath As String
     Private WithEvents m_timer As Timer
@@ -105,7 +103,7 @@ Public Class FormDriver
                 Dim text = CStr(f.GetType().GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(f))
                 Messages.Add(f.Text & ": " & text)
                 Dim buttons = CType(f.GetType().GetField("msgbox_buttons", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(f), MessageBoxButtons)
-                f.DialogResult = If(buttons = MessageBoxButtons.YesNo, Answer, DialogResult.OK)
+                f.DialogResult = If(buttons = MessageBoxButtons.YesNo, DialogResult.Yes, DialogResult.OK)
             End If
         Next
         For Each dlg In m_fileDialogs
@@ -136,12 +134,27 @@ Public Class FormDriver
         Return target.GetType().GetField(name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(target)
     End Function
 
-    ''' <summary>Clicks a ribbon tool of the form (raises its ToolClick with the tool's key).</summary>
-    Public Shared Sub ClickTool(form As Object, key As String)
-        Dim manager = CType(Member(form, "UltraToolbarsManager1"), Infragistics.Win.UltraWinToolbars.UltraToolbarsManager)
-        Dim tool = manager.Tools(key)
-        CallPrivate(form, "UltraToolbarsManager1_ToolClick", manager, New Infragistics.Win.UltraWinToolbars.ToolClickEventArgs(tool))
+    ''' <summary>Clicks the form's ribbon button with this caption, as a user would.</summary>
+    Public Shared Sub ClickTool(form As Form, caption As String)
+        form.Controls.OfType(Of Infragistics.Win.UltraWinToolbars.UltraToolbarsDockArea)().SelectMany(Function(a) a.Controls.OfType(Of ToolStrip)()).
+            SelectMany(Function(s) s.Items.OfType(Of ToolStripItem)()).First(Function(i) i.Text = caption).PerformClick()
     End Sub
+
+    ''' <summary>Clicks the first button with this text anywhere inside the control (e.g. a left-menu item or group).</summary>
+    Public Shared Sub ClickButton(parent As Control, text As String)
+        Dim found = FindButton(parent, text)
+        If found Is Nothing Then Throw New InvalidOperationException("No button '" & text & "'")
+        found.PerformClick()
+    End Sub
+
+    Private Shared Function FindButton(parent As Control, text As String) As Button
+        For Each c As Control In parent.Controls
+            If TypeOf c Is Button AndAlso c.Text = text Then Return DirectCast(c, Button)
+            Dim inner = FindButton(c, text)
+            If inner IsNot Nothing Then Return inner
+        Next
+        Return Nothing
+    End Function
 
     ''' <summary>Double-clicks a grid row: its first visible cell becomes current, then the grid gets the double click.</summary>
     Public Shared Sub DoubleClickRow(form As Object, row As Infragistics.Win.UltraWinGrid.UltraGridRow)

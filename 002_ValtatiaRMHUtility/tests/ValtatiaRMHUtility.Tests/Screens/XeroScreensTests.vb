@@ -4,14 +4,12 @@ Imports Xero.NetStandard.OAuth2.Model.Accounting
 ''' Batches and PO Receipts (issue 9, jobs 1 and 2): the forms' own search, upload workers and completion
 ''' handlers against the SQL Server stand-in and the Xero routes of the API stand-in.
 ''' </summary>
-<Collection("Screens")>
 Public Class XeroScreensTests
-    Private Shared Function Ticked(grid As Infragistics.Win.UltraWinGrid.UltraGrid, key As String, ParamArray values() As String) As Integer
+    Private Shared Sub Ticked(grid As Infragistics.Win.UltraWinGrid.UltraGrid, key As String, ParamArray values() As String)
         For Each r In FormDriver.Rows(grid).Where(Function(x) values.Contains(CStr(x.Cells(key).Value)))
             r.Cells("colSelect").Value = True
         Next
-        Return values.Length
-    End Function
+    End Sub
 
     <Fact>
     Public Sub Batches_SearchThenUploadMarksTheTickedBatchExported()
@@ -38,7 +36,7 @@ Public Class XeroScreensTests
                 FormDriver.ClickTool(f, "Upload To Xero")
                 Assert.Equal({"101"}, FormDriver.Column(f.gvData, "BatchNumber"))
                 f.txtBatchNumber.Text = "999" : f.btnSearch.PerformClick()
-                FormDriver.ClickTool(f, "ExportExcel")
+                FormDriver.ClickTool(f, "Export Excel")
                 messages = d.Messages
             End Sub)
         Assert.Equal({"Error: Please select a record", "Confirmation: Uploading data to Xero!" & vbCrLf & vbCrLf & "Are you sure you want to continue?",

@@ -8,8 +8,6 @@ Namespace Win.UltraWinGrid.ExcelExport
     Public Class UltraGridExcelExporter
         Inherits Component
 
-        Public Sub New()
-        End Sub
         Public Sub New(container As IContainer)
             container?.Add(Me)
         End Sub

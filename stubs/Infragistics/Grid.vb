@@ -93,7 +93,7 @@ Namespace Win.UltraWinGrid
                 Next
                 RaiseEvent InitializeLayout(Me, New InitializeLayoutEventArgs(DisplayLayout))
                 For Each r In m_all
-                    RaiseEvent InitializeRow(Me, New InitializeRowEventArgs(r, False))
+                    RaiseEvent InitializeRow(Me, New InitializeRowEventArgs(r))
                 Next
             Finally
                 m_binding = False
@@ -117,7 +117,7 @@ Namespace Win.UltraWinGrid
                 Dim r As UltraGridRow = Nothing
                 If Not old.TryGetValue(drv.Row, r) Then
                     r = New UltraGridRow(Me, Band, drv)
-                    RaiseEvent InitializeRow(Me, New InitializeRowEventArgs(r, False))
+                    RaiseEvent InitializeRow(Me, New InitializeRowEventArgs(r))
                 End If
                 fresh.Add(r)
             Next
@@ -141,7 +141,7 @@ Namespace Win.UltraWinGrid
         ''' <summary>A row's values changed: InitializeRow is raised again and the row is redrawn.</summary>
         Friend Sub RowValuesChanged(row As UltraGridRow)
             If m_binding Then Return
-            RaiseEvent InitializeRow(Me, New InitializeRowEventArgs(row, True))
+            RaiseEvent InitializeRow(Me, New InitializeRowEventArgs(row))
             Invalidate()
         End Sub
 

@@ -486,12 +486,6 @@ Namespace Win.UltraWinGrid
             End Set
         End Property
 
-        Public ReadOnly Property Text As String
-            Get
-                Return Row.GetCellText(Column)
-            End Get
-        End Property
-
         Public ReadOnly Property IsInEditMode As Boolean
             Get
                 Return Row.Grid.IsEditing(Me)
@@ -602,11 +596,6 @@ Namespace Win.UltraWinGrid
         Public Function GetFilteredInNonGroupByRows() As UltraGridRow()
             Return CType(m_grid.ShownRows.Clone(), UltraGridRow())
         End Function
-        Public ReadOnly Property Count As Integer
-            Get
-                Return m_grid.ShownRows.Length
-            End Get
-        End Property
     End Class
 
     Public Class InitializeLayoutEventArgs
@@ -619,12 +608,10 @@ Namespace Win.UltraWinGrid
 
     Public Class InitializeRowEventArgs
         Inherits EventArgs
-        Friend Sub New(row As UltraGridRow, reInitialize As Boolean)
+        Friend Sub New(row As UltraGridRow)
             Me.Row = row
-            Me.ReInitialize = reInitialize
         End Sub
         Public ReadOnly Property Row As UltraGridRow
-        Public ReadOnly Property ReInitialize As Boolean
     End Class
 
     Public Class DoubleClickRowEventArgs

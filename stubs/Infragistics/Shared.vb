@@ -2,7 +2,6 @@
 Namespace [Shared]
     Public MustInherit Class KeyedSubObjectBase
         Public Property Key As String = ""
-        Public Property Tag As Object
 
         ''' <summary>Finds the first object with the given key (case-insensitive, as Infragistics keys are).</summary>
         Friend Shared Function FindByKey(Of T As KeyedSubObjectBase)(list As IEnumerable(Of T), key As String) As T

@@ -25,8 +25,6 @@ Namespace Win.UltraWinTabbedMdi
         Private ReadOnly m_known As New HashSet(Of Form)
         Private ReadOnly m_tabs As New ToolStrip With {.Dock = DockStyle.Top, .GripStyle = ToolStripGripStyle.Hidden, .Visible = False}
 
-        Public Sub New()
-        End Sub
         Public Sub New(container As IContainer)
             container?.Add(Me)
         End Sub

@@ -27,7 +27,6 @@ Namespace Win.UltraWinToolbars
     Public Class SharedProps
         Public Property Caption As String = ""
         Public ReadOnly Property AppearancesLarge As New AppearanceHolder
-        Public ReadOnly Property AppearancesSmall As New AppearanceHolder
     End Class
 
     Public Class InstanceProps
@@ -42,11 +41,6 @@ Namespace Win.UltraWinToolbars
             Me.Key = key
         End Sub
         Public ReadOnly Property SharedPropsInternal As New SharedProps
-        Public ReadOnly Property SharedProps As SharedProps
-            Get
-                Return SharedPropsInternal
-            End Get
-        End Property
         Public ReadOnly Property InstanceProps As New InstanceProps
     End Class
 
@@ -103,8 +97,6 @@ Namespace Win.UltraWinToolbars
 
         Private ReadOnly m_areas As New List(Of UltraToolbarsDockArea)
 
-        Public Sub New()
-        End Sub
         Public Sub New(container As IContainer)
             container?.Add(Me)
         End Sub
@@ -193,9 +185,8 @@ Namespace Win.UltraWinToolbars
                     If m_strip.Items.Count > 0 Then m_strip.Items.Add(New ToolStripSeparator)
                     For Each instance In group.Tools
                         Dim root = m_manager.RootOf(instance)
-                        Dim app = If(root.SharedPropsInternal.AppearancesLarge.Appearance, root.SharedPropsInternal.AppearancesSmall.Appearance)
                         Dim button As New ToolStripButton(root.SharedPropsInternal.Caption) With {
-                            .Image = TryCast(app?.Image, Image),
+                            .Image = TryCast(root.SharedPropsInternal.AppearancesLarge.Appearance?.Image, Image),
                             .ImageScaling = ToolStripItemImageScaling.SizeToFit,
                             .TextImageRelation = TextImageRelation.ImageAboveText,
                             .Padding = New Padding(6, 2, 6, 2)}

@@ -53,23 +53,17 @@ Namespace Win.UltraWinGrid
     End Enum
     Public Enum HeaderCheckBoxVisibility
         [Default]
-        Never
         WhenUsingCheckEditor
     End Enum
     Public Enum SortIndicator
         [Default]
-        None
-        Ascending
-        Descending
         Disabled
     End Enum
     Public Enum FilterComparisionOperator
-        Equals
         Contains
     End Enum
     Public Enum ColumnAutoSizeMode
         [Default]
-        None
         AllRowsInBand
     End Enum
 
@@ -386,19 +380,15 @@ Namespace Win.UltraWinGrid
     End Class
 
     Public Class FilterCondition
-        Friend Sub New(op As FilterComparisionOperator, value As Object)
-            ComparisionOperator = op
-            CompareValue = value
+        Private ReadOnly m_wanted As String
+        Friend Sub New(value As Object)
+            m_wanted = If(value, "").ToString()
         End Sub
-        Public ReadOnly Property ComparisionOperator As FilterComparisionOperator
-        Public ReadOnly Property CompareValue As Object
 
-        ''' <summary>Text comparisons ignore case.</summary>
+        ''' <summary>Contains, ignoring case.</summary>
         Friend Function Matches(value As Object) As Boolean
             Dim text = If(value Is Nothing OrElse value Is DBNull.Value, "", value.ToString())
-            Dim wanted = If(CompareValue, "").ToString()
-            If ComparisionOperator = FilterComparisionOperator.Contains Then Return text.IndexOf(wanted, StringComparison.CurrentCultureIgnoreCase) >= 0
-            Return String.Equals(text, wanted, StringComparison.CurrentCultureIgnoreCase)
+            Return text.IndexOf(m_wanted, StringComparison.CurrentCultureIgnoreCase) >= 0
         End Function
     End Class
 
@@ -409,7 +399,7 @@ Namespace Win.UltraWinGrid
             m_band = band
         End Sub
         Public Overloads Function Add(op As FilterComparisionOperator, value As Object) As FilterCondition
-            Dim c As New FilterCondition(op, value)
+            Dim c As New FilterCondition(value)
             Add(c)
             m_band.Layout.Grid.RefreshRows()
             Return c

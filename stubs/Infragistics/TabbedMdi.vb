@@ -2,7 +2,6 @@
 Namespace Win.UltraWinTabs
     Public Enum TabCloseButtonLocation
         [Default]
-        None
         Tab
     End Enum
 End Namespace
@@ -70,7 +69,7 @@ Namespace Win.UltraWinTabbedMdi
                 Dim close As New ToolStripButton("x") With {.ToolTipText = "Close " & c.Text}
                 AddHandler close.Click, Sub() c.Close()
                 m_tabs.Items.Add(tab)
-                If TabGroupSettings.CloseButtonLocation <> UltraWinTabs.TabCloseButtonLocation.None Then m_tabs.Items.Add(close)
+                m_tabs.Items.Add(close)
                 m_tabs.Items.Add(New ToolStripSeparator)
             Next
             m_tabs.Visible = children.Count > 0

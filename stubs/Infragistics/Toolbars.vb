@@ -4,7 +4,6 @@ Imports Infragistics.Shared
 Namespace Win.UltraWinToolbars
     Public Enum RibbonToolSize
         [Default]
-        Normal
         Large
     End Enum
     Public Enum DockedPosition

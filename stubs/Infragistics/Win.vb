@@ -22,7 +22,6 @@ Namespace Win
     Public Enum HAlign
         [Default]
         Left
-        Center
         Right
     End Enum
     Public Enum DefaultableBoolean

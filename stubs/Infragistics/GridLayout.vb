@@ -83,7 +83,7 @@ Namespace Win.UltraWinGrid
     ''' <summary>Defaults for the whole grid; AllowUpdate, AllowDelete, CellClickAction, HeaderClickAction and RowSelectors decide what the user can do.</summary>
     Public Class UltraGridOverride
         Private ReadOnly m_layout As UltraGridLayout
-        Private m_allowUpdate, m_allowDelete, m_rowSelectors As DefaultableBoolean
+        Private m_allowUpdate, m_rowSelectors As DefaultableBoolean
         Private m_cellClick As CellClickAction
         Friend Sub New(layout As UltraGridLayout)
             m_layout = layout
@@ -118,13 +118,6 @@ Namespace Win.UltraWinGrid
             End Set
         End Property
         Public Property AllowDelete As DefaultableBoolean
-            Get
-                Return m_allowDelete
-            End Get
-            Set(value As DefaultableBoolean)
-                m_allowDelete = value
-            End Set
-        End Property
         Public Property RowSelectors As DefaultableBoolean
             Get
                 Return m_rowSelectors

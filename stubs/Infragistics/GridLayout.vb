@@ -53,23 +53,17 @@ Namespace Win.UltraWinGrid
     End Enum
     Public Enum HeaderCheckBoxVisibility
         [Default]
-        Never
         WhenUsingCheckEditor
     End Enum
     Public Enum SortIndicator
         [Default]
-        None
-        Ascending
-        Descending
         Disabled
     End Enum
     Public Enum FilterComparisionOperator
-        Equals
         Contains
     End Enum
     Public Enum ColumnAutoSizeMode
         [Default]
-        None
         AllRowsInBand
     End Enum
 
@@ -89,7 +83,7 @@ Namespace Win.UltraWinGrid
     ''' <summary>Defaults for the whole grid; AllowUpdate, AllowDelete, CellClickAction, HeaderClickAction and RowSelectors decide what the user can do.</summary>
     Public Class UltraGridOverride
         Private ReadOnly m_layout As UltraGridLayout
-        Private m_allowUpdate, m_allowDelete, m_rowSelectors As DefaultableBoolean
+        Private m_allowUpdate, m_rowSelectors As DefaultableBoolean
         Private m_cellClick As CellClickAction
         Friend Sub New(layout As UltraGridLayout)
             m_layout = layout
@@ -124,13 +118,6 @@ Namespace Win.UltraWinGrid
             End Set
         End Property
         Public Property AllowDelete As DefaultableBoolean
-            Get
-                Return m_allowDelete
-            End Get
-            Set(value As DefaultableBoolean)
-                m_allowDelete = value
-            End Set
-        End Property
         Public Property RowSelectors As DefaultableBoolean
             Get
                 Return m_rowSelectors
@@ -386,19 +373,15 @@ Namespace Win.UltraWinGrid
     End Class
 
     Public Class FilterCondition
-        Friend Sub New(op As FilterComparisionOperator, value As Object)
-            ComparisionOperator = op
-            CompareValue = value
+        Private ReadOnly m_wanted As String
+        Friend Sub New(value As Object)
+            m_wanted = If(value, "").ToString()
         End Sub
-        Public ReadOnly Property ComparisionOperator As FilterComparisionOperator
-        Public ReadOnly Property CompareValue As Object
 
-        ''' <summary>Text comparisons ignore case.</summary>
+        ''' <summary>Contains, ignoring case.</summary>
         Friend Function Matches(value As Object) As Boolean
             Dim text = If(value Is Nothing OrElse value Is DBNull.Value, "", value.ToString())
-            Dim wanted = If(CompareValue, "").ToString()
-            If ComparisionOperator = FilterComparisionOperator.Contains Then Return text.IndexOf(wanted, StringComparison.CurrentCultureIgnoreCase) >= 0
-            Return String.Equals(text, wanted, StringComparison.CurrentCultureIgnoreCase)
+            Return text.IndexOf(m_wanted, StringComparison.CurrentCultureIgnoreCase) >= 0
         End Function
     End Class
 
@@ -409,7 +392,7 @@ Namespace Win.UltraWinGrid
             m_band = band
         End Sub
         Public Overloads Function Add(op As FilterComparisionOperator, value As Object) As FilterCondition
-            Dim c As New FilterCondition(op, value)
+            Dim c As New FilterCondition(value)
             Add(c)
             m_band.Layout.Grid.RefreshRows()
             Return c
@@ -484,12 +467,6 @@ Namespace Win.UltraWinGrid
             Set(value As Object)
                 Row.SetCellValue(Column, value)
             End Set
-        End Property
-
-        Public ReadOnly Property Text As String
-            Get
-                Return Row.GetCellText(Column)
-            End Get
         End Property
 
         Public ReadOnly Property IsInEditMode As Boolean
@@ -602,11 +579,6 @@ Namespace Win.UltraWinGrid
         Public Function GetFilteredInNonGroupByRows() As UltraGridRow()
             Return CType(m_grid.ShownRows.Clone(), UltraGridRow())
         End Function
-        Public ReadOnly Property Count As Integer
-            Get
-                Return m_grid.ShownRows.Length
-            End Get
-        End Property
     End Class
 
     Public Class InitializeLayoutEventArgs
@@ -619,12 +591,10 @@ Namespace Win.UltraWinGrid
 
     Public Class InitializeRowEventArgs
         Inherits EventArgs
-        Friend Sub New(row As UltraGridRow, reInitialize As Boolean)
+        Friend Sub New(row As UltraGridRow)
             Me.Row = row
-            Me.ReInitialize = reInitialize
         End Sub
         Public ReadOnly Property Row As UltraGridRow
-        Public ReadOnly Property ReInitialize As Boolean
     End Class
 
     Public Class DoubleClickRowEventArgs

@@ -26,7 +26,6 @@ Public Class TdsSession
             Do
                 Dim type As Byte, status As Byte
                 Dim msg = ReadMessage(type, status)
-                If msg Is Nothing Then Exit Do
                 If s_trace Then Console.WriteLine("<- type 0x" & type.ToString("X2") & " status " & status & " len " & msg.Length & ": " & BitConverter.ToString(msg, 0, Math.Min(msg.Length, 96)))
                 If (status And &H8) <> 0 AndAlso m_engine IsNot Nothing Then m_engine.ResetConnection()
                 Select Case type
@@ -60,25 +59,15 @@ Public Class TdsSession
         Dim ms As New MemoryStream()
         Dim header(7) As Byte
         Do
-            If Not ReadExact(header, 8) Then Return Nothing
+            m_stream.ReadExactly(header, 0, 8)
             type = header(0)
             status = header(1)
             Dim length = (CInt(header(2)) << 8) Or header(3)
             Dim body(length - 9) As Byte
-            If length > 8 AndAlso Not ReadExact(body, length - 8) Then Return Nothing
+            m_stream.ReadExactly(body, 0, length - 8)
             ms.Write(body, 0, length - 8)
         Loop Until (status And 1) <> 0
         Return ms.ToArray()
-    End Function
-
-    Private Function ReadExact(buffer As Byte(), count As Integer) As Boolean
-        Dim got = 0
-        While got < count
-            Dim n = m_stream.Read(buffer, got, count - got)
-            If n <= 0 Then Return False
-            got += n
-        End While
-        Return True
     End Function
 
     Private Sub Send(w As TokenWriter, Optional type As Byte = 4)

@@ -349,21 +349,14 @@ Public Class TdsReader
         Public Shared Function Read(r As TdsReader) As TypeInfo
             Dim ti As New TypeInfo With {.Type = r.Byte1()}
             Select Case ti.Type
-                Case &H30, &H32, &H34, &H38, &H7F, &H3A, &H3B, &H3C, &H3D, &H3E, &H7A, &H1F, &H28
                 Case &H24, &H26, &H68, &H6D, &H6E, &H6F
                     ti.MaxLen = r.Byte1()
-                Case &H6A, &H6C
+                Case &H6C
                     ti.MaxLen = r.Byte1() : ti.Precision = r.Byte1() : ti.Scale = r.Byte1()
-                Case &H29, &H2A, &H2B
-                    ti.Scale = r.Byte1()
-                Case &HA5, &HAD
+                Case &HA5
                     ti.MaxLen = r.U16()
-                Case &HA7, &HAF, &HE7, &HEF
+                Case &HE7
                     ti.MaxLen = r.U16() : r.Take(5)
-                Case &H23, &H63
-                    ti.MaxLen = r.Int32() : r.Take(5)
-                Case &H22
-                    ti.MaxLen = r.Int32()
                 Case Else
                     Throw New SqlErrorException(8016, "The stand-in does not support parameter data type 0x" & ti.Type.ToString("X2") & ".")
             End Select
@@ -374,21 +367,21 @@ Public Class TdsReader
     Private Function Fixed(type As Byte, len As Integer) As Object
         Dim b = Take(len)
         Select Case type
-            Case &H30, &H32, &H34, &H38, &H7F, &H26, &H68
+            Case &H26, &H68
                 Select Case len
                     Case 1 : Return CLng(b(0))
                     Case 2 : Return CLng(BitConverter.ToInt16(b, 0))
                     Case 4 : Return CLng(BitConverter.ToInt32(b, 0))
                     Case Else : Return BitConverter.ToInt64(b, 0)
                 End Select
-            Case &H3B, &H3E, &H6D
+            Case &H6D
                 If len = 4 Then Return CDbl(BitConverter.ToSingle(b, 0))
                 Return BitConverter.ToDouble(b, 0)
-            Case &H3C, &H7A, &H6E
+            Case &H6E
                 If len = 4 Then Return BitConverter.ToInt32(b, 0) / 10000.0
                 Dim raw = (CLng(BitConverter.ToInt32(b, 0)) << 32) Or CLng(BitConverter.ToUInt32(b, 4))
                 Return CDbl(CDec(raw) / 10000D)
-            Case &H3D, &H3A, &H6F
+            Case &H6F
                 Dim d As DateTime
                 If len = 4 Then
                     d = New DateTime(1900, 1, 1).AddDays(BitConverter.ToUInt16(b, 0)).AddMinutes(BitConverter.ToUInt16(b, 2))
@@ -404,16 +397,11 @@ Public Class TdsReader
 
     Public Function Value(ti As TypeInfo) As Object
         Select Case ti.Type
-            Case &H1F : Return DBNull.Value
-            Case &H30, &H32 : Return Fixed(ti.Type, 1)
-            Case &H34 : Return Fixed(ti.Type, 2)
-            Case &H38, &H3B, &H3A, &H7A : Return Fixed(ti.Type, 4)
-            Case &H7F, &H3E, &H3C, &H3D : Return Fixed(ti.Type, 8)
             Case &H24, &H26, &H68, &H6D, &H6E, &H6F
                 Dim len = Byte1()
                 If len = 0 Then Return DBNull.Value
                 Return Fixed(ti.Type, len)
-            Case &H6A, &H6C
+            Case &H6C
                 Dim len = Byte1()
                 If len = 0 Then Return DBNull.Value
                 Dim sign = Byte1()
@@ -421,27 +409,7 @@ Public Class TdsReader
                 Dim big As New BigInteger(mag.Concat(New Byte() {0}).ToArray())
                 Dim d = CDbl(big) / Math.Pow(10, ti.Scale)
                 Return If(sign = 0, -d, d)
-            Case &H28, &H29, &H2A, &H2B
-                Dim len = Byte1()
-                If len = 0 Then Return DBNull.Value
-                Dim b = Take(len)
-                Dim timeLen = If(ti.Scale <= 2, 3, If(ti.Scale <= 4, 4, 5))
-                Dim d As DateTime = DateTime.MinValue
-                Dim p = 0
-                If ti.Type <> &H28 Then
-                    Dim t As Long = 0
-                    For i = timeLen - 1 To 0 Step -1
-                        t = (t << 8) Or b(i)
-                    Next
-                    d = d.AddTicks(t * CLng(Math.Pow(10, 7 - ti.Scale)))
-                    p = timeLen
-                End If
-                If ti.Type <> &H29 Then
-                    Dim days = b(p) Or (CInt(b(p + 1)) << 8) Or (CInt(b(p + 2)) << 16)
-                    d = d.AddDays(days)
-                End If
-                Return DateText(d)
-            Case &HA5, &HAD, &HA7, &HAF, &HE7, &HEF
+            Case &HA5, &HE7
                 Dim bytes As Byte()
                 If ti.MaxLen = &HFFFF Then
                     bytes = ReadPlp()
@@ -451,21 +419,10 @@ Public Class TdsReader
                     bytes = Take(len)
                 End If
                 If bytes Is Nothing Then Return DBNull.Value
-                Return BytesToValue(ti.Type, bytes)
-            Case &H23, &H63, &H22
-                Dim len = Int32()
-                If len = -1 Then Return DBNull.Value
-                Return BytesToValue(ti.Type, Take(len))
+                If ti.Type = &HE7 Then Return Encoding.Unicode.GetString(bytes)
+                Return bytes
         End Select
         Return DBNull.Value
-    End Function
-
-    Private Shared Function BytesToValue(type As Byte, bytes As Byte()) As Object
-        Select Case type
-            Case &HE7, &HEF, &H63 : Return Encoding.Unicode.GetString(bytes)
-            Case &HA7, &HAF, &H23 : Return Encoding.Latin1.GetString(bytes)
-            Case Else : Return bytes
-        End Select
     End Function
 
     Private Function ReadPlp() As Byte()

@@ -50,7 +50,6 @@ Public Module Catalogs
                 End Using
             End Using
         Catch
-            SqliteConnection.ClearAllPools()
             For Each f In {path, path & "-wal", path & "-shm"}
                 If File.Exists(f) Then File.Delete(f)
             Next
@@ -62,15 +61,11 @@ Public Module Catalogs
         Dim conn As New SqliteConnection("Data Source=" & path & ";Default Timeout=30;Pooling=False")
         conn.Open()
         conn.CreateFunction("NEWID", Function() Guid.NewGuid().ToString("D").ToUpperInvariant(), False)
-        conn.CreateFunction("GETDATE", Function() DateText(DateTime.Now), False)
         conn.CreateFunction("rv_next", Function() RowVersion(), False)
         conn.CreateFunction("OBJECT_ID", Function(n As String) If(n Is Nothing, Nothing, ObjectId(n)), True)
         conn.CreateFunction("LEN", Function(s As Object) If(s Is Nothing OrElse TypeOf s Is DBNull, CType(Nothing, Long?), CLng(Convert.ToString(s, Inv).TrimEnd(" "c).Length)), True)
         conn.CreateFunction("like", Function(pattern As String, value As String) SqlLike(pattern, value, Nothing), True)
         conn.CreateFunction("like", Function(pattern As String, value As String, escape As String) SqlLike(pattern, value, escape), True)
-        conn.CreateFunction("YEAR", Function(v As Object) DatePart(v, 0), True)
-        conn.CreateFunction("MONTH", Function(v As Object) DatePart(v, 1), True)
-        conn.CreateFunction("DAY", Function(v As Object) DatePart(v, 2), True)
         Using cmd = conn.CreateCommand()
             cmd.CommandText = "PRAGMA busy_timeout=30000;"
             cmd.ExecuteNonQuery()
@@ -100,13 +95,6 @@ Public Module Catalogs
         End While
         sb.Append("$")
         Return Regex.IsMatch(value, sb.ToString(), RegexOptions.IgnoreCase Or RegexOptions.Singleline Or RegexOptions.CultureInvariant)
-    End Function
-
-    Private Function DatePart(v As Object, part As Integer) As Long?
-        If v Is Nothing OrElse TypeOf v Is DBNull Then Return Nothing
-        Dim d = ToDate(v)
-        If d Is Nothing Then Return Nothing
-        Return If(part = 0, d.Value.Year, If(part = 1, d.Value.Month, d.Value.Day))
     End Function
 
     Public Function ObjectId(name As String) As String

@@ -372,8 +372,6 @@ Public Class SqlEngine
                 Select Case text.ToLowerInvariant()
                     Case "newid()"
                         c.DefaultSql = "(NEWID())" : c.DefaultText = "(newid())"
-                    Case "getdate()"
-                        c.DefaultSql = "(GETDATE())" : c.DefaultText = "(getdate())"
                     Case Else
                         c.DefaultSql = "(" & text & ")"
                         c.DefaultText = If(text.StartsWith("'"), "(" & text & ")", "((" & text & "))")

@@ -91,16 +91,9 @@ Public Class SqlEngine
             End If
             Return New StatementResult()
         End If
-        If first.IsWord("BEGIN") AndAlso st.Count > 1 AndAlso st(1).IsWord("TRAN", "TRANSACTION") Then
-            BeginTran(-1)
-            Return New StatementResult()
-        End If
-        If first.IsWord("COMMIT") Then CommitTran() : Return New StatementResult()
-        If first.IsWord("ROLLBACK") Then RollbackTran() : Return New StatementResult()
         If first.IsWord("CREATE") AndAlso st.Count > 2 AndAlso st(1).IsWord("TABLE") Then CreateTable(st) : Return New StatementResult()
         If first.IsWord("ALTER") AndAlso st.Count > 2 AndAlso st(1).IsWord("TABLE") Then AlterTable(st) : Return New StatementResult()
-        If first.IsWord("SELECT") AndAlso (st.Count = 2 AndAlso st(1).Kind = TokKind.Var AndAlso st(1).Text.Equals("@@IDENTITY", StringComparison.OrdinalIgnoreCase) OrElse
-                                          st.Count = 4 AndAlso st(1).IsWord("SCOPE_IDENTITY")) Then
+        If first.IsWord("SELECT") AndAlso st.Count = 2 AndAlso st(1).Kind = TokKind.Var AndAlso st(1).Text.Equals("@@IDENTITY", StringComparison.OrdinalIgnoreCase) Then
             Dim r As New StatementResult With {.HasCount = True, .Count = 1, .CurCmd = &HC1}
             r.Columns = New List(Of ColumnInfo) From {New ColumnInfo With {.Name = "", .Kind = "decimal", .Precision = 38, .Scale = 0}}
             r.Rows.Add(New Object() {m_lastIdentity})

@@ -1,6 +1,6 @@
 ' SQL Server stand-in: T-SQL tokens and the rewrite of the T-SQL this program sends into SQLite SQL
-' (TOP n -> LIMIT n, ISNULL -> IFNULL, CAST/CONVERT to SQL Server types, dbo. prefixes, N'' literals,
-' catalog views INFORMATION_SCHEMA.* / sys.* -> the stand-in's own views, WITH (NOLOCK) dropped).
+' (TOP n -> LIMIT n, ISNULL -> IFNULL, CAST to SQL Server types, dbo. prefixes, N'' literals,
+' catalog views INFORMATION_SCHEMA.* / sys.* -> the stand-in's own views).
 Imports System.Text
 
 Public Enum TokKind
@@ -119,7 +119,7 @@ Public Module SqlText
         Return toks
     End Function
 
-    ''' <summary>Splits a batch into statements at semicolons and before a trailing SELECT @@IDENTITY.</summary>
+    ''' <summary>Splits a batch into statements at semicolons.</summary>
     Public Function SplitStatements(toks As List(Of Tok)) As List(Of List(Of Tok))
         Dim result As New List(Of List(Of Tok))
         Dim cur As New List(Of Tok)
@@ -132,11 +132,6 @@ Public Module SqlText
                 If cur.Count > 0 Then result.Add(cur)
                 cur = New List(Of Tok)
                 Continue For
-            End If
-            If depth = 0 AndAlso cur.Count > 0 AndAlso t.IsWord("SELECT") AndAlso i + 1 < toks.Count AndAlso
-                (toks(i + 1).Kind = TokKind.Var OrElse toks(i + 1).IsWord("SCOPE_IDENTITY")) Then
-                result.Add(cur)
-                cur = New List(Of Tok)
             End If
             cur.Add(t)
         Next
@@ -237,36 +232,21 @@ Public Module SqlText
                     i += 3 : Continue While
                 End If
             End If
-            If t.IsWord("WITH") AndAlso nxt IsNot Nothing AndAlso nxt.IsOp("(") AndAlso i + 2 < src.Count AndAlso src(i + 2).IsWord("NOLOCK") Then
-                i = MatchParen(src, i + 1) + 1 : Continue While
-            End If
             If t.IsWord("ISNULL") Then
                 out.Add(New Tok(TokKind.Word, "IFNULL")) : i += 1 : Continue While
             End If
-            If t.IsWord("CAST", "CONVERT") AndAlso nxt IsNot Nothing AndAlso nxt.IsOp("(") Then
+            If t.IsWord("CAST") AndAlso nxt IsNot Nothing AndAlso nxt.IsOp("(") Then
                 Dim close = MatchParen(src, i + 1)
                 Dim inner = src.GetRange(i + 2, close - i - 2)
-                Dim expr As List(Of Tok), typ As List(Of Tok)
-                If t.IsWord("CAST") Then
-                    Dim asAt = -1, depth = 0
-                    For j = 0 To inner.Count - 1
-                        If inner(j).IsOp("(") Then depth += 1
-                        If inner(j).IsOp(")") Then depth -= 1
-                        If depth = 0 AndAlso inner(j).IsWord("AS") Then asAt = j
-                    Next
-                    If asAt < 0 Then Throw New SqlErrorException(102, "Incorrect syntax near 'CAST'.")
-                    expr = inner.GetRange(0, asAt)
-                    typ = inner.GetRange(asAt + 1, inner.Count - asAt - 1)
-                Else
-                    Dim parts = SplitCommas(inner)
-                    typ = parts(0)
-                    expr = parts(1)
-                End If
-                out.AddRange(CastTo(Rewrite(expr), typ(0).Name.ToLowerInvariant()))
+                Dim asAt = -1, depth = 0
+                For j = 0 To inner.Count - 1
+                    If inner(j).IsOp("(") Then depth += 1
+                    If inner(j).IsOp(")") Then depth -= 1
+                    If depth = 0 AndAlso inner(j).IsWord("AS") Then asAt = j
+                Next
+                If asAt < 0 Then Throw New SqlErrorException(102, "Incorrect syntax near 'CAST'.")
+                out.AddRange(CastTo(Rewrite(inner.GetRange(0, asAt)), inner(asAt + 1).Name.ToLowerInvariant()))
                 i = close + 1 : Continue While
-            End If
-            If t.IsOp("+") AndAlso ((out.Count > 0 AndAlso out(out.Count - 1).Kind = TokKind.Str) OrElse (nxt IsNot Nothing AndAlso nxt.Kind = TokKind.Str)) Then
-                out.Add(New Tok(TokKind.Op, "||")) : i += 1 : Continue While
             End If
             out.Add(t)
             i += 1

@@ -257,14 +257,13 @@ Public Class TdsSession
         Try
             Select Case request
                 Case 5 ' begin
-                    BeginTran(w)
+                    Dim id = Threading.Interlocked.Increment(s_txCounter)
+                    m_engine.BeginTran(id)
+                    w.EnvChangeBytes(8, BitConverter.GetBytes(id), New Byte() {})
                 Case 7, 8 ' commit, rollback
-                    r.UnicodeString(r.Byte1())
-                    Dim flags = If(r.AtEnd, CByte(0), r.Byte1())
                     Dim old = m_engine.TransactionDescriptor
                     If request = 7 Then m_engine.CommitTran() Else m_engine.RollbackTran()
                     w.EnvChangeBytes(If(request = 7, CByte(9), CByte(10)), New Byte() {}, BitConverter.GetBytes(old))
-                    If (flags And 1) <> 0 Then BeginTran(w)
                 Case Else ' save point, DTC requests: nothing to do
             End Select
             w.Done(&HFD, 0, 0)
@@ -273,11 +272,5 @@ Public Class TdsSession
             w.Done(&HFD, &H2, 0)
         End Try
         Send(w)
-    End Sub
-
-    Private Sub BeginTran(w As TokenWriter)
-        Dim id = Threading.Interlocked.Increment(s_txCounter)
-        m_engine.BeginTran(id)
-        w.EnvChangeBytes(8, BitConverter.GetBytes(id), New Byte() {})
     End Sub
 End Class

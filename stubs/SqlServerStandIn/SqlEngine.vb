@@ -304,6 +304,14 @@ Public Class SqlEngine
         End Using
     End Function
 
+    Private Function ColumnExists(table As String, col As String) As Boolean
+        Using cmd = NewCommand("SELECT COUNT(*) FROM __columns WHERE tbl = @t AND col = @c")
+            cmd.Parameters.AddWithValue("@t", table)
+            cmd.Parameters.AddWithValue("@c", col)
+            Return CLng(cmd.ExecuteScalar()) > 0
+        End Using
+    End Function
+
     Private Sub Exec(sql As String, ParamArray args As Object())
         Using cmd = NewCommand(sql)
             For i = 0 To args.Length - 1
@@ -470,21 +478,17 @@ Public Class SqlEngine
     Private Sub AlterTable(st As List(Of Tok))
         Dim table = TableName(st, 2)
         Dim at = If(st(3).IsOp("."), 5, 3)
-        If Not TableExists(table) Then Throw New SqlErrorException(4902, "Cannot find the object """ & table & """ because it does not exist or you do not have permissions.")
         Dim canonical As String
         Using cmd = NewCommand("SELECT name FROM sqlite_master WHERE type = 'table' AND name = @t COLLATE NOCASE")
             cmd.Parameters.AddWithValue("@t", table)
             canonical = CStr(cmd.ExecuteScalar())
         End Using
+        If canonical Is Nothing Then Throw New SqlErrorException(4902, "Cannot find the object """ & table & """ because it does not exist or you do not have permissions.")
         If st(at).IsWord("ADD") Then
             For Each part In SplitCommas(st.GetRange(at + 1, st.Count - at - 1))
                 Dim c = ParseColumn(part, False)
                 If c.Identity OrElse c.PrimaryKey Then Throw New SqlErrorException(50000, "The stand-in cannot add IDENTITY or PRIMARY KEY columns to an existing table.")
-                Using cmd = NewCommand("SELECT COUNT(*) FROM __columns WHERE tbl = @t AND col = @c")
-                    cmd.Parameters.AddWithValue("@t", canonical)
-                    cmd.Parameters.AddWithValue("@c", c.Name)
-                    If CLng(cmd.ExecuteScalar()) > 0 Then Throw New SqlErrorException(2705, "Column names in each table must be unique. Column name '" & c.Name & "' in table '" & canonical & "' is specified more than once.")
-                End Using
+                If ColumnExists(canonical, c.Name) Then Throw New SqlErrorException(2705, "Column names in each table must be unique. Column name '" & c.Name & "' in table '" & canonical & "' is specified more than once.")
                 Dim d = "ALTER TABLE [" & canonical & "] ADD COLUMN [" & c.Name & "] " & SqliteType(c)
                 If Not c.Nullable Then d &= " NOT NULL"
                 If c.DefaultSql IsNot Nothing Then d &= " DEFAULT " & c.DefaultSql
@@ -506,13 +510,7 @@ Public Class SqlEngine
             Next
         ElseIf st(at).IsWord("ALTER") AndAlso st(at + 1).IsWord("COLUMN") Then
             Dim c = ParseColumn(st.GetRange(at + 2, st.Count - at - 2), True)
-            Dim found As Boolean
-            Using cmd = NewCommand("SELECT COUNT(*) FROM __columns WHERE tbl = @t AND col = @c")
-                cmd.Parameters.AddWithValue("@t", canonical)
-                cmd.Parameters.AddWithValue("@c", c.Name)
-                found = CLng(cmd.ExecuteScalar()) > 0
-            End Using
-            If Not found Then Throw New SqlErrorException(4924, "ALTER TABLE ALTER COLUMN failed because column '" & c.Name & "' does not exist in table '" & canonical & "'.")
+            If Not ColumnExists(canonical, c.Name) Then Throw New SqlErrorException(4924, "ALTER TABLE ALTER COLUMN failed because column '" & c.Name & "' does not exist in table '" & canonical & "'.")
             If Not c.Nullable Then
                 Using cmd = NewCommand("SELECT COUNT(*) FROM [" & canonical & "] WHERE [" & c.Name & "] IS NULL")
                     If CLng(cmd.ExecuteScalar()) > 0 Then Throw New SqlErrorException(515, "Cannot insert the value NULL into column '" & c.Name & "', table '" & canonical & "'; column does not allow nulls. UPDATE fails.")

@@ -114,7 +114,7 @@ Public Class SqlEngine
                 Next
             End If
         End If
-        Dim result = Run(Translate(st), st, params, first.IsWord("INSERT", "UPDATE", "DELETE"))
+        Dim result = Run(Translate(st), st, params)
         If identityColumn IsNot Nothing AndAlso result.Count > 0 Then
             Using cmd = NewCommand("SELECT last_insert_rowid()")
                 m_lastIdentity = cmd.ExecuteScalar()
@@ -130,7 +130,7 @@ Public Class SqlEngine
         Return cmd
     End Function
 
-    Private Function Run(sql As String, st As List(Of Tok), params As Dictionary(Of String, Object), isDml As Boolean) As StatementResult
+    Private Function Run(sql As String, st As List(Of Tok), params As Dictionary(Of String, Object)) As StatementResult
         Using cmd = NewCommand(sql)
             Dim bound As New HashSet(Of String)(StringComparer.Ordinal)
             For Each t In st
@@ -173,7 +173,7 @@ Public Class SqlEngine
                     result.CurCmd = &HC1
                 Else
                     result.Count = Math.Max(0, rdr.RecordsAffected)
-                    result.HasCount = isDml
+                    result.HasCount = result.CurCmd <> 0
                 End If
             End Using
             Return result

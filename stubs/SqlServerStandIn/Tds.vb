@@ -241,13 +241,7 @@ Public Class TokenWriter
                 End If
                 Byte1(16) : Bytes(g.ToByteArray())
             Case "timestamp", "varbinary"
-                If Not TypeOf v Is Byte() Then
-                    If TypeOf v Is Long AndAlso c.Kind = "timestamp" Then
-                        Dim b = BitConverter.GetBytes(CLng(v)) : Array.Reverse(b) : v = b
-                    Else
-                        UShortLE(&HFFFF) : Return
-                    End If
-                End If
+                If Not TypeOf v Is Byte() Then UShortLE(&HFFFF) : Return
                 Dim bytes = CType(v, Byte())
                 If c.Size < 0 AndAlso c.Kind = "varbinary" Then Plp(bytes) : Return
                 UShortLE(bytes.Length) : Me.Bytes(bytes)

@@ -21,8 +21,7 @@ Public Module Catalogs
         "dflt AS COLUMN_DEFAULT, nullable_yn AS IS_NULLABLE, data_type AS DATA_TYPE, max_len AS CHARACTER_MAXIMUM_LENGTH FROM __columns;" &
         "CREATE VIEW __sys_columns AS SELECT lower(tbl) AS object_id, col AS name, ord AS column_id, prec AS precision, scale AS scale, " &
         "is_nullable AS is_nullable, is_identity AS is_identity FROM __columns;" &
-        "CREATE VIEW __sys_indexes AS SELECT lower(tbl) AS object_id, 1 AS index_id, 1 AS is_primary_key FROM __columns WHERE is_pk = 1 GROUP BY lower(tbl);" &
-        "CREATE VIEW __sys_tables AS SELECT lower(name) AS object_id, name AS name FROM __is_tables;"
+        "CREATE VIEW __sys_indexes AS SELECT lower(tbl) AS object_id, 1 AS index_id, 1 AS is_primary_key FROM __columns WHERE is_pk = 1 GROUP BY lower(tbl);"
 
     Public Function Open(name As String) As SqliteConnection
         Dim safe = Regex.Replace(name, "[^A-Za-z0-9_.-]", "_")
@@ -50,7 +49,6 @@ Public Module Catalogs
                 End Using
             End Using
         Catch
-            SqliteConnection.ClearAllPools()
             For Each f In {path, path & "-wal", path & "-shm"}
                 If File.Exists(f) Then File.Delete(f)
             Next
@@ -62,15 +60,11 @@ Public Module Catalogs
         Dim conn As New SqliteConnection("Data Source=" & path & ";Default Timeout=30;Pooling=False")
         conn.Open()
         conn.CreateFunction("NEWID", Function() Guid.NewGuid().ToString("D").ToUpperInvariant(), False)
-        conn.CreateFunction("GETDATE", Function() DateText(DateTime.Now), False)
         conn.CreateFunction("rv_next", Function() RowVersion(), False)
         conn.CreateFunction("OBJECT_ID", Function(n As String) If(n Is Nothing, Nothing, ObjectId(n)), True)
         conn.CreateFunction("LEN", Function(s As Object) If(s Is Nothing OrElse TypeOf s Is DBNull, CType(Nothing, Long?), CLng(Convert.ToString(s, Inv).TrimEnd(" "c).Length)), True)
         conn.CreateFunction("like", Function(pattern As String, value As String) SqlLike(pattern, value, Nothing), True)
         conn.CreateFunction("like", Function(pattern As String, value As String, escape As String) SqlLike(pattern, value, escape), True)
-        conn.CreateFunction("YEAR", Function(v As Object) DatePart(v, 0), True)
-        conn.CreateFunction("MONTH", Function(v As Object) DatePart(v, 1), True)
-        conn.CreateFunction("DAY", Function(v As Object) DatePart(v, 2), True)
         Using cmd = conn.CreateCommand()
             cmd.CommandText = "PRAGMA busy_timeout=30000;"
             cmd.ExecuteNonQuery()
@@ -100,13 +94,6 @@ Public Module Catalogs
         End While
         sb.Append("$")
         Return Regex.IsMatch(value, sb.ToString(), RegexOptions.IgnoreCase Or RegexOptions.Singleline Or RegexOptions.CultureInvariant)
-    End Function
-
-    Private Function DatePart(v As Object, part As Integer) As Long?
-        If v Is Nothing OrElse TypeOf v Is DBNull Then Return Nothing
-        Dim d = ToDate(v)
-        If d Is Nothing Then Return Nothing
-        Return If(part = 0, d.Value.Year, If(part = 1, d.Value.Month, d.Value.Day))
     End Function
 
     Public Function ObjectId(name As String) As String

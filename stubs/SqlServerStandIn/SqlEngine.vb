@@ -91,16 +91,9 @@ Public Class SqlEngine
             End If
             Return New StatementResult()
         End If
-        If first.IsWord("BEGIN") AndAlso st.Count > 1 AndAlso st(1).IsWord("TRAN", "TRANSACTION") Then
-            BeginTran(-1)
-            Return New StatementResult()
-        End If
-        If first.IsWord("COMMIT") Then CommitTran() : Return New StatementResult()
-        If first.IsWord("ROLLBACK") Then RollbackTran() : Return New StatementResult()
         If first.IsWord("CREATE") AndAlso st.Count > 2 AndAlso st(1).IsWord("TABLE") Then CreateTable(st) : Return New StatementResult()
         If first.IsWord("ALTER") AndAlso st.Count > 2 AndAlso st(1).IsWord("TABLE") Then AlterTable(st) : Return New StatementResult()
-        If first.IsWord("SELECT") AndAlso (st.Count = 2 AndAlso st(1).Kind = TokKind.Var AndAlso st(1).Text.Equals("@@IDENTITY", StringComparison.OrdinalIgnoreCase) OrElse
-                                          st.Count = 4 AndAlso st(1).IsWord("SCOPE_IDENTITY")) Then
+        If first.IsWord("SELECT") AndAlso st.Count = 2 AndAlso st(1).Kind = TokKind.Var AndAlso st(1).Text.Equals("@@IDENTITY", StringComparison.OrdinalIgnoreCase) Then
             Dim r As New StatementResult With {.HasCount = True, .Count = 1, .CurCmd = &HC1}
             r.Columns = New List(Of ColumnInfo) From {New ColumnInfo With {.Name = "", .Kind = "decimal", .Precision = 38, .Scale = 0}}
             r.Rows.Add(New Object() {m_lastIdentity})
@@ -121,7 +114,7 @@ Public Class SqlEngine
                 Next
             End If
         End If
-        Dim result = Run(Translate(st), st, params, first.IsWord("INSERT", "UPDATE", "DELETE"))
+        Dim result = Run(Translate(st), st, params)
         If identityColumn IsNot Nothing AndAlso result.Count > 0 Then
             Using cmd = NewCommand("SELECT last_insert_rowid()")
                 m_lastIdentity = cmd.ExecuteScalar()
@@ -137,7 +130,7 @@ Public Class SqlEngine
         Return cmd
     End Function
 
-    Private Function Run(sql As String, st As List(Of Tok), params As Dictionary(Of String, Object), isDml As Boolean) As StatementResult
+    Private Function Run(sql As String, st As List(Of Tok), params As Dictionary(Of String, Object)) As StatementResult
         Using cmd = NewCommand(sql)
             Dim bound As New HashSet(Of String)(StringComparer.Ordinal)
             For Each t In st
@@ -180,7 +173,7 @@ Public Class SqlEngine
                     result.CurCmd = &HC1
                 Else
                     result.Count = Math.Max(0, rdr.RecordsAffected)
-                    result.HasCount = isDml
+                    result.HasCount = result.CurCmd <> 0
                 End If
             End Using
             Return result
@@ -311,6 +304,14 @@ Public Class SqlEngine
         End Using
     End Function
 
+    Private Function ColumnExists(table As String, col As String) As Boolean
+        Using cmd = NewCommand("SELECT COUNT(*) FROM __columns WHERE tbl = @t AND col = @c")
+            cmd.Parameters.AddWithValue("@t", table)
+            cmd.Parameters.AddWithValue("@c", col)
+            Return CLng(cmd.ExecuteScalar()) > 0
+        End Using
+    End Function
+
     Private Sub Exec(sql As String, ParamArray args As Object())
         Using cmd = NewCommand(sql)
             For i = 0 To args.Length - 1
@@ -372,8 +373,6 @@ Public Class SqlEngine
                 Select Case text.ToLowerInvariant()
                     Case "newid()"
                         c.DefaultSql = "(NEWID())" : c.DefaultText = "(newid())"
-                    Case "getdate()"
-                        c.DefaultSql = "(GETDATE())" : c.DefaultText = "(getdate())"
                     Case Else
                         c.DefaultSql = "(" & text & ")"
                         c.DefaultText = If(text.StartsWith("'"), "(" & text & ")", "((" & text & "))")
@@ -479,21 +478,17 @@ Public Class SqlEngine
     Private Sub AlterTable(st As List(Of Tok))
         Dim table = TableName(st, 2)
         Dim at = If(st(3).IsOp("."), 5, 3)
-        If Not TableExists(table) Then Throw New SqlErrorException(4902, "Cannot find the object """ & table & """ because it does not exist or you do not have permissions.")
         Dim canonical As String
         Using cmd = NewCommand("SELECT name FROM sqlite_master WHERE type = 'table' AND name = @t COLLATE NOCASE")
             cmd.Parameters.AddWithValue("@t", table)
             canonical = CStr(cmd.ExecuteScalar())
         End Using
+        If canonical Is Nothing Then Throw New SqlErrorException(4902, "Cannot find the object """ & table & """ because it does not exist or you do not have permissions.")
         If st(at).IsWord("ADD") Then
             For Each part In SplitCommas(st.GetRange(at + 1, st.Count - at - 1))
                 Dim c = ParseColumn(part, False)
                 If c.Identity OrElse c.PrimaryKey Then Throw New SqlErrorException(50000, "The stand-in cannot add IDENTITY or PRIMARY KEY columns to an existing table.")
-                Using cmd = NewCommand("SELECT COUNT(*) FROM __columns WHERE tbl = @t AND col = @c")
-                    cmd.Parameters.AddWithValue("@t", canonical)
-                    cmd.Parameters.AddWithValue("@c", c.Name)
-                    If CLng(cmd.ExecuteScalar()) > 0 Then Throw New SqlErrorException(2705, "Column names in each table must be unique. Column name '" & c.Name & "' in table '" & canonical & "' is specified more than once.")
-                End Using
+                If ColumnExists(canonical, c.Name) Then Throw New SqlErrorException(2705, "Column names in each table must be unique. Column name '" & c.Name & "' in table '" & canonical & "' is specified more than once.")
                 Dim d = "ALTER TABLE [" & canonical & "] ADD COLUMN [" & c.Name & "] " & SqliteType(c)
                 If Not c.Nullable Then d &= " NOT NULL"
                 If c.DefaultSql IsNot Nothing Then d &= " DEFAULT " & c.DefaultSql
@@ -515,13 +510,7 @@ Public Class SqlEngine
             Next
         ElseIf st(at).IsWord("ALTER") AndAlso st(at + 1).IsWord("COLUMN") Then
             Dim c = ParseColumn(st.GetRange(at + 2, st.Count - at - 2), True)
-            Dim found As Boolean
-            Using cmd = NewCommand("SELECT COUNT(*) FROM __columns WHERE tbl = @t AND col = @c")
-                cmd.Parameters.AddWithValue("@t", canonical)
-                cmd.Parameters.AddWithValue("@c", c.Name)
-                found = CLng(cmd.ExecuteScalar()) > 0
-            End Using
-            If Not found Then Throw New SqlErrorException(4924, "ALTER TABLE ALTER COLUMN failed because column '" & c.Name & "' does not exist in table '" & canonical & "'.")
+            If Not ColumnExists(canonical, c.Name) Then Throw New SqlErrorException(4924, "ALTER TABLE ALTER COLUMN failed because column '" & c.Name & "' does not exist in table '" & canonical & "'.")
             If Not c.Nullable Then
                 Using cmd = NewCommand("SELECT COUNT(*) FROM [" & canonical & "] WHERE [" & c.Name & "] IS NULL")
                     If CLng(cmd.ExecuteScalar()) > 0 Then Throw New SqlErrorException(515, "Cannot insert the value NULL into column '" & c.Name & "', table '" & canonical & "'; column does not allow nulls. UPDATE fails.")

@@ -20,7 +20,7 @@ Public Class frmXeroCompanyList
         ClientSize = New Size(360, 260)
         MinimizeBox = False
         Dim btnCancel As New Button With {.Text = "Cancel", .DialogResult = DialogResult.Cancel, .Anchor = AnchorStyles.Right Or AnchorStyles.Bottom}
-        Dim pnlButtons As New Panel With {.Dock = DockStyle.Bottom, .Height = 36}
+        Dim pnlButtons As New Panel With {.Dock = DockStyle.Bottom, .Width = ClientSize.Width, .Height = 36}
         btnOK.Location = New Point(ClientSize.Width - 170, 6)
         btnCancel.Location = New Point(ClientSize.Width - 88, 6)
         pnlButtons.Controls.AddRange({btnOK, btnCancel})

@@ -70,17 +70,20 @@ Public Class XeroFormTests
         Dim api As New clsXeroAPI(config, "XeroOAuth20Tokens.json")
         api.ConnectToXero(True).Wait()
         Dim tenant = api.GetOrganisations(api.GetTenants(False).Result).Result.Single(Function(o) o.Name = name).OrganisationID.ToString()
-        Dim id = "", label = ""
+        Dim id = "", label = "", okInside = False
         OnForm(Sub(d, frm)
                    d.InDialog(Of frmXeroCompanyList)(Sub(dlg)
                                                          Dim list = dlg.Controls.OfType(Of ListBox)().Single()
                                                          list.SelectedItem = list.Items.Cast(Of Object)().Single(Function(o) o.Name = name)
-                                                         dlg.AcceptButton.PerformClick()
+                                                         Dim ok = dlg.Controls.OfType(Of Panel)().Single().Controls.OfType(Of Button)().Single(Function(b) b.Text = "OK")
+                                                         okInside = ok.Visible AndAlso dlg.ClientRectangle.Contains(dlg.RectangleToClient(ok.RectangleToScreen(ok.ClientRectangle)))
+                                                         ok.PerformClick()
                                                      End Sub)
                    frm.btnXeroBrowseCompany.PerformClick()
                    d.WaitUntil(Function() frm.txtCompanyID.Text = tenant OrElse d.Messages.Count > 0)
                    id = frm.txtCompanyID.Text : label = frm.lblCompanyName.Text
                End Sub)
+        Assert.True(okInside, "The OK button lies outside the dialog")
         Assert.Equal(tenant, id)
         Assert.Equal(name, label)
         Assert.Equal(tenant, g_AppSettings.XeroOAuth20TenantID)

@@ -27,7 +27,7 @@ namespace Valtatia.Utils.Data
 		/// </param>
 		public static DataTable ReadCsvToDataTable(string strFilePath, bool blnHasHeaderRow = true, string strTableName = "")
 		{
-			using (CsvReader crReader = new CsvReader(strFilePath))
+			using (CsvReader crReader = new CsvReader(strFilePath) { FieldDelimiter = FieldDelimiter })
 			{
 				// The using block disposes the reader after the table is built, which closes the
 				// file.
@@ -51,7 +51,7 @@ namespace Valtatia.Utils.Data
 		/// </param>
 		public static async Task<DataTable> ReadCsvToDataTableAsync(string strFilePath, bool blnHasHeaderRow = true, string strTableName = "")
 		{
-			using (CsvReader crReader = new CsvReader(strFilePath))
+			using (CsvReader crReader = new CsvReader(strFilePath) { FieldDelimiter = FieldDelimiter })
 			{
 				// The await sits inside the using block so the reader stays open until reading
 				// finishes.
@@ -74,7 +74,7 @@ namespace Valtatia.Utils.Data
 		/// </param>
 		public static void WriteDataTableToCsv(DataTable dtTable, string strFilePath, bool blnWriteHeaderRow = true)
 		{
-			using (CsvWriter cwWriter = new CsvWriter(strFilePath))
+			using (CsvWriter cwWriter = new CsvWriter(strFilePath) { FieldDelimiter = FieldDelimiter })
 			{
 				WriteDataTableToCsv(dtTable, cwWriter, blnWriteHeaderRow);
 			}
@@ -95,7 +95,7 @@ namespace Valtatia.Utils.Data
 		/// </param>
 		public static async Task WriteDataTableToCsvAsync(DataTable dtTable, string strFilePath, bool blnWriteHeaderRow = true)
 		{
-			using (CsvWriter cwWriter = new CsvWriter(strFilePath))
+			using (CsvWriter cwWriter = new CsvWriter(strFilePath) { FieldDelimiter = FieldDelimiter })
 			{
 				await WriteDataTableToCsvAsync(dtTable, cwWriter, blnWriteHeaderRow);
 			}
@@ -118,7 +118,7 @@ namespace Valtatia.Utils.Data
 		public static DataTable ReadCsvToDataTable(Stream sStream, bool blnHasHeaderRow = true, string strTableName = "")
 		{
 			// Disposing the reader here also closes the caller's stream.
-			using(CsvReader crReader = new CsvReader(sStream))
+			using(CsvReader crReader = new CsvReader(sStream) { FieldDelimiter = FieldDelimiter })
 			{
 				return ReadCsvToDataTable(crReader, blnHasHeaderRow, strTableName);
 			}
@@ -140,7 +140,7 @@ namespace Valtatia.Utils.Data
 		/// </param>
 		public static async Task<DataTable> ReadCsvToDataTableAsync(Stream sStream, bool blnHasHeaderRow = true, string strTableName = "")
 		{
-			using (CsvReader crReader = new CsvReader(sStream))
+			using (CsvReader crReader = new CsvReader(sStream) { FieldDelimiter = FieldDelimiter })
 			{
 				return await ReadCsvToDataTableAsync(crReader, blnHasHeaderRow, strTableName);
 			}
@@ -162,7 +162,7 @@ namespace Valtatia.Utils.Data
 		public static void WriteDataTableToCsv(DataTable dtTable, Stream sStream, bool blnWriteHeaderRow = true)
 		{
 			// Disposing the writer here flushes and closes the caller's stream.
-			using (CsvWriter cwWriter = new CsvWriter(sStream))
+			using (CsvWriter cwWriter = new CsvWriter(sStream) { FieldDelimiter = FieldDelimiter })
 			{
 				WriteDataTableToCsv(dtTable, cwWriter, blnWriteHeaderRow);
 			}
@@ -183,7 +183,7 @@ namespace Valtatia.Utils.Data
 		/// </param>
 		public static async Task WriteDataTableToCsvAsync(DataTable dtTable, Stream sStream, bool blnWriteHeaderRow = true)
 		{
-			using (CsvWriter cwWriter = new CsvWriter(sStream))
+			using (CsvWriter cwWriter = new CsvWriter(sStream) { FieldDelimiter = FieldDelimiter })
 			{
 				await WriteDataTableToCsvAsync(dtTable, cwWriter, blnWriteHeaderRow);
 			}

@@ -104,6 +104,26 @@ namespace Valtatia.Utils.Tests
 		}
 
 		[Fact]
+		public void DataTableRoundTripsThroughStreamWithCsvFieldDelimiter()
+		{
+			Csv.FieldDelimiter = ';';
+			try
+			{
+				var ms = new MemoryStream();
+				Csv.WriteDataTableToCsv(Sample(), ms);
+				Assert.StartsWith("Name;Note\r\nAnn;\"says", Encoding.UTF8.GetString(ms.ToArray()));
+
+				DataTable t = Csv.ReadCsvToDataTable(new MemoryStream(ms.ToArray()));
+				Assert.Equal(new[] { "Name", "Note" }, new[] { t.Columns[0].ColumnName, t.Columns[1].ColumnName });
+				Assert.Equal(new object[] { "Ann", "says \"hi\", then\r\nleaves" }, t.Rows[0].ItemArray);
+			}
+			finally
+			{
+				Csv.FieldDelimiter = ',';
+			}
+		}
+
+		[Fact]
 		public void ReadingAddsColumnsForWideRowsAndLeavesShortRowsNull()
 		{
 			DataTable t = Csv.ReadCsvToDataTable(new CsvReader(Text("A;B\r\n1;2;3;4\r\n5")) { FieldDelimiter = ';' });

@@ -115,6 +115,16 @@ Public Class StartUpTests
         Assert.Equal({"RMH Utility: Database Connection Successful!", "RMH Utility: Database Connection Failure!"}, messages)
     End Sub
 
+    <Fact>
+    Public Sub ProjectInstaller_BeforeInstall_GivesTheServiceTheQuotedExePathAndTheServiceSwitch()
+        Using installer As New ProjectInstaller()
+            installer.Context = New InstallContext()
+            installer.Context.Parameters("assemblypath") = "C:\Program Files\Valtatia\ValtatiaRMHUtility.exe"
+            GetType(ProjectInstaller).GetMethod("OnBeforeInstall", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(installer, {New Hashtable()})
+            Assert.Equal("""C:\Program Files\Valtatia\ValtatiaRMHUtility.exe"" -s", installer.Context.Parameters("assemblypath"))
+        End Using
+    End Sub
+
     ' The program's settings file is machine-wide; tests that write it put the old one back.
     Private Shared Function KeepSettingsFile() As String
         Directory.CreateDirectory(Path.GetDirectoryName(New FileInfo(clsSettings.SettingsFile).FullName))

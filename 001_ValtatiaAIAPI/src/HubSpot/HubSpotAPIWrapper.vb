@@ -54,6 +54,7 @@ Namespace HubSpot
                 Dim objOAuth As New HubSpotOAuth2(Me.m_acConfig)
 
                 If Me.m_acConfig.PrivateApp Then
+                    Me.m_hcClient.DefaultRequestHeaders.Remove("Authorization")
                     Me.m_hcClient.DefaultRequestHeaders.Add("Authorization", "Bearer " & Me.m_acConfig.AccessToken)
                     ConnectToHubSpot = True
                 Else
@@ -72,6 +73,7 @@ Namespace HubSpot
                     ' When login or refresh yields Nothing, no header is added and the method
                     ' returns False rather than throwing.
                     If Not Me.OAuthKeyService.OAuthResponse Is Nothing Then
+                        Me.m_hcClient.DefaultRequestHeaders.Remove("Authorization")
                         Me.m_hcClient.DefaultRequestHeaders.Add("Authorization", "Bearer " & Me.OAuthKeyService.OAuthResponse.AccessToken)
                         ConnectToHubSpot = True
                     Else

@@ -82,6 +82,7 @@ Public Class WrapperTests
         Dim hs As New HubSpot.HubSpotAPIWrapper(New OAuth2.clsApiConfiguration With {.APIURL = Base, .PrivateApp = False, .ClientId = "hs-" & Id, .ClientSecret = "s",
             .OAuthServer = Base & "/hubspot/oauth/authorize", .TokenURL = Base & "/hubspot/oauth/v1/token", .RedirectUrl = Base & "/apps/oauth-callback"})
         Assert.True(hs.ConnectToHubSpot(True))
+        Assert.True(hs.ConnectToHubSpot(True)) ' logging in again replaces the token
         Assert.Equal(HttpStatusCode.Created, (Await hs.CreateCompany(New With {.properties = New With {.name = "Harbour"}})).StatusCode)
     End Function
 #End Region

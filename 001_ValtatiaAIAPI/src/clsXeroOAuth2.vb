@@ -151,9 +151,9 @@ Public Class clsXeroOAuth2
                             popupWebview.StartPosition = FormStartPosition.CenterParent
                             popupWebview.ShowDialog(wwParent)
 
-                            ' A page whose URL contains "error?" yields no code, leaving the
+                            ' A page whose URL contains "?error=" yields no code, leaving the
                             ' result Nothing.
-                            If Not webView2Control.Source.AbsoluteUri.Contains("error?") Then
+                            If Not webView2Control.Source.AbsoluteUri.Contains("?error=") Then
                                 strAuthenticationCode = ExtractAuthenticationCode(webView2Control.Source)
                             End If
 

@@ -99,6 +99,7 @@ Public Class clsOAuth2
             End Using
             sStream.Close()
         End If
+        wrResponse.Close()
         Return strJSON
     End Function
     Public Function GetRequest(strUrl As String, strAuthToken As String) As String
@@ -129,6 +130,7 @@ Public Class clsOAuth2
                     sStream.Close()
                     Return strResponse
                 End If
+                wrResponse.Close()
             End If
         Next
         Return strResponse
@@ -191,7 +193,7 @@ Public Class clsOAuth2
                             ofWindow.StartPosition = FormStartPosition.CenterParent
                             ofWindow.ShowDialog(wwParent)
                             ' Only the final URL is inspected, after the dialog has closed.
-                            If webview2Control.Source.AbsoluteUri.Contains("error?") = False Then
+                            If webview2Control.Source.AbsoluteUri.Contains("?error=") = False Then
                                 strCode = ExtractAuthenticationCode(webview2Control.Source)
                             End If
                         End Using

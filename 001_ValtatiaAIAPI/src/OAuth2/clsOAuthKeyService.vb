@@ -15,7 +15,7 @@ Public Class clsOAuthKeyService
         Try
             ' The store is scoped by user, domain and assembly, so other assemblies or domains see
             ' separate token files.
-            Dim isoStore As IsolatedStorageFile = IsolatedStorageFile.GetStore(IsolatedStorageScope.User Or IsolatedStorageScope.Domain Or IsolatedStorageScope.Assembly, Nothing, Nothing)
+            Using isoStore As IsolatedStorageFile = IsolatedStorageFile.GetStore(IsolatedStorageScope.User Or IsolatedStorageScope.Domain Or IsolatedStorageScope.Assembly, Nothing, Nothing)
             Using isoStream As New IsolatedStorageFileStream(m_strTokensFile, FileMode.Open, FileAccess.Read, FileShare.Read)
                 Using reader As StreamReader = New StreamReader(isoStream)
                     m_tokens = JsonConvert.DeserializeObject(Of OAuthTokens)(reader.ReadToEnd)
@@ -23,6 +23,7 @@ Public Class clsOAuthKeyService
                 End Using
                 isoStore.Dispose()
                 isoStore.Close()
+            End Using
             End Using
         Catch ex As FileNotFoundException
             ' When the file is missing this goes through the property setter, which writes a file

@@ -198,7 +198,7 @@ Module Program
             Dim strUrl = $"{cfg.OAuthServer}?client_id={cfg.ClientId}&redirect_uri={Web.HttpUtility.UrlEncode(cfg.RedirectUrl)}&scope={cfg.Scope}&state={cfg.State}&response_type=code"
             Dim hrm = Http.GetAsync(strUrl).Result
             Dim strPage = hrm.Content.ReadAsStringAsync().Result
-            Show("by hand: GET " & strUrl, Nothing, hrm.RequestMessage.RequestUri.AbsoluteUri & " holds code '" & Text.RegularExpressions.Regex.Match(strPage, "code=(.*)<").Groups(1).Value & "'")
+            Show("by hand: GET " & strUrl, Nothing, hrm.RequestMessage.RequestUri.AbsoluteUri & " holds code '" & Text.RegularExpressions.Regex.Match(strPage, "code=(.*?)<").Groups(1).Value & "'")
         End If
     End Sub
 End Module

@@ -30,6 +30,7 @@ Public Class clsOAuthLogin 'Класс для авторизации через 
                     ' it.
                     frmLogin.ShowDialog()
                     AuthorizationCode = ExtractSubstring(webB.DocumentText, "code=", "<")
+                    frmLogin.Dispose()
                 End Sub)
         End Using
         Return AuthorizationCode
@@ -49,8 +50,8 @@ Public Class clsOAuthLogin 'Класс для авторизации через 
     End Sub
 
     Private Function ExtractSubstring(input As String, startsWith As String, endsWith As String) As String
-        ' The greedy match runs from the first start marker to the last end marker on that line.
-        Return Text.RegularExpressions.Regex.Match(input, startsWith & "(.*)" & endsWith).Groups(1).Value
+        ' The lazy match runs from the first start marker to the nearest end marker after it.
+        Return Text.RegularExpressions.Regex.Match(input, startsWith & "(.*?)" & endsWith).Groups(1).Value
     End Function
 End Class
 End Namespace

@@ -15,7 +15,7 @@ Public Class ProDocOAuthKeyService
     Private m_tokens As ProDocOAuthTokens = Nothing
     Private Sub ReadFromFile()
         Try
-            Dim storageFile As IsolatedStorageFile = IsolatedStorageFile.GetStore(IsolatedStorageScope.User Or IsolatedStorageScope.Domain Or IsolatedStorageScope.Assembly, Nothing, Nothing)
+            Using storageFile As IsolatedStorageFile = IsolatedStorageFile.GetStore(IsolatedStorageScope.User Or IsolatedStorageScope.Domain Or IsolatedStorageScope.Assembly, Nothing, Nothing)
             ' A missing file raises FileNotFoundException, handled below.
             Using isoStream As New IsolatedStorageFileStream(m_strTokensFile, FileMode.Open, FileAccess.Read, FileShare.Read)
                 Using reader As New IO.StreamReader(isoStream)
@@ -24,6 +24,7 @@ Public Class ProDocOAuthKeyService
                 End Using
                 storageFile.Dispose()
                 storageFile.Close()
+            End Using
             End Using
         Catch ex As IO.FileNotFoundException
 
@@ -88,9 +89,9 @@ Public Class ProDocOAuthKeyService
     Public ReadOnly Property IsExpired As Boolean Implements IProDocOAuthKeyService.IsExpired
         Get
             If m_tokens IsNot Nothing Then
-                ' Allows five minutes past ExpiresAtUtc: tokens expiring at 11:00 report expired
-                ' only after 11:05.
-                If Date.Compare(Date.UtcNow, m_tokens.ExpiresAtUtc.AddMinutes(5)) > 0 Then
+                ' Reports expired five minutes before ExpiresAtUtc: tokens expiring at 11:00 report
+                ' expired after 10:55.
+                If Date.Compare(Date.UtcNow, m_tokens.ExpiresAtUtc.AddMinutes(-5)) > 0 Then
                     Return True
                 Else
                     Return False

@@ -26,6 +26,7 @@ Namespace ProDoc
 		End Sub
 
 		Private Async Function GetAccessToken() As Task(Of ProDocOAuthTokens)
+			m_hcClient.DefaultRequestHeaders.Accept.Clear()
 			m_hcClient.DefaultRequestHeaders.Accept.Add(New MediaTypeWithQualityHeaderValue("application/json"))
 			Dim hrm As HttpResponseMessage
 			Dim strResponse As String
@@ -83,7 +84,7 @@ Namespace ProDoc
 				If hrm.Content IsNot Nothing Then
 					Dim strErrorResponse As String = Await hrm.Content.ReadAsStringAsync
 					Dim objError As Model.APIError = JsonConvert.DeserializeObject(Of Model.APIError)(strErrorResponse)
-					If objError IsNot Nothing Then
+					If objError IsNot Nothing AndAlso objError.errors IsNot Nothing Then
 						' Error descriptions are joined one per line; a non-success body that does
 						' not parse leaves the empty string.
 						For Each m_Error As Model._Error In objError.errors
@@ -91,6 +92,8 @@ Namespace ProDoc
 						Next
 						' Drops the line break after the last description.
 						strResponse = strResponse.TrimEnd(ControlChars.Cr, ControlChars.Lf)
+					ElseIf objError IsNot Nothing Then
+						strResponse = strErrorResponse
 					End If
 				End If
 			End If

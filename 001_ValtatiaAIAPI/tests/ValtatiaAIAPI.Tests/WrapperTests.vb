@@ -160,6 +160,15 @@ Public Class WrapperTests
         Dim ex = Await Assert.ThrowsAsync(Of Exception)(Function() ProDocWrapper("wrong").ConnectToProDoc(True))
         Assert.Equal("Invalid user id or password", ex.Message)
     End Function
+
+    <Fact>
+    Public Async Function ProDoc_TokenUnknownToTheService_GivesErrorText() As Task
+        Dim pd = ProDocWrapper()
+        Dim store As New ProDoc.OAuth2.ProDocOAuthKeyService("ProDocTests.json")
+        store.OAuthResponse = New ProDoc.OAuth2.ProDocOAuthTokens With {.AccessToken = "revoked", .ExpiresIn = 3600}
+        Await pd.ConnectToProDoc(False)
+        Assert.Contains("Unauthorized", Await pd.PushShipment(Shipment(New ProDoc.Model.Product With {.product_code = "BEEF", .quantity = 2})))
+    End Function
 #End Region
 
 #Region "SalesForce"

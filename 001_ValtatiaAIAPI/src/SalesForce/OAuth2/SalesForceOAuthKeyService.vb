@@ -19,7 +19,7 @@ Namespace SalesForce.OAuth2
             Try
                 ' The store is per user, domain and assembly, so another user or another assembly
                 ' sees a different file.
-                Dim isfile = IsolatedStorageFile.GetStore(IsolatedStorageScope.User Or IsolatedStorageScope.Domain Or IsolatedStorageScope.Assembly, Nothing, Nothing)
+                Using isfile = IsolatedStorageFile.GetStore(IsolatedStorageScope.User Or IsolatedStorageScope.Domain Or IsolatedStorageScope.Assembly, Nothing, Nothing)
                 Using isofilestream As New IsolatedStorageFileStream(m_strTokensFile,
                                                                  FileMode.Open,
                                                                  FileAccess.Read,
@@ -30,6 +30,7 @@ Namespace SalesForce.OAuth2
                     End Using
                     isfile.Dispose()
                     isfile.Close()
+                End Using
                 End Using
             Catch ex As FileNotFoundException
                 ' This goes through the setter, not the field, so it also writes a file holding

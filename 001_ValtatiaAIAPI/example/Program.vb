@@ -136,7 +136,7 @@ Module Program
         Show("GetCustomers since " & dtSince.ToString("s"), Nothing, Await sf.GetCustomers(dtSince))
         ' Orders come from the shop, not from the wrapper: one is posted to the stand-in here.
         Dim strToken = New SalesForce.OAuth2.SalesForceOAuthKeyService("ExampleSalesForceTokens.json").OAuthResponse.AccessToken
-        Show("(posted to the stand-in) order", Nothing, Post(cfg.APIURL & "orders/", "{""orderNote"":""Leave at back door"",""companyID"":""C1"",""orderCheckOutDate"":""" & Date.UtcNow.ToString("yyyy-MM-ddTHH:mm:ssZ") & """,""orderLineItems"":[{""productPLUCode"":""FL-1"",""orderItemType"":""Product"",""itemQuantity"":2}]}", strToken))
+        Show("(posted to the stand-in) order", Nothing, Post(cfg.APIURL & "orders/", "{""orderNote"":""Leave at back door"",""companyID"":""C1"",""orderCheckOutDate"":""" & Date.UtcNow.ToString("yyyy-MM-ddTHH:mm:ssZ", Globalization.CultureInfo.InvariantCulture) & """,""orderLineItems"":[{""productPLUCode"":""FL-1"",""orderItemType"":""Product"",""itemQuantity"":2}]}", strToken))
         Show("GetOrders since " & dtSince.ToString("s"), Nothing, Await sf.GetOrders(dtSince))
     End Function
 

@@ -126,11 +126,11 @@ Public Class clsKountaAPIWrapper
             ' parsed in the current culture.
             dateFrom = Date.Parse(dateFrom.ToString & Company.TimeZone.OffSet).ToUniversalTime
             ' The timestamp carries no zone suffix and holds UTC.
-            Dim strUrl As String = m_acConfig.APIURL & "/companies/" & Company.ID & "/sites/" & SiteID & "/purchase_orders.json?created_gte=" & dateFrom.ToString("yyyy-MM-ddTHH:mm:ss")
+            Dim strUrl As String = m_acConfig.APIURL & "/companies/" & Company.ID & "/sites/" & SiteID & "/purchase_orders.json?created_gte=" & dateFrom.ToString("yyyy-MM-ddTHH:mm:ss", Globalization.CultureInfo.InvariantCulture)
             ' Without dateTo the range has no upper bound.
             If dateTo.HasValue Then
                 dateTo = Date.Parse(dateTo.Value.ToString & Company.TimeZone.OffSet).ToUniversalTime
-                strUrl &= "&created_lte=" & dateTo.Value.ToString("yyyy-MM-ddTHH:mm:ss")
+                strUrl &= "&created_lte=" & dateTo.Value.ToString("yyyy-MM-ddTHH:mm:ss", Globalization.CultureInfo.InvariantCulture)
             End If
 
             Dim strJson As String = oAuth.GetRequest(strUrl, m_oAuthKeyService.OAuthResponse.AccessToken)

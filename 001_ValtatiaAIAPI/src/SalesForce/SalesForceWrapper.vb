@@ -48,6 +48,7 @@ Public Class SalesForceWrapper
         Dim objFormContent As New Net.Http.FormUrlEncodedContent(objValues)
 
         Dim objResponse As Net.Http.HttpResponseMessage = Await m_hcClient.PostAsync(strTokenURL, objFormContent)
+        objResponse.EnsureSuccessStatusCode()
 
         Dim strReponse As String = Await objResponse.Content.ReadAsStringAsync()
 
@@ -60,6 +61,7 @@ Public Class SalesForceWrapper
     Private Async Function GetData(ByVal strRequestURL As String) As Task(Of String)
 
         Dim objResponse As Net.Http.HttpResponseMessage = Await m_hcClient.GetAsync(strRequestURL)
+        objResponse.EnsureSuccessStatusCode()
 
         Dim strReponse As String = Await objResponse.Content.ReadAsStringAsync()
 
@@ -124,7 +126,7 @@ Public Class SalesForceWrapper
 
         ' The date is formatted as given, not converted to UTC; "T", ".000" and "Z" are literal
         ' text, so milliseconds are always sent as zero.
-        Dim strRequestURL As String = "customers/" & dtFrom.ToString("yyyy-MM-ddTHH:mm:ss.000Z")
+        Dim strRequestURL As String = "customers/" & dtFrom.ToString("yyyy-MM-ddTHH:mm:ss.000Z", Globalization.CultureInfo.InvariantCulture)
 
         Dim strResponse As String = Await GetData(strRequestURL)
 
@@ -157,7 +159,7 @@ Public Class SalesForceWrapper
     Public Async Function GetOrders(ByVal dtFrom As DateTime) As Task(Of List(Of Model.Order))
 
         ' Same timestamp format as the customers request.
-        Dim strRequestURL As String = "orders/" & dtFrom.ToString("yyyy-MM-ddTHH:mm:ss.000Z")
+        Dim strRequestURL As String = "orders/" & dtFrom.ToString("yyyy-MM-ddTHH:mm:ss.000Z", Globalization.CultureInfo.InvariantCulture)
         Dim strResponse As String = Await GetData(strRequestURL)
 
         Dim objOrders As List(Of Model.Order) = JsonConvert.DeserializeObject(Of List(Of Model.Order))(strResponse)

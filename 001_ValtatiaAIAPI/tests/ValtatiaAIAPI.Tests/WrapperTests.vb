@@ -190,6 +190,17 @@ Public Class WrapperTests
     End Function
 
     <Fact>
+    Public Async Function SalesForce_GetCustomers_InFinnishCulture() As Task
+        Dim sf As New SalesForce.SalesForceWrapper(SalesForceConfig(), "SalesForceTests.json")
+        Await sf.ConnectToSalesForce(True)
+        Dim culture = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("fi-FI") ' time separator "."
+        Dim found = sf.GetCustomers(Date.UtcNow.AddMinutes(-1)) ' the address is made before the first await
+        Threading.Thread.CurrentThread.CurrentCulture = culture
+        Assert.Empty(Await found)
+    End Function
+
+    <Fact>
     Public Async Function SalesForce_ImportProducts_OrdersReadSince() As Task
         Dim cfg = SalesForceConfig()
         Dim sf As New SalesForce.SalesForceWrapper(cfg, "SalesForceTests.json")
@@ -210,6 +221,14 @@ Public Class WrapperTests
         Await sf.ConnectToSalesForce(True)
         Dim customers As New SalesForce.Model.Customers With {.cstmrList = New List(Of SalesForce.Model.Customer) From {New SalesForce.Model.Customer With {.firstName = "Ann"}}}
         Assert.Contains("REQUIRED_FIELD_MISSING", Await sf.ImportCustomers(customers))
+    End Function
+
+    <Fact>
+    Public Async Function SalesForce_WrongPassword_Throws() As Task
+        Await New SalesForce.SalesForceWrapper(SalesForceConfig(), "SalesForceTests.json").ConnectToSalesForce(True)
+        Dim cfg = SalesForceConfig()
+        cfg.Password = "wrong"
+        Await Assert.ThrowsAsync(Of HttpRequestException)(Function() New SalesForce.SalesForceWrapper(cfg, "SalesForceTests.json").ConnectToSalesForce(True))
     End Function
 #End Region
 

@@ -81,6 +81,8 @@ Public Class clsStaThread
                     End If
                     m_mreClose.Dispose()
                     m_mreClose = Nothing
+                    m_areStartTask.Dispose()
+                    m_areTaskFinished.Dispose()
                 End If
             End If
         End If

@@ -706,8 +706,9 @@ Public Class clsXeroAPI
 
         Do
             Try
-                ' A rate-limit retry restarts this loop from the first tenant, and lstO keeps
-                ' whatever was added before the 429.
+                ' A rate-limit retry restarts this loop from the first tenant, and lstO is
+                ' emptied first so no organisation is added twice.
+                lstO.Clear()
                 For Each oT As Tenant In lstTenant
                     Dim Id As String = oT.TenantId.ToString
                     ' Each tenant is queried with its own ID. Me.TenantID is not used here.

@@ -129,6 +129,20 @@ Public Class XeroTests
     End Sub
 
     <Fact>
+    Public Sub GetOrganisations_RateLimitOnSecondTenant_ListsEachOnce()
+        Dim api = F.Connected()
+        Dim other = CStr(Newtonsoft.Json.Linq.JObject.Parse(F.Send(HttpMethod.Post, "/xero/setup/organisations", "{""Name"":""Other Co""}").Result)("OrganisationID"))
+        Dim tenants = {F.TenantId, other}.Select(Function(id) New Xero.NetStandard.OAuth2.Models.Tenant With {.TenantId = Guid.Parse(id)}).ToList()
+        Try
+            F.Send(HttpMethod.Post, "/xero/setup/ratelimit", "{""TenantId"":""" & other & """,""Calls"":1,""WindowSeconds"":1}").Wait()
+            api.GetOrganisations(tenants.Skip(1).ToList()).Wait() ' uses up the second tenant's call, so the next one gets a 429
+            Assert.Equal({F.TenantId, other}, api.GetOrganisations(tenants).Result.Select(Function(o) o.OrganisationID.ToString()).ToArray())
+        Finally
+            F.Send(HttpMethod.Post, "/xero/setup/ratelimit", "{""TenantId"":""" & other & """,""Calls"":0}").Wait()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ContactLookups_ByNameAccountNumberAndWhere()
         Dim api = F.Connected()
         Dim byName = api.GetContactByName("retail manager").Result

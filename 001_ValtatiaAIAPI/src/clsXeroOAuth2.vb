@@ -266,7 +266,7 @@ Public Class clsXeroOAuthKeyService
 
             Dim strJsonStr As String
 
-            Dim storeFile = IsolatedStorageFile.GetStore(
+            Using storeFile = IsolatedStorageFile.GetStore(
                 IsolatedStorageScope.User Or
                 IsolatedStorageScope.Domain Or
                 IsolatedStorageScope.Assembly, Nothing, Nothing)
@@ -279,6 +279,7 @@ Public Class clsXeroOAuthKeyService
                 End Using
                 storeFile.Dispose()
                 storeFile.Close()
+            End Using
             End Using
 
         Catch fileEx As FileNotFoundException

@@ -8,11 +8,11 @@ Partial Friend NotInheritable Class clsDbBatch
 		If strOrderBy Is Nothing Then
 			Return strOrderBy
 		End If
-		' Only letters, digits, underscores, whitespace, square brackets, commas and dots may
-		' appear. For example, "[Sales] DESC, [BatchNumber]" passes, while text containing a
+		' Only a comma-separated list of column names, each optionally followed by ASC or DESC,
+		' may appear. For example, "[Sales] DESC, [BatchNumber]" passes, while text containing a
 		' quote, semicolon, hyphen or parenthesis throws. The pattern also accepts zero
 		' characters, so an empty string is returned unchanged.
-		If Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$") Then
+		If Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", Text.RegularExpressions.RegexOptions.IgnoreCase) Then
 			Throw New ApplicationException("Invalid sort order: " & strOrderBy)
 		End If
 		Return strOrderBy

@@ -104,7 +104,7 @@ Partial Friend NotInheritable Class clsDbItem
             ' so the server rejects the query. This check runs inside Try, so its exception
             ' reaches the caller wrapped by the generic handler below, with the sort message in
             ' InnerException.
-            If Not Regex.IsMatch(If(strOrderBy, String.Empty), "^[\w\s\[\],.]*$") Then
+            If Not Regex.IsMatch(If(strOrderBy, String.Empty), "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then
                 Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
             End If
 
@@ -244,7 +244,7 @@ Partial Friend NotInheritable Class clsDbItem
 
             ' Nothing and blank values pass this check but leave ORDER BY with nothing after it,
             ' which the server rejects.
-            If Not Regex.IsMatch(If(strOrderBy, String.Empty), "^[\w\s\[\],.]*$") Then
+            If Not Regex.IsMatch(If(strOrderBy, String.Empty), "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then
                 Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
             End If
 
@@ -466,7 +466,7 @@ Partial Friend NotInheritable Class clsDbItem
             ' The sort check runs after the parameter loop, so a parameter-name error is reported
             ' first. Nothing and blank values pass but leave ORDER BY empty, which the server
             ' rejects.
-            If Not Regex.IsMatch(If(strOrderBy, String.Empty), "^[\w\s\[\],.]*$") Then
+            If Not Regex.IsMatch(If(strOrderBy, String.Empty), "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then
                 Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
             End If
 
@@ -666,7 +666,7 @@ Partial Friend NotInheritable Class clsDbItem
 
             ' Nothing and blank values pass but leave ORDER BY with nothing after it, which the
             ' server rejects. The exception is wrapped by the handler below.
-            If Not Regex.IsMatch(If(strOrderBy, String.Empty), "^[\w\s\[\],.]*$") Then
+            If Not Regex.IsMatch(If(strOrderBy, String.Empty), "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then
                 Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
             End If
 

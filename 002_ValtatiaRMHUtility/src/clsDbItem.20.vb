@@ -16,13 +16,13 @@ Partial Friend NotInheritable Class clsDbItem
         Try
 
             ' ORDER BY cannot take a SQL parameter, so the sort text is checked against a pattern
-            ' before it is joined into the query. Only letters, digits, underscores, whitespace,
-            ' square brackets, commas and dots pass. "[Description] DESC, [ID]" is accepted, but
+            ' before it is joined into the query. Only column names, each optionally followed by ASC
+            ' or DESC, pass. "[Description] DESC, [ID]" is accepted, but
             ' any quote, semicolon, dash or parenthesis rejects the whole string. The Nothing test
             ' must stay first: OrElse then skips Regex.IsMatch, which throws on a null input. An
-            ' empty string also fails, because the pattern needs at least one character. The
+            ' empty string also fails, because the pattern needs at least one column. The
             ' exception thrown here is caught below and rethrown wrapped.
-            If strOrderBy Is Nothing OrElse Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]+$") Then
+            If strOrderBy Is Nothing OrElse Not Regex.IsMatch(strOrderBy, "^\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*$", RegexOptions.IgnoreCase) Then
                 Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
             End If
 

@@ -245,7 +245,7 @@ Partial Friend NotInheritable Class clsDbItemDynamic
     End Function
 
     ''' <summary>
-    ''' Loads every row sorted by strOrderBy, which must pass the character check below.
+    ''' Loads every row sorted by strOrderBy, which must pass the column list check below.
     ''' </summary>
     Friend Shared Function GetDataTableSort(
      ByVal strOrderBy As String) As clsDtItemDynamic
@@ -256,12 +256,12 @@ Partial Friend NotInheritable Class clsDbItemDynamic
 
             Dim strSQL As String
 
-            ' The sort text is pasted into the SQL, so only word characters, whitespace, brackets,
-            ' commas and dots are let through. "[StoreID], [ItemID] DESC" passes, while
+            ' The sort text is pasted into the SQL, so only column names, each optionally followed by
+            ' ASC or DESC, are let through. "[StoreID], [ItemID] DESC" passes, while
             ' "Quantity-1" fails on the '-'. An empty string also fails because the pattern needs
-            ' at least one character. Nothing raises an ArgumentNullException, which is wrapped
+            ' at least one column. Nothing raises an ArgumentNullException, which is wrapped
             ' like any other error.
-            If Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]+$") Then
+            If Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*$", Text.RegularExpressions.RegexOptions.IgnoreCase) Then
                 Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
             End If
 
@@ -376,7 +376,7 @@ Partial Friend NotInheritable Class clsDbItemDynamic
 
             ' The check runs before the connection is opened, so a rejected sort never reaches the
             ' database.
-            If Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]+$") Then
+            If Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*$", Text.RegularExpressions.RegexOptions.IgnoreCase) Then
                 Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
             End If
 
@@ -505,7 +505,7 @@ Partial Friend NotInheritable Class clsDbItemDynamic
 
             ' This uses the same whitelist as GetDataTableSort, and a failure is raised before the
             ' connection opens.
-            If Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]+$") Then
+            If Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*$", Text.RegularExpressions.RegexOptions.IgnoreCase) Then
                 Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
             End If
 

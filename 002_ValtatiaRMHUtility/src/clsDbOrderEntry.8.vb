@@ -73,12 +73,8 @@ Partial Friend NotInheritable Class clsDbOrderEntry
         ' The rejection thrown inside this Try is caught by the general handler. Callers therefore
         ' receive it wrapped, with the method prefix in front of "Invalid ORDER BY clause".
         Try
-            ' Reject ORDER BY text that could end or comment out the statement
-            If InStr(strOrderBy, ";") > 0 OrElse InStr(strOrderBy, "--") > 0 OrElse _
-               InStr(strOrderBy, "/*") > 0 OrElse InStr(strOrderBy, "'") > 0 Then
-                ' Only these four sequences are screened. Any other text, such as commas, brackets
-                ' and ASC/DESC, reaches the statement as written and must be valid ORDER BY syntax
-                ' for OrderEntry.
+            ' Accept only column names, each optionally followed by ASC or DESC
+            If Not Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", Text.RegularExpressions.RegexOptions.IgnoreCase) Then
                 Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
             End If
 
@@ -723,9 +719,8 @@ Partial Friend NotInheritable Class clsDbOrderEntry
         ' The screen runs inside the Try, so its exception reaches callers wrapped by the general
         ' handler.
         Try
-            ' Reject ORDER BY text that could end or comment out the statement
-            If InStr(strOrderBy, ";") > 0 OrElse InStr(strOrderBy, "--") > 0 OrElse _
-               InStr(strOrderBy, "/*") > 0 OrElse InStr(strOrderBy, "'") > 0 Then
+            ' Accept only column names, each optionally followed by ASC or DESC
+            If Not Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", Text.RegularExpressions.RegexOptions.IgnoreCase) Then
                 Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
             End If
 
@@ -887,11 +882,10 @@ Partial Friend NotInheritable Class clsDbOrderEntry
                 strSQL &= " WHERE " & Join(lstrWhere.ToArray, " AND ")
             End If
 
-            ' Reject ORDER BY text that could end or comment out the statement
-            If InStr(strOrderBy, ";") > 0 OrElse InStr(strOrderBy, "--") > 0 OrElse _
-               InStr(strOrderBy, "/*") > 0 OrElse InStr(strOrderBy, "'") > 0 Then
+            ' Accept only column names, each optionally followed by ASC or DESC
+            If Not Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", Text.RegularExpressions.RegexOptions.IgnoreCase) Then
                 ' Thrown inside the Try, so it reaches callers wrapped with the GetDataTable
-                ' prefix. Only the four listed sequences are screened.
+                ' prefix.
                 Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
             End If
 

@@ -696,7 +696,7 @@ Partial Friend NotInheritable Class clsDbShipTo
         ' dots and commas, so "[City] DESC, Zip" or "dbo.ShipTo.Name ASC" pass but any value with
         ' a semicolon, quote, dash or parenthesis is rejected. The pattern ends in *, so an empty
         ' string also passes.
-        If strOrderBy IsNot Nothing AndAlso Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\s\[\]\.,]*$") Then
+        If strOrderBy IsNot Nothing AndAlso Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", Text.RegularExpressions.RegexOptions.IgnoreCase) Then
             Throw New ApplicationException("Invalid sort order: " & strOrderBy)
         End If
         ' Nothing is returned as Nothing. Concatenating it with & in VB gives an empty string, so

@@ -11,9 +11,10 @@ Partial Friend NotInheritable Class clsDbShipTo
 
     ''' <summary>
     ''' Checks a caller-supplied ORDER BY fragment before it is appended to SQL text, because
-    ''' column names and sort directions cannot be passed as parameters. Only letters, digits,
-    ''' spaces and the characters [ ] _ . , are accepted. "[Name] DESC, [City]" passes
-    ''' unchanged, while a semicolon, quote, hyphen or parenthesis throws.
+    ''' column names and sort directions cannot be passed as parameters. Only a comma-separated
+    ''' list of column names, each optionally followed by ASC or DESC, is accepted.
+    ''' "[Name] DESC, [City]" passes unchanged, while a semicolon, quote, hyphen or parenthesis
+    ''' throws.
     ''' </summary>
     Private Shared Function SafeOrderBy(ByVal strOrderBy As String) As String
 
@@ -22,12 +23,9 @@ Partial Friend NotInheritable Class clsDbShipTo
             Return ""
         End If
 
-        For Each chThis As Char In strOrderBy
-            ' Char.IsLetterOrDigit accepts any Unicode letter or digit, not only ASCII ones.
-            If Not (Char.IsLetterOrDigit(chThis) OrElse "[]_., ".IndexOf(chThis) >= 0) Then
-                Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
-            End If
-        Next
+        If Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", Text.RegularExpressions.RegexOptions.IgnoreCase) Then
+            Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
+        End If
 
         ' The input is returned as it came in; nothing is quoted, bracketed or trimmed.
         Return strOrderBy

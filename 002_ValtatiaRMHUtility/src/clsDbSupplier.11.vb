@@ -32,7 +32,7 @@ Partial Friend NotInheritable Class clsDbSupplier
             ' built. Appending "" turns Nothing into an empty string, which passes the check but
             ' leaves the statement ending in a bare ORDER BY that the server rejects. Callers must
             ' therefore name at least one column.
-            If Not Regex.IsMatch(strOrderBy & "", "^[\w\[\]\s,\.]*$") Then Throw New ApplicationException("Invalid order by condition: " & strOrderBy)
+            If Not Regex.IsMatch(strOrderBy & "", "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid order by condition: " & strOrderBy)
             strSql &= strOrderBy
             ' Command
             Using scmSelect As SqlCommand = New SqlCommand(strSql, scConnection, stTransaction)
@@ -157,7 +157,7 @@ Partial Friend NotInheritable Class clsDbSupplier
             ' The order-by clause is checked only after the WHERE clause is built, so a bad
             ' parameter name is reported before a bad sort. The same character rule applies here,
             ' and an empty or Nothing value leaves a bare ORDER BY the server rejects.
-            If Not Regex.IsMatch(strOrderBy & "", "^[\w\[\]\s,\.]*$") Then Throw New ApplicationException("Invalid order by condition: " & strOrderBy)
+            If Not Regex.IsMatch(strOrderBy & "", "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid order by condition: " & strOrderBy)
             ' ORDER BY must follow WHERE in the statement, which is why it is appended last.
             strSql &= " ORDER BY " & strOrderBy
             ' Command
@@ -277,7 +277,7 @@ Partial Friend NotInheritable Class clsDbSupplier
             ' Validation follows the WHERE build, so parameter errors are reported first. Only
             ' word characters, brackets, whitespace, commas and dots are allowed, and an empty
             ' value leaves a bare ORDER BY.
-            If Not Regex.IsMatch(strOrderBy & "", "^[\w\[\]\s,\.]*$") Then Throw New ApplicationException("Invalid order by condition: " & strOrderBy)
+            If Not Regex.IsMatch(strOrderBy & "", "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid order by condition: " & strOrderBy)
             ' ORDER BY must come after WHERE, hence the append after the conditions.
             strSql &= " ORDER BY " & strOrderBy
             ' Command
@@ -360,7 +360,7 @@ Partial Friend NotInheritable Class clsDbSupplier
             Dim strSql As String = CONST_STR_SQL_STATEMENT
             ' Same character rule as the other sorted overloads. An empty value leaves the
             ' statement ending in a bare ORDER BY.
-            If Not Regex.IsMatch(strOrderBy & "", "^[\w\[\]\s,\.]*$") Then Throw New ApplicationException("Invalid order by condition: " & strOrderBy)
+            If Not Regex.IsMatch(strOrderBy & "", "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid order by condition: " & strOrderBy)
             strSql &= strOrderBy
             ' Command
             Using scmSupplier As SqlCommand = New SqlCommand(strSql, scConnection, stTransaction)
@@ -441,7 +441,7 @@ Partial Friend NotInheritable Class clsDbSupplier
             Dim strSql As String = CONST_STR_SQL_STATEMENT
             ' Same check as the table overloads. Appending "" lets Nothing through as empty, which
             ' ends the statement in a bare ORDER BY that the server rejects.
-            If Not Regex.IsMatch(strOrderBy & "", "^[\w\[\]\s,\.]*$") Then Throw New ApplicationException("Invalid order by condition: " & strOrderBy)
+            If Not Regex.IsMatch(strOrderBy & "", "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid order by condition: " & strOrderBy)
             strSql &= strOrderBy
             ' Command
             Using scmSupplier As SqlCommand = New SqlCommand(strSql, scConnection, stTransaction)
@@ -548,7 +548,7 @@ Partial Friend NotInheritable Class clsDbSupplier
             End If
             ' The order-by clause may contain only word characters, brackets, whitespace, commas
             ' and dots. An empty value leaves a bare ORDER BY.
-            If Not Regex.IsMatch(strOrderBy & "", "^[\w\[\]\s,\.]*$") Then Throw New ApplicationException("Invalid order by condition: " & strOrderBy)
+            If Not Regex.IsMatch(strOrderBy & "", "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid order by condition: " & strOrderBy)
             ' ORDER BY is appended after the WHERE clause because SQL requires that order.
             strSql &= " ORDER BY " & strOrderBy
             ' Command

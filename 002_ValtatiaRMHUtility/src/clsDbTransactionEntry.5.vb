@@ -665,7 +665,7 @@ Partial Friend NotInheritable Class clsDbTransactionEntry
         Try
 
             ' Allow only column names, brackets, commas and sort keywords in the ORDER BY clause
-            If strOrderBy IsNot Nothing AndAlso Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\[\]\s,.]*$") Then
+            If strOrderBy IsNot Nothing AndAlso Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then
                 ' An empty string passes the check and Nothing skips it. Both leave "ORDER BY"
                 ' with nothing after it, which the server rejects as a syntax error, wrapped
                 ' below.
@@ -871,7 +871,7 @@ Partial Friend NotInheritable Class clsDbTransactionEntry
             End If
 
             ' Allow only column names, brackets, commas and sort keywords in the ORDER BY clause
-            If strOrderBy IsNot Nothing AndAlso Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\[\]\s,.]*$") Then
+            If strOrderBy IsNot Nothing AndAlso Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then
                 ' Same rule as the one-argument GetDataTableSort: an empty or Nothing strOrderBy
                 ' leaves a bare ORDER BY, which the server rejects.
                 Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)

@@ -857,7 +857,7 @@ Partial Friend NotInheritable Class clsDbTransactionEntry
 		' An empty or Nothing expression passes, but it leaves "ORDER BY " with no column, which
 		' the server rejects. \w admits letters, digits and underscore, so "[StoreID] DESC, [ID]"
 		' passes.
-		If Not System.Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), "^[\w\s,.\[\]]*$") Then
+		If Not System.Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then
 			Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
 		End If
 		' The text is returned unchanged so callers can append it directly after ORDER BY.

@@ -274,7 +274,7 @@ Partial Friend NotInheritable Class clsDbTransactionHold
         ' semicolon, quote, parenthesis or hyphen is rejected. The star also accepts an empty
         ' string, and Nothing skips the check entirely; in both cases the text is returned as
         ' given.
-        If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],.]*$") Then
+        If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then
             ' This throw happens while the caller is still building its SQL inside its own Try, so
             ' the caller's Catch wraps it once more in the method's ApplicationException.
             Throw New ApplicationException("Invalid ORDER BY expression: " & strOrderBy)

@@ -343,12 +343,13 @@ Partial Friend NotInheritable Class clsDbTransactionHoldEntry
    ''' <param name="strOrderBy">A string containing a comma-delimited list of 
    ''' columns to sort by.</param>
    Private Shared Sub CheckOrderByColumns(ByVal strOrderBy As String)
-      ' The pattern allows letters, digits, underscore, whitespace, brackets, commas and dots. So
-      ' "[Price] DESC, [ID]" passes, but text with a semicolon, quote, dash or parenthesis throws.
-      ' Only characters are checked: a word that is not a column still fails when the query runs.
+      ' The pattern allows only a comma-separated list of column names, each optionally followed
+      ' by ASC or DESC. So "[Price] DESC, [ID]" passes, but text with a semicolon, quote, dash or
+      ' parenthesis throws. Only the shape is checked: a word that is not a column still fails
+      ' when the query runs.
       ' Nothing and "" pass here. Callers then append "ORDER BY " with no column, which SQL Server
       ' rejects, and that error is wrapped like any other.
-      If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$") Then
+      If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then
          Throw New ApplicationException("Invalid sort columns: " & strOrderBy)
       End If
    End Sub

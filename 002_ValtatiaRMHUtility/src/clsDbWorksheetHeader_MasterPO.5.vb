@@ -470,12 +470,12 @@ Partial Friend NotInheritable Class clsDbWorksheetHeader_MasterPO
     ''' each field as required.</remarks>
     Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) As clsDtWorksheetHeader_MasterPO
         ' ORDER BY cannot be sent as a parameter, so strOrderBy goes straight into the SQL
-        ' text and this pattern is the only gate. It allows word characters, whitespace,
-        ' brackets, commas and dots. "[MasterPO] DESC, [ID]" passes, while "ID;" and "ID -- x"
-        ' fail. An empty string fails because the pattern needs at least one character.
+        ' text and this pattern is the only gate. It allows only column names, each optionally
+        ' followed by ASC or DESC. "[MasterPO] DESC, [ID]" passes, while "ID;" and "ID -- x"
+        ' fail. An empty string fails because the pattern needs at least one column.
         Try
             'Make sure the sort holds only column names, directions and commas
-            If Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]+$") Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
+            If Not Regex.IsMatch(strOrderBy, "^\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*$", RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
 
             ' Column names in strOrderBy are not checked against the table. An unknown name is
             ' rejected by SQL Server during Fill and reaches the caller as an
@@ -604,7 +604,7 @@ Partial Friend NotInheritable Class clsDbWorksheetHeader_MasterPO
             Next spParam
             If astrFilters.Count > 0 Then strSQL &= " WHERE " & Join(astrFilters.ToArray, " AND ")
             'Make sure the sort holds only column names, directions and commas
-            If Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]+$") Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
+            If Not Regex.IsMatch(strOrderBy, "^\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*$", RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
             ' The leading space keeps ORDER BY apart from the last filter. For example: "...
             ' WHERE [ID] = @ID ORDER BY [MasterPO] DESC".
             strSQL &= " ORDER BY " & strOrderBy
@@ -736,7 +736,7 @@ Partial Friend NotInheritable Class clsDbWorksheetHeader_MasterPO
             Next spParam
             If astrFilters.Count > 0 Then strSQL &= " WHERE " & Join(astrFilters.ToArray, " AND ")
             'Make sure the sort holds only column names, directions and commas
-            If Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]+$") Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
+            If Not Regex.IsMatch(strOrderBy, "^\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*$", RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
             ' For example: "... WHERE [MasterPO] LIKE @MasterPO ORDER BY [ID] DESC".
             strSQL &= " ORDER BY " & strOrderBy
 
@@ -818,7 +818,7 @@ Partial Friend NotInheritable Class clsDbWorksheetHeader_MasterPO
         ' when more than one row carries it.
         Try
             'Make sure the sort holds only column names, directions and commas
-            If Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]+$") Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
+            If Not Regex.IsMatch(strOrderBy, "^\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*$", RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
 
             ' The space after @ID keeps "ORDER BY" from running into the parameter name as
             ' "@IDORDER BY".

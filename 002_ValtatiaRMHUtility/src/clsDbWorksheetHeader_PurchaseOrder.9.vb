@@ -506,14 +506,14 @@ Partial Friend NotInheritable Class clsDbWorksheetHeader_PurchaseOrder
         Dim dtWorksheetHeader_PurchaseOrder As clsDtWorksheetHeader_PurchaseOrder
         Try
             ' Only allow column names, separators and sort directions in the ORDER BY clause.
-            If Not Regex.IsMatch(If(strOrderBy, String.Empty), "^[\w\[\]\s,\.]+$") Then _
+            If Not Regex.IsMatch(If(strOrderBy, String.Empty), "^\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*$", RegexOptions.IgnoreCase) Then _
                 Throw New ArgumentException("Invalid ORDER BY clause: " & strOrderBy)
 
             ' strOrderBy is joined into the SQL text, not passed as a parameter, so it must first
-            ' pass the pattern check above. Only letters, digits, underscores, brackets,
-            ' whitespace, commas and dots are allowed. "[PONumber] DESC, [ID]" passes; anything
-            ' with a quote, semicolon, dash or parenthesis fails. Nothing becomes an empty string,
-            ' which fails the + quantifier. The ArgumentException is thrown inside the Try, so
+            ' pass the pattern check above. Only column names, each optionally followed by ASC or
+            ' DESC, are allowed. "[PONumber] DESC, [ID]" passes; anything with a quote, semicolon,
+            ' dash or parenthesis fails. Nothing becomes an empty string, which fails because the
+            ' pattern needs at least one column. The ArgumentException is thrown inside the Try, so
             ' callers receive it wrapped in an ApplicationException.
             Dim SQL As String = "SELECT [ID], [WorksheetID], [PONumber], [DateCreated], [To], [ShipTo], [Requisitioner], [ShipVia], [FOBPoint], [Terms], " & _
                 "[TaxRate], [Shipping], [Freight], [RequiredDate], [ConfirmingTo], [Remarks], [SupplierID], [CurrencyID], [ExchangeRate], [DBTimeStamp], " & _
@@ -647,7 +647,7 @@ Partial Friend NotInheritable Class clsDbWorksheetHeader_PurchaseOrder
             If strWhereClauses.Count > 0 Then strSQL &= " WHERE " & Join(strWhereClauses.ToArray, " AND ")
 
             ' Only allow column names, separators and sort directions in the ORDER BY clause.
-            If Not Regex.IsMatch(If(strOrderBy, String.Empty), "^[\w\[\]\s,\.]+$") Then _
+            If Not Regex.IsMatch(If(strOrderBy, String.Empty), "^\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*$", RegexOptions.IgnoreCase) Then _
                 Throw New ArgumentException("Invalid ORDER BY clause: " & strOrderBy)
 
             ' Add the ORDER BY clause.

@@ -27,7 +27,7 @@ Partial Friend NotInheritable Class clsDbWorksheet_PurchaseOrder
         ' Only word characters, whitespace, square brackets, commas and dots pass. "[Price] DESC,
         ' [ID]" is accepted, while anything holding ';', quotes, parentheses or '-' is rejected
         ' before it reaches the SQL text.
-        If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$") Then
+        If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then
 
             Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
         End If

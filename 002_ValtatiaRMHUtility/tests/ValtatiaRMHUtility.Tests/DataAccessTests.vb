@@ -82,6 +82,19 @@ Public Class DataAccessTests
     End Sub
 
     <Fact>
+    Public Sub SortTextThatIsNoColumnListIsRefused()
+        ' Two column names without the comma between them.
+        Dim tX As SqlTransaction = Nothing
+        Using cn As New SqlConnection(g_strConnectionString)
+            For Each actCall As Action In {
+                    Sub() clsDbBatch.GetDataTableSort("BatchNumber Sales", cn, tX),
+                    Sub() clsDbSupplierList.FillSort(New DataSet, "Cost ID")}
+                Assert.Contains("Invalid sort", Assert.ThrowsAny(Of Exception)(actCall).ToString())
+            Next
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub TypedDataSetsFillTheirTypedTableUnderTheTableName()
         InsertRow(New clsDbSupplierList.clsDtSupplierList)
         InsertRow(New clsDbSupplier.clsDtSupplier)

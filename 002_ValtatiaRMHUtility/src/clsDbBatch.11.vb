@@ -1,17 +1,16 @@
 Partial Friend NotInheritable Class clsDbBatch
 
 	''' <summary>
-	''' Vets the caller's sort text before it is concatenated into an ORDER BY clause. Nothing is
-	''' handed back as is, without any check.
+	''' Vets the caller's sort text before it is concatenated into an ORDER BY clause. Nothing or
+	''' blank text gives "(SELECT NULL)", which leaves the order unspecified.
 	''' </summary>
 	Private Shared Function CheckOrderBy(ByVal strOrderBy As String) As String
-		If strOrderBy Is Nothing Then
-			Return strOrderBy
+		If String.IsNullOrWhiteSpace(strOrderBy) Then
+			Return "(SELECT NULL)"
 		End If
 		' Only a comma-separated list of column names, each optionally followed by ASC or DESC,
 		' may appear. For example, "[Sales] DESC, [BatchNumber]" passes, while text containing a
-		' quote, semicolon, hyphen or parenthesis throws. The pattern also accepts zero
-		' characters, so an empty string is returned unchanged.
+		' quote, semicolon, hyphen or parenthesis throws.
 		If Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", Text.RegularExpressions.RegexOptions.IgnoreCase) Then
 			Throw New ApplicationException("Invalid sort order: " & strOrderBy)
 		End If

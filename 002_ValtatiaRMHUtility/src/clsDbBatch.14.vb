@@ -61,12 +61,12 @@ Partial Friend NotInheritable Class clsDbBatch
                 End If
             Next
             If lstWhere.Count > 0 Then strSQL = strSQL & " WHERE " & Join(lstWhere.ToArray(), " AND ")
-            ' The sort text is spliced into the SQL. Only word characters, brackets, dots, commas
-            ' and whitespace are accepted, so "[ClosingTime] DESC, [BatchNumber]" passes, while
-            ' quotes, semicolons, parentheses and hyphens are rejected. A null sort is treated as
-            ' empty for this check.
-            If Not Regex.IsMatch(If(strOrderBy, ""), "^[\w\[\]\.,\s]*$") Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
-            strSQL = strSQL & " ORDER BY " & strOrderBy
+            ' The sort text is spliced into the SQL. Only a comma-separated list of column names,
+            ' each optionally followed by ASC or DESC, is accepted, so "[ClosingTime] DESC,
+            ' [BatchNumber]" passes, while quotes, semicolons, parentheses and hyphens are rejected.
+            ' A null sort is treated as empty for this check.
+            If Not Regex.IsMatch(If(strOrderBy, ""), "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL = strSQL & " ORDER BY " & strOrderBy
             Using scCommand As New SqlCommand(strSQL, scConnection, stTransaction)
                 scCommand.Parameters.AddRange(aspParams)
                 Using sdaAdapter As New SqlDataAdapter(scCommand)

@@ -97,13 +97,12 @@ Partial Friend NotInheritable Class clsDbItem
         Try
             Dim strSQL As String
 
-            ' Only word characters (letters, digits, underscore), whitespace, square brackets,
-            ' commas and periods pass. A list such as "[Description], [Price] DESC" is accepted,
-            ' while quotes, parentheses, semicolons and dashes are refused. Nothing is checked as
-            ' an empty string and passes. An empty or blank value leaves nothing after ORDER BY,
-            ' so the server rejects the query. This check runs inside Try, so its exception
-            ' reaches the caller wrapped by the generic handler below, with the sort message in
-            ' InnerException.
+            ' Only a comma-separated list of column names, each optionally followed by ASC or DESC,
+            ' passes. A list such as "[Description], [Price] DESC" is accepted, while quotes,
+            ' parentheses, semicolons and dashes are refused. Nothing is checked as an empty string
+            ' and passes. An empty or blank value leaves the order unspecified. This check runs
+            ' inside Try, so its exception reaches the caller wrapped by the generic handler below,
+            ' with the sort message in InnerException.
             If Not Regex.IsMatch(If(strOrderBy, String.Empty), "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then
                 Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
             End If
@@ -139,7 +138,7 @@ Partial Friend NotInheritable Class clsDbItem
                 & "[SyncGuid] " _
                 & "FROM [Item] " _
                 & "WHERE [ID] = @ID" _
-                & " ORDER BY " & strOrderBy
+                & " ORDER BY " & If(String.IsNullOrWhiteSpace(strOrderBy), "(SELECT NULL)", strOrderBy)
 
             Using stcConnectionCurrent As New SqlConnection(g_strConnectionString)
                 stcConnectionCurrent.Open()
@@ -242,8 +241,7 @@ Partial Friend NotInheritable Class clsDbItem
         Try
             Dim strSQL As String
 
-            ' Nothing and blank values pass this check but leave ORDER BY with nothing after it,
-            ' which the server rejects.
+            ' Nothing and blank values pass this check and leave the order unspecified.
             If Not Regex.IsMatch(If(strOrderBy, String.Empty), "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then
                 Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
             End If
@@ -278,7 +276,7 @@ Partial Friend NotInheritable Class clsDbItem
                 & "[IsGlobalvoucher], [DeleteZeroBalanceEntry], [TenderID], " _
                 & "[SyncGuid] " _
                 & "FROM [Item]" _
-                & " ORDER BY " & strOrderBy
+                & " ORDER BY " & If(String.IsNullOrWhiteSpace(strOrderBy), "(SELECT NULL)", strOrderBy)
 
             Using stcConnectionCurrent As New SqlConnection(g_strConnectionString)
                 stcConnectionCurrent.Open()
@@ -464,13 +462,12 @@ Partial Friend NotInheritable Class clsDbItem
             End If
 
             ' The sort check runs after the parameter loop, so a parameter-name error is reported
-            ' first. Nothing and blank values pass but leave ORDER BY empty, which the server
-            ' rejects.
+            ' first. Nothing and blank values pass and leave the rows unsorted.
             If Not Regex.IsMatch(If(strOrderBy, String.Empty), "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then
                 Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
             End If
 
-            strTemp &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strTemp &= " ORDER BY " & strOrderBy
 
             Using stcConnectionCurrent As New SqlConnection(g_strConnectionString)
                 stcConnectionCurrent.Open()
@@ -664,13 +661,13 @@ Partial Friend NotInheritable Class clsDbItem
                 strTemp &= " WHERE " & Join(ltlWhereClauses.ToArray, " AND ")
             End If
 
-            ' Nothing and blank values pass but leave ORDER BY with nothing after it, which the
-            ' server rejects. The exception is wrapped by the handler below.
+            ' Nothing and blank values pass and leave the rows unsorted. The exception is wrapped
+            ' by the handler below.
             If Not Regex.IsMatch(If(strOrderBy, String.Empty), "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then
                 Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
             End If
 
-            strTemp &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strTemp &= " ORDER BY " & strOrderBy
 
             Using stcConnectionCurrent As New SqlConnection(g_strConnectionString)
                 stcConnectionCurrent.Open()

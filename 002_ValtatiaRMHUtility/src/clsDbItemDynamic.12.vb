@@ -611,8 +611,8 @@ Partial Friend NotInheritable Class clsDbItemDynamic
         Try
             Dim strSQL As String
 
-            ' The pattern admits only word characters (letters, digits, underscore), square
-            ' brackets, whitespace, commas and dots. For example, "[StoreID], ItemID DESC" passes,
+            ' The pattern admits only column names, each optionally followed by ASC or DESC,
+            ' separated by commas. For example, "[StoreID], ItemID DESC" passes,
             ' while quotes, semicolons, parentheses and dashes are rejected before any SQL is
             ' built. Column names are not checked against the table, so an unknown one fails at
             ' the server instead.
@@ -669,7 +669,7 @@ Partial Friend NotInheritable Class clsDbItemDynamic
                 "[BuydownQuantity], " & _
                 "[SyncGuid] " & _
              "FROM [ItemDynamic] " & _
-             "ORDER BY " & strOrderBy
+             "ORDER BY " & If(String.IsNullOrWhiteSpace(strOrderBy), "(SELECT NULL)", strOrderBy)
 
             ' Retrieve the record
             Using scCommand As New SqlCommand(strSQL, scConnection)
@@ -881,7 +881,7 @@ Partial Friend NotInheritable Class clsDbItemDynamic
 
             ' ORDER BY has to follow the WHERE clause, so this append must stay after the
             ' parameter loop.
-            strSQL &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
 
             ' Retrieve the record
             Using scCommand As New SqlCommand(strSQL, scConnection)

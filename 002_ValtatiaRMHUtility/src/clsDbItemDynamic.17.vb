@@ -93,8 +93,8 @@ Partial Friend NotInheritable Class clsDbItemDynamic
     ''' </summary>
     Friend Shared Sub FillSort(ByVal dsDataSet As DataSet, ByVal strOrderBy As String, ByVal scConnection As SqlConnection)
         Try
-            ' Only word characters (letters, digits, underscore), whitespace, square brackets,
-            ' commas and dots pass. For example, "[Quantity] DESC, [ItemID]" is accepted, while
+            ' Only column names, each optionally followed by ASC or DESC, separated by commas,
+            ' pass. For example, "[Quantity] DESC, [ItemID]" is accepted, while
             ' "Price-1" or any text with quotes, parentheses or semicolons is rejected before the
             ' query is built. A Nothing value is not tested.
             If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then
@@ -149,7 +149,7 @@ Partial Friend NotInheritable Class clsDbItemDynamic
                                                 & " [BuydownQuantity]," _
                                                 & " [SyncGuid]" _
                                                 & " FROM [ItemDynamic]" _
-                                                & " ORDER BY " & strOrderBy
+                                                & " ORDER BY " & If(String.IsNullOrWhiteSpace(strOrderBy), "(SELECT NULL)", strOrderBy)
             Using cmdCommand As New SqlCommand(_SelectCommand, scConnection)
                 Using da As New SqlDataAdapter(cmdCommand)
                     da.Fill(dsDataSet, "ItemDynamic")
@@ -327,7 +327,7 @@ Partial Friend NotInheritable Class clsDbItemDynamic
                 Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
             End If
             ' ORDER BY must follow the WHERE clause, so it is appended last.
-            strSelect &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSelect &= " ORDER BY " & strOrderBy
             Using cmdCommand As New SqlCommand(strSelect, scConnection)
                 cmdCommand.Parameters.AddRange(aspParams)
                 Using da As New SqlDataAdapter(cmdCommand)
@@ -497,7 +497,7 @@ Partial Friend NotInheritable Class clsDbItemDynamic
                 Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
             End If
             ' Appended after the WHERE clause, as SQL requires.
-            strSelect &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSelect &= " ORDER BY " & strOrderBy
             Using cmdCommand As New SqlCommand(strSelect, scConnection)
                 cmdCommand.Parameters.AddRange(aspParams)
                 Using da As New SqlDataAdapter(cmdCommand)
@@ -634,7 +634,7 @@ Partial Friend NotInheritable Class clsDbItemDynamic
                                                 & " [SyncGuid]" _
                                                 & " FROM [ItemDynamic]" _
                                                 & " WHERE [ID] = @ID" _
-                                                & " ORDER BY " & strOrderBy
+                                                & " ORDER BY " & If(String.IsNullOrWhiteSpace(strOrderBy), "(SELECT NULL)", strOrderBy)
             Using cmdCommand As New SqlCommand(_SelectCommand, scConnection)
                 cmdCommand.Parameters.AddWithValue("@ID", intID)
                 Using da As New SqlDataAdapter(cmdCommand)
@@ -771,7 +771,7 @@ Partial Friend NotInheritable Class clsDbItemDynamic
                                                 & " [BuydownQuantity]," _
                                                 & " [SyncGuid]" _
                                                 & " FROM [ItemDynamic]" _
-                                                & " ORDER BY " & strOrderBy
+                                                & " ORDER BY " & If(String.IsNullOrWhiteSpace(strOrderBy), "(SELECT NULL)", strOrderBy)
             ' The transaction is needed here for the same reason as in the unsorted transaction
             ' overload.
             Using cmdCommand As New SqlCommand(_SelectCommand, scConnection, stTransaction)
@@ -936,7 +936,7 @@ Partial Friend NotInheritable Class clsDbItemDynamic
             If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then
                 Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
             End If
-            strSelect &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSelect &= " ORDER BY " & strOrderBy
             ' The transaction must belong to scConnection, or SqlClient rejects the command.
             Using cmdCommand As New SqlCommand(strSelect, scConnection, stTransaction)
                 cmdCommand.Parameters.AddRange(aspParams)

@@ -110,10 +110,8 @@ Partial Friend NotInheritable Class clsDbOrderEntry
             If strOrderBy IsNot Nothing AndAlso Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", Text.RegularExpressions.RegexOptions.IgnoreCase) Then
                 Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
             End If
-            ' A Nothing strOrderBy passes the check above and leaves a bare ORDER BY. The server
-            ' rejects that statement, and the caller receives the error wrapped by the handler
-            ' below.
-            sbSql &= " ORDER BY " & strOrderBy
+            ' A Nothing or blank strOrderBy passes the check above and leaves the rows unsorted.
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then sbSql &= " ORDER BY " & strOrderBy
 
 
             Using scVb As New SqlConnection(g_strConnectionString)
@@ -237,7 +235,7 @@ Partial Friend NotInheritable Class clsDbOrderEntry
             If strOrderBy IsNot Nothing AndAlso Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", Text.RegularExpressions.RegexOptions.IgnoreCase) Then
                 Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
             End If
-            sbSql &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then sbSql &= " ORDER BY " & strOrderBy
 
 
             Using scVb As New SqlConnection(g_strConnectionString)
@@ -324,7 +322,7 @@ Partial Friend NotInheritable Class clsDbOrderEntry
             End If
             Dim sbSql As String = "SELECT [Cost], [StoreID], [ID], [OrderID], [ItemID], [FullPrice], [PriceSource], [Price], [QuantityOnOrder], [SalesRepID], [Taxable], [DetailID], [Description], [QuantityRTD], [LastUpdated], [Comment], [DBTimeStamp], [DiscountReasonCodeID], [ReturnReasonCodeID], [TaxChangeReasonCodeID], [TransactionTime], [IsAddMoney], [VoucherID], [SyncGuid] FROM [OrderEntry]" &
                 " WHERE [ID] = @ID" &
-                " ORDER BY " & strOrderBy
+                " ORDER BY " & If(String.IsNullOrWhiteSpace(strOrderBy), "(SELECT NULL)", strOrderBy)
 
             Using scVb As New SqlConnection(g_strConnectionString)
                 scVb.Open()

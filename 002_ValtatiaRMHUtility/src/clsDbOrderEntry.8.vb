@@ -88,7 +88,7 @@ Partial Friend NotInheritable Class clsDbOrderEntry
                     "[VoucherID], [SyncGuid] " & _
                 "FROM [OrderEntry] " & _
                 "WHERE [ID] = @ID " & _
-                "ORDER BY " & strOrderBy
+                "ORDER BY " & If(String.IsNullOrWhiteSpace(strOrderBy), "(SELECT NULL)", strOrderBy)
 
             ' Define the SqlCommand object
             Using cmdData As New SqlCommand(strSQL, scConnection)
@@ -712,7 +712,7 @@ Partial Friend NotInheritable Class clsDbOrderEntry
                                            ) As clsDtOrderEntry
         ' The whole table, sorted by strOrderBy, which is appended unparameterized. For example,
         ' "[OrderID], [ID]" gives "... FROM [OrderEntry] ORDER BY [OrderID], [ID]". An empty or
-        ' Nothing strOrderBy leaves a bare ORDER BY, which the server rejects.
+        ' Nothing strOrderBy leaves the order unspecified.
         Dim dtData As clsDtOrderEntry   ' Data table to contain retrieved records
         Dim strSQL As String            ' SQL statement
 
@@ -732,7 +732,7 @@ Partial Friend NotInheritable Class clsDbOrderEntry
                          "[TaxChangeReasonCodeID], [TransactionTime], [IsAddMoney], " & _
                          "[VoucherID], [SyncGuid] " & _
                      "FROM [OrderEntry] " & _
-                     "ORDER BY " & strOrderBy
+                     "ORDER BY " & If(String.IsNullOrWhiteSpace(strOrderBy), "(SELECT NULL)", strOrderBy)
             ' Define the SqlCommand object
             Using cmdData As New SqlCommand(strSQL, scConnection, stTransaction)
                 ' Initialize a data adapter for executing the query
@@ -890,7 +890,7 @@ Partial Friend NotInheritable Class clsDbOrderEntry
             End If
 
             ' Append the ORDER BY clause parameters
-            strSQL &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
 
             ' Define the SqlCommand object
             Using cmdData As New SqlCommand(strSQL, scConnection, stTransaction)

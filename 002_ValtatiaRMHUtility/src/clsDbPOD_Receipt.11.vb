@@ -91,7 +91,7 @@ Partial Friend NotInheritable Class clsDbPOD_Receipt
         ByVal stTransaction As SqlTransaction _
       ) As clsDtPOD_Receipt
         Try
-            ' Only letters, digits, underscores, whitespace, square brackets, commas and dots get
+            ' Only column names, each optionally followed by ASC or DESC, separated by commas, get
             ' through. So "[DatePosted] DESC, [ID]" passes, while a quote, semicolon, dash or
             ' parenthesis raises ArgumentException before any SQL is built.
             If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then
@@ -134,7 +134,7 @@ Partial Friend NotInheritable Class clsDbPOD_Receipt
                 ", [TotalAmount]" & _
                 ", [SyncGuid]" & _
                 " FROM [POD_Receipt]" & _
-                " ORDER BY " & strOrderBy
+                " ORDER BY " & If(String.IsNullOrWhiteSpace(strOrderBy), "(SELECT NULL)", strOrderBy)
 
             Using cmdSQL As New SqlCommand(strSQL, scConnection, stTransaction)
                 Using sdaSQL As New SqlDataAdapter(cmdSQL)
@@ -231,7 +231,7 @@ Partial Friend NotInheritable Class clsDbPOD_Receipt
             End If
             ' This must come after the WHERE clause, because SQL Server rejects ORDER BY placed
             ' before WHERE.
-            strSQL = strSQL & " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL = strSQL & " ORDER BY " & strOrderBy
 
             Using cmdSQL As New SqlCommand(strSQL, scConnection, stTransaction)
                 cmdSQL.Parameters.AddRange(aspParams)
@@ -335,7 +335,7 @@ Partial Friend NotInheritable Class clsDbPOD_Receipt
             If aslParamTests.Count > 0 Then
                 strSQL = strSQL & " WHERE " & Join(aslParamTests.ToArray, " AND ")
             End If
-            strSQL = strSQL & " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL = strSQL & " ORDER BY " & strOrderBy
 
             Using cmdSQL As New SqlCommand(strSQL, scConnection, stTransaction)
                 cmdSQL.Parameters.AddRange(aspParams)
@@ -474,7 +474,7 @@ Partial Friend NotInheritable Class clsDbPOD_Receipt
                 ", [SyncGuid]" & _
                 " FROM [POD_Receipt]" & _
                     " WHERE [ID] = @ID" & _
-                    " ORDER BY " & strOrderBy
+                    " ORDER BY " & If(String.IsNullOrWhiteSpace(strOrderBy), "(SELECT NULL)", strOrderBy)
 
             Using cmdSQL As New SqlCommand(strSQL, scConnection, stTransaction)
                 cmdSQL.Parameters.AddWithValue("@ID", intID)
@@ -612,7 +612,7 @@ Partial Friend NotInheritable Class clsDbPOD_Receipt
                 ", [TotalAmount]" & _
                 ", [SyncGuid]" & _
                 " FROM [POD_Receipt]" & _
-                " ORDER BY " & strOrderBy
+                " ORDER BY " & If(String.IsNullOrWhiteSpace(strOrderBy), "(SELECT NULL)", strOrderBy)
 
             Using cmdSQL As New SqlCommand(strSQL, scConnection, stTransaction)
                 Using sdaSQL As New SqlDataAdapter(cmdSQL)
@@ -697,7 +697,7 @@ Partial Friend NotInheritable Class clsDbPOD_Receipt
             If aslParamTests.Count > 0 Then
                 strSQL = strSQL & " WHERE " & Join(aslParamTests.ToArray, " AND ")
             End If
-            strSQL = strSQL & " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL = strSQL & " ORDER BY " & strOrderBy
 
             Using cmdSQL As New SqlCommand(strSQL, scConnection, stTransaction)
                 cmdSQL.Parameters.AddRange(aspParams)

@@ -325,7 +325,7 @@ Partial Friend NotInheritable Class clsDbPOD_Receipt
                       "[TotalAmount], " & _
                       "[SyncGuid] " & _
                 "FROM [POD_Receipt] " & _
-               "ORDER BY " & strOrderBy
+               "ORDER BY " & If(String.IsNullOrWhiteSpace(strOrderBy), "(SELECT NULL)", strOrderBy)
 
       Using scmdPOD_Receipt As New SqlClient.SqlCommand(strSQL, scConnection)
 
@@ -494,7 +494,7 @@ Partial Friend NotInheritable Class clsDbPOD_Receipt
       CheckOrderBy(strOrderBy)
       ' ORDER BY must follow the WHERE clause. The text has already passed CheckOrderBy on the
       ' line above.
-      strSQL &= " ORDER BY " & strOrderBy
+      If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
 
       Using scmdPOD_Receipt As New SqlClient.SqlCommand(strSQL, scConnection)
 
@@ -663,7 +663,7 @@ Partial Friend NotInheritable Class clsDbPOD_Receipt
       ' Same order as the other sorted variants: criteria first, then the sort check, then ORDER
       ' BY appended after WHERE.
       CheckOrderBy(strOrderBy)
-      strSQL &= " ORDER BY " & strOrderBy
+      If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
 
       Using scmdPOD_Receipt As New SqlClient.SqlCommand(strSQL, scConnection)
 
@@ -817,7 +817,7 @@ Partial Friend NotInheritable Class clsDbPOD_Receipt
                       "[SyncGuid] " & _
                 "FROM [POD_Receipt] " & _
                 "WHERE [ID] = @ID " & _
-              "ORDER BY " & strOrderBy
+              "ORDER BY " & If(String.IsNullOrWhiteSpace(strOrderBy), "(SELECT NULL)", strOrderBy)
 
       Using scmdPOD_Receipt As New SqlClient.SqlCommand(strSQL, scConnection)
 
@@ -958,7 +958,7 @@ Partial Friend NotInheritable Class clsDbPOD_Receipt
                       "[TotalAmount], " & _
                       "[SyncGuid] " & _
                "FROM [POD_Receipt] " & _
-              "ORDER BY " & strOrderBy
+              "ORDER BY " & If(String.IsNullOrWhiteSpace(strOrderBy), "(SELECT NULL)", strOrderBy)
 
       Using scmdPOD_Receipt As New SqlClient.SqlCommand(strSQL, scConnection)
 

@@ -265,10 +265,9 @@ Partial Friend NotInheritable Class clsDbPOD_ReceiptEntry
     ''' <summary>
     ''' Returns the whole table sorted by strOrderBy. strOrderBy is pasted into the SQL text, so it
     ''' must pass the pattern check first. Concatenating with "" turns Nothing into "" before
-    ''' IsMatch sees it. The pattern admits only letters, digits, underscores, brackets, whitespace,
-    ''' commas and dots. "[LineNumber] DESC, ID" passes, while "ID; x" and "ID--" are rejected. An
-    ''' empty expression passes the check but leaves ORDER BY with no column, and the server then
-    ''' rejects the statement.
+    ''' IsMatch sees it. The pattern admits only a comma-separated list of column names, each
+    ''' optionally followed by ASC or DESC. "[LineNumber] DESC, ID" passes, while "ID; x" and
+    ''' "ID--" are rejected. An empty expression passes the check and leaves the order unspecified.
     ''' </summary>
     Friend Shared Function GetDataTableSort(strOrderBy As String) As clsDtPOD_ReceiptEntry
 
@@ -282,7 +281,7 @@ Partial Friend NotInheritable Class clsDbPOD_ReceiptEntry
             If Not Regex.IsMatch(strOrderBy & "", "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
 
             ' create the select statement
-            strSelectBase = "SELECT [ID], [DBTimeStamp], [StoreID], [LinkID], [ReceiptID], [LineNumber], [EntryType], [EntryID], [ItemTaxID], [OrderNumber], [Description], [UOMID], [Quantity], [QtyInvoiced], [QtyPerUOM], [UnitCost], [LineDiscRate], [UnitCostRMS], [UnitCostInv], [OrderEntryID], [InventoryOfflineID], [Comment], [Correction], [BIDPrice], [SyncGuid] FROM [POD_ReceiptEntry] ORDER BY " & strOrderBy
+            strSelectBase = "SELECT [ID], [DBTimeStamp], [StoreID], [LinkID], [ReceiptID], [LineNumber], [EntryType], [EntryID], [ItemTaxID], [OrderNumber], [Description], [UOMID], [Quantity], [QtyInvoiced], [QtyPerUOM], [UnitCost], [LineDiscRate], [UnitCostRMS], [UnitCostInv], [OrderEntryID], [InventoryOfflineID], [Comment], [Correction], [BIDPrice], [SyncGuid] FROM [POD_ReceiptEntry] ORDER BY " & If(String.IsNullOrWhiteSpace(strOrderBy), "(SELECT NULL)", strOrderBy)
 
             ' connect to the database instance
             Using Conn As New SqlClient.SqlConnection(g_strConnectionString)
@@ -408,7 +407,7 @@ Partial Friend NotInheritable Class clsDbPOD_ReceiptEntry
             ' ORDER BY must come after the WHERE clause. Parameter names are checked before the
             ' sort expression, so a bad name is reported first. Both checks happen before any
             ' connection is opened.
-            strSelectBase &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSelectBase &= " ORDER BY " & strOrderBy
 
             ' connect to the database instance
             Using Conn As New SqlClient.SqlConnection(g_strConnectionString)
@@ -542,7 +541,7 @@ Partial Friend NotInheritable Class clsDbPOD_ReceiptEntry
 
             ' complete the SQL statement
             strSelectBase &= strWhere
-            strSelectBase &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSelectBase &= " ORDER BY " & strOrderBy
 
             ' connect to the database instance
             Using Conn As New SqlClient.SqlConnection(g_strConnectionString)
@@ -633,7 +632,7 @@ Partial Friend NotInheritable Class clsDbPOD_ReceiptEntry
             If Not Regex.IsMatch(strOrderBy & "", "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
 
             ' strOrderBy has already passed the pattern check above and follows the ID filter.
-            strSelectBase = "SELECT [ID], [DBTimeStamp], [StoreID], [LinkID], [ReceiptID], [LineNumber], [EntryType], [EntryID], [ItemTaxID], [OrderNumber], [Description], [UOMID], [Quantity], [QtyInvoiced], [QtyPerUOM], [UnitCost], [LineDiscRate], [UnitCostRMS], [UnitCostInv], [OrderEntryID], [InventoryOfflineID], [Comment], [Correction], [BIDPrice], [SyncGuid] FROM [POD_ReceiptEntry] WHERE [ID] = @ID ORDER BY " & strOrderBy
+            strSelectBase = "SELECT [ID], [DBTimeStamp], [StoreID], [LinkID], [ReceiptID], [LineNumber], [EntryType], [EntryID], [ItemTaxID], [OrderNumber], [Description], [UOMID], [Quantity], [QtyInvoiced], [QtyPerUOM], [UnitCost], [LineDiscRate], [UnitCostRMS], [UnitCostInv], [OrderEntryID], [InventoryOfflineID], [Comment], [Correction], [BIDPrice], [SyncGuid] FROM [POD_ReceiptEntry] WHERE [ID] = @ID ORDER BY " & If(String.IsNullOrWhiteSpace(strOrderBy), "(SELECT NULL)", strOrderBy)
 
             ' connect to the database instance
             Using Conn As New SqlClient.SqlConnection(g_strConnectionString)

@@ -576,14 +576,16 @@ Partial Friend NotInheritable Class clsDbPOD_ReceiptEntry
    ''' (for example "[LineNumber] ASC, [ID] DESC").
    ''' </summary>
    Private Shared Function ValidateOrderByClause(ByVal strOrderBy As String) As String
-      ' The pattern allows only letters, digits, underscore, white space, square brackets, commas
-      ' and dots. "[LineNumber] ASC, [ID] DESC" passes. Text containing ';', quotes, '-' or
+      ' The pattern allows only column names, each optionally followed by ASC or DESC, separated
+      ' by commas. "[LineNumber] ASC, [ID] DESC" passes. Text containing ';', quotes, '-' or
       ' parentheses is rejected, so expressions and function calls cannot be used for sorting.
       ' Nothing is not checked and passes through.
       If strOrderBy IsNot Nothing AndAlso Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then
          Throw New ArgumentException("Invalid ORDER BY clause: " & strOrderBy)
       End If
-      ' The clause is returned unchanged: this method only accepts or rejects, it never rewrites.
+      ' A blank clause gives "(SELECT NULL)", which leaves the order unspecified; any other clause
+      ' is returned unchanged.
+      If String.IsNullOrWhiteSpace(strOrderBy) Then Return "(SELECT NULL)"
       Return strOrderBy
    End Function
 

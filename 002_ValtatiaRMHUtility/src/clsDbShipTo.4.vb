@@ -51,8 +51,8 @@ Partial Friend NotInheritable Class clsDbShipTo
     ''' <param name="strOrderBy">Sort string</param>
     ''' <returns>Filled clsDtShipTo</returns>
     Friend Shared Function GetDataTableSort(ByVal strOrderBy As String) As clsDtShipTo
-        ' Same query as GetDataTable() plus ORDER BY. strOrderBy must be a non-empty list of
-        ' columns, each with an optional ASC or DESC.
+        ' Same query as GetDataTable() plus ORDER BY. strOrderBy must be a list of columns, each
+        ' with an optional ASC or DESC.
         Dim strSQL As String
 
         Try
@@ -346,7 +346,7 @@ Partial Friend NotInheritable Class clsDbShipTo
     ''' <returns>Filled clsDtShipTo</returns>
     Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal intID As Integer) As clsDtShipTo
         ' The sort string is still checked by ValidOrderBy here. An empty or Nothing strOrderBy
-        ' makes the query fail even though the result is filtered to a single ID.
+        ' leaves the order unspecified.
         Dim strSQL As String
 
         Try
@@ -420,8 +420,8 @@ Partial Friend NotInheritable Class clsDbShipTo
     ''' <param name="strOrderBy">Column(s) to sort by</param>
     ''' <returns>Filled clsDsShipTo</returns>
     Friend Shared Function GetDataSetSort(ByVal strOrderBy As String) As clsDsShipTo
-        ' Same query as GetDataSet() plus ORDER BY. strOrderBy must be a non-empty sort list that
-        ' passes ValidOrderBy.
+        ' Same query as GetDataSet() plus ORDER BY. strOrderBy must be a sort list that passes
+        ' ValidOrderBy.
         Dim strSQL As String
 
         Try
@@ -692,16 +692,14 @@ Partial Friend NotInheritable Class clsDbShipTo
     ''' <param name="strOrderBy">Sort string</param>
     ''' <returns>The sort string</returns>
     Private Shared Function ValidOrderBy(ByVal strOrderBy As String) As String
-        ' Allows only word characters (letters, digits, underscore), whitespace, square brackets,
-        ' dots and commas, so "[City] DESC, Zip" or "dbo.ShipTo.Name ASC" pass but any value with
-        ' a semicolon, quote, dash or parenthesis is rejected. The pattern ends in *, so an empty
-        ' string also passes.
+        ' Allows only column names, each optionally followed by ASC or DESC, separated by commas,
+        ' so "[City] DESC, Zip" or "dbo.ShipTo.Name ASC" pass but any value with
+        ' a semicolon, quote, dash or parenthesis is rejected. An empty string also passes.
         If strOrderBy IsNot Nothing AndAlso Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", Text.RegularExpressions.RegexOptions.IgnoreCase) Then
             Throw New ApplicationException("Invalid sort order: " & strOrderBy)
         End If
-        ' Nothing is returned as Nothing. Concatenating it with & in VB gives an empty string, so
-        ' the caller builds "ORDER BY " with no column. The server rejects that query, and the
-        ' caller's Catch wraps the error in an ApplicationException.
+        ' Nothing or blank text gives "(SELECT NULL)", which leaves the order unspecified.
+        If String.IsNullOrWhiteSpace(strOrderBy) Then Return "(SELECT NULL)"
         Return strOrderBy
     End Function
 

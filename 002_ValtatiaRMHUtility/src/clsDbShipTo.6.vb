@@ -18,9 +18,9 @@ Partial Friend NotInheritable Class clsDbShipTo
     ''' </summary>
     Private Shared Function SafeOrderBy(ByVal strOrderBy As String) As String
 
-        ' Nothing becomes an empty string instead of an exception.
-        If strOrderBy Is Nothing Then
-            Return ""
+        ' Nothing or blank text gives "(SELECT NULL)", which leaves the order unspecified.
+        If String.IsNullOrWhiteSpace(strOrderBy) Then
+            Return "(SELECT NULL)"
         End If
 
         If Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", Text.RegularExpressions.RegexOptions.IgnoreCase) Then

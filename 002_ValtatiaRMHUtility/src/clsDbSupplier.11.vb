@@ -26,14 +26,13 @@ Partial Friend NotInheritable Class clsDbSupplier
         Try
             Const CONST_STR_SQL_STATEMENT As String = "SELECT [Country], [HQID], [LastUpdated], [State], [ID], [SupplierName], [ContactName], [Address1], [Address2], [City], [Zip], [EmailAddress], [WebPageAddress], [Code], [DBTimeStamp], [AccountNumber], [TaxNumber], [CurrencyID], [PhoneNumber], [FaxNumber], [CustomText1], [CustomText2], [CustomText3], [CustomText4], [CustomText5], [CustomNumber1], [CustomNumber2], [CustomNumber3], [CustomNumber4], [CustomNumber5], [CustomDate1], [CustomDate2], [CustomDate3], [CustomDate4], [CustomDate5], [Notes], [Terms], [SyncGuid] FROM [Supplier] ORDER BY "
             Dim strSql As String = CONST_STR_SQL_STATEMENT
-            ' The pattern admits only letters, digits, underscores, square brackets, whitespace,
-            ' commas and dots. For example, "[SupplierName] DESC, City" passes, while anything
-            ' containing parentheses, quotes, semicolons or hyphens is rejected before any SQL is
-            ' built. Appending "" turns Nothing into an empty string, which passes the check but
-            ' leaves the statement ending in a bare ORDER BY that the server rejects. Callers must
-            ' therefore name at least one column.
+            ' The pattern admits only a comma-separated list of column names, each optionally
+            ' followed by ASC or DESC. For example, "[SupplierName] DESC, City" passes, while
+            ' anything containing parentheses, quotes, semicolons or hyphens is rejected before any
+            ' SQL is built. Appending "" turns Nothing into an empty string, which passes the check
+            ' and leaves the order unspecified.
             If Not Regex.IsMatch(strOrderBy & "", "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid order by condition: " & strOrderBy)
-            strSql &= strOrderBy
+            strSql &= If(String.IsNullOrWhiteSpace(strOrderBy), "(SELECT NULL)", strOrderBy)
             ' Command
             Using scmSelect As SqlCommand = New SqlCommand(strSql, scConnection, stTransaction)
                 ' Fill data set
@@ -155,11 +154,11 @@ Partial Friend NotInheritable Class clsDbSupplier
                 strSql &= " WHERE " & Join(alstr.ToArray(), " AND ")
             End If
             ' The order-by clause is checked only after the WHERE clause is built, so a bad
-            ' parameter name is reported before a bad sort. The same character rule applies here,
-            ' and an empty or Nothing value leaves a bare ORDER BY the server rejects.
+            ' parameter name is reported before a bad sort. The same rule applies here, and an empty
+            ' or Nothing value leaves the rows unsorted.
             If Not Regex.IsMatch(strOrderBy & "", "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid order by condition: " & strOrderBy)
             ' ORDER BY must follow WHERE in the statement, which is why it is appended last.
-            strSql &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSql &= " ORDER BY " & strOrderBy
             ' Command
             Using scmSelect As SqlCommand = New SqlCommand(strSql, scConnection, stTransaction)
                 ' Add parameters
@@ -275,11 +274,11 @@ Partial Friend NotInheritable Class clsDbSupplier
                 strSql &= " WHERE " & Join(alstr.ToArray(), " AND ")
             End If
             ' Validation follows the WHERE build, so parameter errors are reported first. Only
-            ' word characters, brackets, whitespace, commas and dots are allowed, and an empty
-            ' value leaves a bare ORDER BY.
+            ' column names, each optionally followed by ASC or DESC, are allowed, and an empty
+            ' value leaves the rows unsorted.
             If Not Regex.IsMatch(strOrderBy & "", "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid order by condition: " & strOrderBy)
             ' ORDER BY must come after WHERE, hence the append after the conditions.
-            strSql &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSql &= " ORDER BY " & strOrderBy
             ' Command
             Using scmSelect As SqlCommand = New SqlCommand(strSql, scConnection, stTransaction)
                 ' Add parameters
@@ -358,10 +357,9 @@ Partial Friend NotInheritable Class clsDbSupplier
             ' WHERE keeps one ID.
             Const CONST_STR_SQL_STATEMENT As String = "SELECT [Country], [HQID], [LastUpdated], [State], [ID], [SupplierName], [ContactName], [Address1], [Address2], [City], [Zip], [EmailAddress], [WebPageAddress], [Code], [DBTimeStamp], [AccountNumber], [TaxNumber], [CurrencyID], [PhoneNumber], [FaxNumber], [CustomText1], [CustomText2], [CustomText3], [CustomText4], [CustomText5], [CustomNumber1], [CustomNumber2], [CustomNumber3], [CustomNumber4], [CustomNumber5], [CustomDate1], [CustomDate2], [CustomDate3], [CustomDate4], [CustomDate5], [Notes], [Terms], [SyncGuid] FROM [Supplier] WHERE [ID] = @ID ORDER BY "
             Dim strSql As String = CONST_STR_SQL_STATEMENT
-            ' Same character rule as the other sorted overloads. An empty value leaves the
-            ' statement ending in a bare ORDER BY.
+            ' Same rule as the other sorted overloads. An empty value leaves the order unspecified.
             If Not Regex.IsMatch(strOrderBy & "", "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid order by condition: " & strOrderBy)
-            strSql &= strOrderBy
+            strSql &= If(String.IsNullOrWhiteSpace(strOrderBy), "(SELECT NULL)", strOrderBy)
             ' Command
             Using scmSupplier As SqlCommand = New SqlCommand(strSql, scConnection, stTransaction)
                 ' The parameter is added after validation, so an invalid order-by clause never
@@ -440,9 +438,9 @@ Partial Friend NotInheritable Class clsDbSupplier
             Const CONST_STR_SQL_STATEMENT As String = "SELECT [Country], [HQID], [LastUpdated], [State], [ID], [SupplierName], [ContactName], [Address1], [Address2], [City], [Zip], [EmailAddress], [WebPageAddress], [Code], [DBTimeStamp], [AccountNumber], [TaxNumber], [CurrencyID], [PhoneNumber], [FaxNumber], [CustomText1], [CustomText2], [CustomText3], [CustomText4], [CustomText5], [CustomNumber1], [CustomNumber2], [CustomNumber3], [CustomNumber4], [CustomNumber5], [CustomDate1], [CustomDate2], [CustomDate3], [CustomDate4], [CustomDate5], [Notes], [Terms], [SyncGuid] FROM [Supplier] ORDER BY "
             Dim strSql As String = CONST_STR_SQL_STATEMENT
             ' Same check as the table overloads. Appending "" lets Nothing through as empty, which
-            ' ends the statement in a bare ORDER BY that the server rejects.
+            ' leaves the order unspecified.
             If Not Regex.IsMatch(strOrderBy & "", "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid order by condition: " & strOrderBy)
-            strSql &= strOrderBy
+            strSql &= If(String.IsNullOrWhiteSpace(strOrderBy), "(SELECT NULL)", strOrderBy)
             ' Command
             Using scmSupplier As SqlCommand = New SqlCommand(strSql, scConnection, stTransaction)
                 ' Fill data set
@@ -546,11 +544,11 @@ Partial Friend NotInheritable Class clsDbSupplier
             If alstr.Count > 0 Then
                 strSql &= " WHERE " & Join(alstr.ToArray(), " AND ")
             End If
-            ' The order-by clause may contain only word characters, brackets, whitespace, commas
-            ' and dots. An empty value leaves a bare ORDER BY.
+            ' The order-by clause may contain only column names, each optionally followed by ASC or
+            ' DESC. An empty value leaves the rows unsorted.
             If Not Regex.IsMatch(strOrderBy & "", "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid order by condition: " & strOrderBy)
             ' ORDER BY is appended after the WHERE clause because SQL requires that order.
-            strSql &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSql &= " ORDER BY " & strOrderBy
             ' Command
             Using scmSupplier As SqlCommand = New SqlCommand(strSql, scConnection, stTransaction)
                 ' Add parameters

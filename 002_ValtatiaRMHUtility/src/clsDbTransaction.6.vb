@@ -49,7 +49,7 @@ Partial Friend NotInheritable Class clsDbTransaction
       End If
 
       ' ORDER BY must follow the WHERE clause, so it is appended only after the criteria.
-      strSql &= " ORDER BY " & strOrderBy
+      If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSql &= " ORDER BY " & strOrderBy
 
       Using cmdSelect As New SqlClient.SqlCommand(strSql, scConnection)
         ' The caller's parameter objects are attached here, and their values are sent separately
@@ -121,7 +121,7 @@ Partial Friend NotInheritable Class clsDbTransaction
       Dim strSql As String
       strSql = "SELECT [ShipToID], [StoreID], [TransactionNumber], [BatchNumber], [Time], [CustomerID], [CashierID]" & _
                      ", [Total], [SalesTax], [Comment], [ReferenceNumber], [DBTimeStamp], [Status], [ExchangeID], [ChannelType], [RecallID], [RecallType], [SyncGuid] FROM [Transaction]" & _
-                                 " WHERE [TransactionNumber] = @TransactionNumber ORDER BY " & strOrderBy
+                                 " WHERE [TransactionNumber] = @TransactionNumber ORDER BY " & If(String.IsNullOrWhiteSpace(strOrderBy), "(SELECT NULL)", strOrderBy)
 
       Using cmdSelect As New SqlClient.SqlCommand(strSql, scConnection)
         cmdSelect.Parameters.AddWithValue("@TransactionNumber", intTransactionNumber)
@@ -181,7 +181,7 @@ Partial Friend NotInheritable Class clsDbTransaction
       Dim strSql As String
       strSql = "SELECT [ShipToID], [StoreID], [TransactionNumber], [BatchNumber], [Time], [CustomerID], [CashierID]" & _
                      ", [Total], [SalesTax], [Comment], [ReferenceNumber], [DBTimeStamp], [Status], [ExchangeID], [ChannelType], [RecallID], [RecallType], [SyncGuid] FROM [Transaction]" & _
-                                 " ORDER BY " & strOrderBy
+                                 " ORDER BY " & If(String.IsNullOrWhiteSpace(strOrderBy), "(SELECT NULL)", strOrderBy)
 
       Using cmdSelect As New SqlClient.SqlCommand(strSql, scConnection)
         Using daAdapter As New SqlClient.SqlDataAdapter(cmdSelect)
@@ -266,7 +266,7 @@ Partial Friend NotInheritable Class clsDbTransaction
       End If
 
       ' Appended after the WHERE clause, which SQL requires.
-      strSql &= " ORDER BY " & strOrderBy
+      If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSql &= " ORDER BY " & strOrderBy
 
       Using cmdSelect As New SqlClient.SqlCommand(strSql, scConnection)
         cmdSelect.Parameters.AddRange(aspParams)
@@ -362,7 +362,7 @@ Partial Friend NotInheritable Class clsDbTransaction
       End If
 
       ' Appended after the WHERE clause, which SQL requires.
-      strSql &= " ORDER BY " & strOrderBy
+      If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSql &= " ORDER BY " & strOrderBy
 
       Using cmdSelect As New SqlClient.SqlCommand(strSql, scConnection)
         ' The caller's parameter objects are attached here. An SqlParameter can belong to only one
@@ -428,7 +428,7 @@ Partial Friend NotInheritable Class clsDbTransaction
       Dim strSql As String
       strSql = "SELECT [ShipToID], [StoreID], [TransactionNumber], [BatchNumber], [Time], [CustomerID], [CashierID]" & _
                      ", [Total], [SalesTax], [Comment], [ReferenceNumber], [DBTimeStamp], [Status], [ExchangeID], [ChannelType], [RecallID], [RecallType], [SyncGuid] FROM [Transaction]" & _
-                                 " WHERE [TransactionNumber] = @TransactionNumber ORDER BY " & strOrderBy
+                                 " WHERE [TransactionNumber] = @TransactionNumber ORDER BY " & If(String.IsNullOrWhiteSpace(strOrderBy), "(SELECT NULL)", strOrderBy)
 
       Using cmdSelect As New SqlClient.SqlCommand(strSql, scConnection)
         cmdSelect.Parameters.AddWithValue("@TransactionNumber", intTransactionNumber)

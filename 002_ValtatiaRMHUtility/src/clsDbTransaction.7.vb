@@ -81,13 +81,13 @@ Partial Friend NotInheritable Class clsDbTransaction
             Next
             If asWhere.Count > 0 Then strSource += " WHERE " & Join(asWhere.ToArray, " AND ")
             ' The ORDER BY text is concatenated into the SQL rather than passed as a parameter, so
-            ' it is limited to word characters, brackets, whitespace, commas and dots. "[Time]
+            ' it is limited to column names, each optionally followed by ASC or DESC. "[Time]
             ' DESC, [TransactionNumber]" passes, while quotes, semicolons, parentheses and dashes
             ' are rejected. This throw is inside the Try, so callers receive it wrapped by the
             ' catch below.
             If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
             ' ORDER BY is appended after the WHERE clause because SQL requires it to come last.
-            strSource += " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSource += " ORDER BY " & strOrderBy
             strCommand = strSource
 
             Using cmd As SqlCommand = New SqlCommand(strCommand, scConnection, stTransaction)
@@ -279,7 +279,7 @@ Partial Friend NotInheritable Class clsDbTransaction
             ' character pattern as the other sort methods.
             If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
             ' With no WHERE clause, the sort applies to every row of the table.
-            strCommand = "SELECT [ShipToID], [StoreID], [TransactionNumber], [BatchNumber], [Time], [CustomerID], [CashierID], [Total], [SalesTax], [Comment], [ReferenceNumber], [DBTimeStamp], [Status], [ExchangeID], [ChannelType], [RecallID], [RecallType], [SyncGuid] FROM [Transaction] ORDER BY " & strOrderBy
+            strCommand = "SELECT [ShipToID], [StoreID], [TransactionNumber], [BatchNumber], [Time], [CustomerID], [CashierID], [Total], [SalesTax], [Comment], [ReferenceNumber], [DBTimeStamp], [Status], [ExchangeID], [ChannelType], [RecallID], [RecallType], [SyncGuid] FROM [Transaction] ORDER BY " & If(String.IsNullOrWhiteSpace(strOrderBy), "(SELECT NULL)", strOrderBy)
 
             Using cn As SqlConnection = New SqlConnection(g_strConnectionString)
                 cn.Open()
@@ -358,7 +358,7 @@ Partial Friend NotInheritable Class clsDbTransaction
             ' The sort text is checked after the WHERE clause is built, but both checks run before
             ' any connection is opened.
             If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
-            strSource += " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSource += " ORDER BY " & strOrderBy
             strCommand = strSource
 
             Using cn As SqlConnection = New SqlConnection(g_strConnectionString)
@@ -439,7 +439,7 @@ Partial Friend NotInheritable Class clsDbTransaction
             If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
             ' The order of the columns in the sort text decides precedence. For "[StoreID], [Time]
             ' DESC", rows are grouped by store and run newest first within each store.
-            strSource += " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSource += " ORDER BY " & strOrderBy
             strCommand = strSource
 
             Using cn As SqlConnection = New SqlConnection(g_strConnectionString)
@@ -503,7 +503,7 @@ Partial Friend NotInheritable Class clsDbTransaction
         Try
             ' The sort only orders the rows that carry this TransactionNumber.
             If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
-            strCommand = "SELECT [ShipToID], [StoreID], [TransactionNumber], [BatchNumber], [Time], [CustomerID], [CashierID], [Total], [SalesTax], [Comment], [ReferenceNumber], [DBTimeStamp], [Status], [ExchangeID], [ChannelType], [RecallID], [RecallType], [SyncGuid] FROM [Transaction] WHERE [TransactionNumber] = @TransactionNumber ORDER BY " & strOrderBy
+            strCommand = "SELECT [ShipToID], [StoreID], [TransactionNumber], [BatchNumber], [Time], [CustomerID], [CashierID], [Total], [SalesTax], [Comment], [ReferenceNumber], [DBTimeStamp], [Status], [ExchangeID], [ChannelType], [RecallID], [RecallType], [SyncGuid] FROM [Transaction] WHERE [TransactionNumber] = @TransactionNumber ORDER BY " & If(String.IsNullOrWhiteSpace(strOrderBy), "(SELECT NULL)", strOrderBy)
 
             Using cn As SqlConnection = New SqlConnection(g_strConnectionString)
                 cn.Open()
@@ -564,7 +564,7 @@ Partial Friend NotInheritable Class clsDbTransaction
             ' The sort text is checked before the command is built, so an invalid clause never
             ' reaches scConnection.
             If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
-            strCommand = "SELECT [ShipToID], [StoreID], [TransactionNumber], [BatchNumber], [Time], [CustomerID], [CashierID], [Total], [SalesTax], [Comment], [ReferenceNumber], [DBTimeStamp], [Status], [ExchangeID], [ChannelType], [RecallID], [RecallType], [SyncGuid] FROM [Transaction] ORDER BY " & strOrderBy
+            strCommand = "SELECT [ShipToID], [StoreID], [TransactionNumber], [BatchNumber], [Time], [CustomerID], [CashierID], [Total], [SalesTax], [Comment], [ReferenceNumber], [DBTimeStamp], [Status], [ExchangeID], [ChannelType], [RecallID], [RecallType], [SyncGuid] FROM [Transaction] ORDER BY " & If(String.IsNullOrWhiteSpace(strOrderBy), "(SELECT NULL)", strOrderBy)
 
             Using cmd As SqlCommand = New SqlCommand(strCommand, scConnection)
                 Using da As SqlDataAdapter = New SqlDataAdapter(cmd)

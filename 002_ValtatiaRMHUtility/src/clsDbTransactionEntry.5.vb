@@ -659,16 +659,15 @@ Partial Friend NotInheritable Class clsDbTransactionEntry
 
         Dim dtTable As clsDbTransactionEntry.clsDtTransactionEntry   ' DataTable
 
-        ' strOrderBy is pasted into the SQL text, so it is checked first. Only word characters,
-        ' brackets, whitespace, commas and dots pass. Example: "[Price] DESC, ID" passes;
+        ' strOrderBy is pasted into the SQL text, so it is checked first. Only column names, each
+        ' optionally followed by ASC or DESC, pass. Example: "[Price] DESC, ID" passes;
         ' "LEN(Comment)" fails on its parentheses.
         Try
 
             ' Allow only column names, brackets, commas and sort keywords in the ORDER BY clause
             If strOrderBy IsNot Nothing AndAlso Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then
-                ' An empty string passes the check and Nothing skips it. Both leave "ORDER BY"
-                ' with nothing after it, which the server rejects as a syntax error, wrapped
-                ' below.
+                ' An empty string passes the check and Nothing skips it. Both leave the order
+                ' unspecified.
                 Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
             End If
 
@@ -680,7 +679,7 @@ Partial Friend NotInheritable Class clsDbTransactionEntry
                 "[DBTimeStamp], [DiscountReasonCodeID], [ReturnReasonCodeID], " & _
                 "[TaxChangeReasonCodeID], [SalesTax], [QuantityDiscountID], " & _
                 "[ItemType], [ComputedQuantity], [TransactionTime], [IsAddMoney], [VoucherID], [SyncGuid]" & _
-                " FROM [TransactionEntry] ORDER BY " & strOrderBy
+                " FROM [TransactionEntry] ORDER BY " & If(String.IsNullOrWhiteSpace(strOrderBy), "(SELECT NULL)", strOrderBy)
 
             Using scConn As New System.Data.SqlClient.SqlConnection(g_strConnectionString)
                 ' Open connection
@@ -873,12 +872,12 @@ Partial Friend NotInheritable Class clsDbTransactionEntry
             ' Allow only column names, brackets, commas and sort keywords in the ORDER BY clause
             If strOrderBy IsNot Nothing AndAlso Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then
                 ' Same rule as the one-argument GetDataTableSort: an empty or Nothing strOrderBy
-                ' leaves a bare ORDER BY, which the server rejects.
+                ' leaves the rows unsorted.
                 Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
             End If
 
             ' Add the ORDER BY clause
-            strSQL += " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL += " ORDER BY " & strOrderBy
 
             Using scConn As New System.Data.SqlClient.SqlConnection(g_strConnectionString)
                 ' Open connection

@@ -854,13 +854,14 @@ Partial Friend NotInheritable Class clsDbTransactionEntry
 
 	' Only column names, brackets, commas, periods and spaces are allowed in a sort expression
 	Private Shared Function ValidateOrderBy(ByVal strOrderBy As String) As String
-		' An empty or Nothing expression passes, but it leaves "ORDER BY " with no column, which
-		' the server rejects. \w admits letters, digits and underscore, so "[StoreID] DESC, [ID]"
+		' An empty or Nothing expression passes and gives "(SELECT NULL)", which leaves the order
+		' unspecified. \w admits letters, digits and underscore, so "[StoreID] DESC, [ID]"
 		' passes.
 		If Not System.Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then
 			Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
 		End If
-		' The text is returned unchanged so callers can append it directly after ORDER BY.
+		' Other text is returned unchanged so callers can append it directly after ORDER BY.
+		If String.IsNullOrWhiteSpace(strOrderBy) Then Return "(SELECT NULL)"
 		Return strOrderBy
 	End Function
 

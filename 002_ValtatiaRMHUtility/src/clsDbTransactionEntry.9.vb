@@ -205,11 +205,11 @@ Partial Friend NotInheritable Class clsDbTransactionEntry
         Dim dtRecord As clsDtTransactionEntry
 
         Try
-            ' Only letters, digits, underscore, brackets, whitespace, commas and periods pass, so
+            ' Only column names, each optionally followed by ASC or DESC, pass, so
             ' "[TransactionTime] DESC, [ID]" is accepted while anything containing quotes, dashes
-            ' or parentheses is rejected. An empty string passes but leaves a bare ORDER BY, which
-            ' the server rejects. A Nothing value makes Regex.IsMatch throw; either way the caller
-            ' gets the wrapped ApplicationException.
+            ' or parentheses is rejected. An empty string passes and leaves the order unspecified.
+            ' A Nothing value makes Regex.IsMatch throw, and the caller gets the wrapped
+            ' ApplicationException.
             If Not Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then _
                 Throw New ApplicationException("Invalid sort order: " & strOrderBy)
 
@@ -223,7 +223,7 @@ Partial Friend NotInheritable Class clsDbTransactionEntry
                 " [ItemType], [ComputedQuantity], [TransactionTime], " & _
                 "[IsAddMoney], [VoucherID], [SyncGuid] " & _
                 "FROM [TransactionEntry]" & _
-                " ORDER BY " & strOrderBy
+                " ORDER BY " & If(String.IsNullOrWhiteSpace(strOrderBy), "(SELECT NULL)", strOrderBy)
             Using scCommand As New SqlCommand(sSql, scConnection, _
                 stTransaction)
                 Using sdaAdapter As New SqlDataAdapter(scCommand)
@@ -344,7 +344,7 @@ Partial Friend NotInheritable Class clsDbTransactionEntry
             ' into the SQL rather than passed as a parameter.
             If Not Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then _
                 Throw New ApplicationException("Invalid sort order: " & strOrderBy)
-            sSql += " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then sSql += " ORDER BY " & strOrderBy
 
             Using scCommand As New SqlCommand(sSql, scConnection, stTransaction)
                 scCommand.Parameters.AddRange(aspParams)
@@ -472,11 +472,11 @@ Partial Friend NotInheritable Class clsDbTransactionEntry
                 End If
             Next
             If asWhere.Count > 0 Then sSql += " WHERE " & Join(asWhere.ToArray, " AND ")
-            ' The same character rule as the other sort methods applies. An empty string passes
-            ' this check but fails at the server.
+            ' The same rule as the other sort methods applies. An empty string passes this check
+            ' and leaves the rows unsorted.
             If Not Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then _
                 Throw New ApplicationException("Invalid sort order: " & strOrderBy)
-            sSql += " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then sSql += " ORDER BY " & strOrderBy
 
             Using scCommand As New SqlCommand(sSql, scConnection, stTransaction)
                 scCommand.Parameters.AddRange(aspParams)
@@ -574,7 +574,7 @@ Partial Friend NotInheritable Class clsDbTransactionEntry
                     " [TransactionTime], [IsAddMoney], [VoucherID], [SyncGuid] " & _
                 "FROM [TransactionEntry] " & _
                 "WHERE [ID] = @ID" & _
-                " ORDER BY " & strOrderBy
+                " ORDER BY " & If(String.IsNullOrWhiteSpace(strOrderBy), "(SELECT NULL)", strOrderBy)
             Using scCommand As New SqlCommand(sSql, scConnection, stTransaction)
                 scCommand.Parameters.AddWithValue("@ID", intID)
                 Using sdaAdapter As New SqlDataAdapter(scCommand)
@@ -670,7 +670,7 @@ Partial Friend NotInheritable Class clsDbTransactionEntry
                 " [ItemType], [ComputedQuantity], [TransactionTime], " & _
                 "[IsAddMoney], [VoucherID], [SyncGuid] " & _
                 "FROM [TransactionEntry]" & _
-                " ORDER BY " & strOrderBy
+                " ORDER BY " & If(String.IsNullOrWhiteSpace(strOrderBy), "(SELECT NULL)", strOrderBy)
             Using scCommand As New SqlCommand(sSql, scConnection, stTransaction)
                 Using sdaAdapter As New SqlDataAdapter(scCommand)
                     dsRecord = New clsDsTransactionEntry

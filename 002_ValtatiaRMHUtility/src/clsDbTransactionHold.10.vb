@@ -269,16 +269,16 @@ Partial Friend NotInheritable Class clsDbTransactionHold
 
     'Only column names, brackets, commas, dots and sort directions may appear in an ORDER BY clause
     Private Shared Function ValidateOrderBy(ByVal strOrderBy As String) As String
-        ' The pattern allows only letters, digits, underscores, whitespace, square brackets,
-        ' commas and dots. "[StoreID] DESC, TransactionTime" passes, while anything with a
-        ' semicolon, quote, parenthesis or hyphen is rejected. The star also accepts an empty
-        ' string, and Nothing skips the check entirely; in both cases the text is returned as
-        ' given.
+        ' The pattern allows only column names, each optionally followed by ASC or DESC,
+        ' separated by commas. "[StoreID] DESC, TransactionTime" passes, while anything with a
+        ' semicolon, quote, parenthesis or hyphen is rejected. An empty string passes, and Nothing
+        ' skips the check entirely; both give "(SELECT NULL)", which leaves the order unspecified.
         If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then
             ' This throw happens while the caller is still building its SQL inside its own Try, so
             ' the caller's Catch wraps it once more in the method's ApplicationException.
             Throw New ApplicationException("Invalid ORDER BY expression: " & strOrderBy)
         End If
+        If String.IsNullOrWhiteSpace(strOrderBy) Then Return "(SELECT NULL)"
         Return strOrderBy
     End Function
 

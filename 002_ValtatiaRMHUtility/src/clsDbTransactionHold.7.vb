@@ -221,13 +221,12 @@ Partial Friend NotInheritable Class clsDbTransactionHold
     Friend Shared Function GetDataTableSort(ByVal strOrderBy As String) As clsDtTransactionHold
         Dim dtResult As clsDtTransactionHold
         Try
-            ' The pattern admits word characters, whitespace, brackets, commas and dots. So
+            ' The pattern admits only column names, each optionally followed by ASC or DESC. So
             ' "[StoreID] DESC, [TransactionTime]" passes, while quotes, semicolons, parentheses
             ' and dashes are refused. Nothing skips the check and an empty string passes it. Both
-            ' leave ORDER BY with no expression, which the server rejects, so callers pass a
-            ' non-empty expression.
+            ' leave the order unspecified.
             If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
-            Dim strSQL As String = "SELECT [ID], [StoreID], [TransactionType], [HoldComment], [RecallID], [Comment], [PriceLevel], [DiscountMethod], [DiscountPercent], [Taxable], [CustomerID], [DeltaDeposit], [DepositOverride], [DepositPrevious], [PaymentsPrevious], [TaxPrevious], [SalesRepID], [ShipToID], [TransactionTime], [ExpirationOrDueDate], [ReturnMode], [ReferenceNumber], [ShippingChargePurchased], [ShippingChargeOverride], [ShippingServiceID], [ShippingTrackingNumber], [ShippingNotes], [DBTimeStamp], [ReasonCodeID], [ExchangeID], [ChannelType], [DefaultDiscountReasonCodeID], [DefaultReturnReasonCodeID], [DefaultTaxChangeReasonCodeID], [BatchNumber], [SyncGuid] FROM [TransactionHold] ORDER BY " & strOrderBy
+            Dim strSQL As String = "SELECT [ID], [StoreID], [TransactionType], [HoldComment], [RecallID], [Comment], [PriceLevel], [DiscountMethod], [DiscountPercent], [Taxable], [CustomerID], [DeltaDeposit], [DepositOverride], [DepositPrevious], [PaymentsPrevious], [TaxPrevious], [SalesRepID], [ShipToID], [TransactionTime], [ExpirationOrDueDate], [ReturnMode], [ReferenceNumber], [ShippingChargePurchased], [ShippingChargeOverride], [ShippingServiceID], [ShippingTrackingNumber], [ShippingNotes], [DBTimeStamp], [ReasonCodeID], [ExchangeID], [ChannelType], [DefaultDiscountReasonCodeID], [DefaultReturnReasonCodeID], [DefaultTaxChangeReasonCodeID], [BatchNumber], [SyncGuid] FROM [TransactionHold] ORDER BY " & If(String.IsNullOrWhiteSpace(strOrderBy), "(SELECT NULL)", strOrderBy)
             Using cn As New SqlConnection(mdlDeclaration.g_strConnectionString)
                 cn.Open()
                 Using cmd As New SqlCommand(strSQL, cn)
@@ -289,7 +288,7 @@ Partial Friend NotInheritable Class clsDbTransactionHold
 
     ''' <summary>
     ''' Same exact-match filter as GetDataTable with parameters, followed by ORDER BY. strOrderBy
-    ''' follows the same pattern and non-empty rule as GetDataTableSort.
+    ''' follows the same pattern as GetDataTableSort.
     ''' </summary>
     Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal ParamArray aspParams As SqlParameter()) As clsDtTransactionHold
         Dim dtResult As clsDtTransactionHold
@@ -307,7 +306,7 @@ Partial Friend NotInheritable Class clsDbTransactionHold
             ' connection opens, so an invalid expression costs no round trip. Filters and sort
             ' combine as in "WHERE [StoreID] = @StoreID ORDER BY [ID]".
             If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
-            strSQL = strSQL & " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL = strSQL & " ORDER BY " & strOrderBy
             Using cn As New SqlConnection(mdlDeclaration.g_strConnectionString)
                 cn.Open()
                 Using cmd As New SqlCommand(strSQL, cn)
@@ -393,7 +392,7 @@ Partial Friend NotInheritable Class clsDbTransactionHold
             Next
             If lstWhere.Count > 0 Then strSQL = strSQL & " WHERE " & Join(lstWhere.ToArray(), " AND ")
             If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
-            strSQL = strSQL & " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL = strSQL & " ORDER BY " & strOrderBy
             Using cn As New SqlConnection(mdlDeclaration.g_strConnectionString)
                 cn.Open()
                 Using cmd As New SqlCommand(strSQL, cn)

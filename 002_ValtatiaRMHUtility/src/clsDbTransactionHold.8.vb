@@ -18,8 +18,8 @@ Partial Friend NotInheritable Class clsDbTransactionHold
         Dim dtTarget As clsDtTransactionHold
 
         Try
-            ' The sort text is pasted into the SQL as written, so it may hold only letters,
-            ' digits, underscores, square brackets, whitespace, commas and dots. For example,
+            ' The sort text is pasted into the SQL as written, so it may hold only column names,
+            ' each optionally followed by ASC or DESC. For example,
             ' "[TransactionTime] DESC, [ID]" passes, but any text with a semicolon, quote, dash or
             ' parenthesis is refused before the connection is opened.
             If Not System.Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid sort order: " & strOrderBy)
@@ -66,7 +66,7 @@ Partial Friend NotInheritable Class clsDbTransactionHold
                 "[SyncGuid] " & _
                 "FROM [TransactionHold] " & _
                 "WHERE [ID] = @ID " & _
-                "ORDER BY " & strOrderBy
+                "ORDER BY " & If(String.IsNullOrWhiteSpace(strOrderBy), "(SELECT NULL)", strOrderBy)
 
             Using cnAdo As New SqlConnection(g_strConnectionString)
                 cnAdo.Open()
@@ -190,8 +190,7 @@ Partial Friend NotInheritable Class clsDbTransactionHold
 
         Try
             ' Nothing becomes an empty string, so the regex check itself does not fail on a null.
-            ' An empty sort passes the check but leaves "ORDER BY" with nothing after it. The
-            ' server rejects that statement, and the error comes back wrapped like any other.
+            ' An empty sort passes the check and leaves the order unspecified.
             If Not System.Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid sort order: " & strOrderBy)
 
             Dim mc_strSQL As String = _
@@ -233,7 +232,7 @@ Partial Friend NotInheritable Class clsDbTransactionHold
                 "[BatchNumber], " & _
                 "[SyncGuid] " & _
                 "FROM [TransactionHold] " & _
-                "ORDER BY " & strOrderBy
+                "ORDER BY " & If(String.IsNullOrWhiteSpace(strOrderBy), "(SELECT NULL)", strOrderBy)
 
             Using cnAdo As New SqlConnection(g_strConnectionString)
                 cnAdo.Open()
@@ -435,7 +434,7 @@ Partial Friend NotInheritable Class clsDbTransactionHold
             ' rejected sort therefore never reaches the server.
             If Not System.Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid sort order: " & strOrderBy)
             ' ORDER BY must follow WHERE, which is why the sort is appended last.
-            mc_strSQL &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then mc_strSQL &= " ORDER BY " & strOrderBy
 
             Using cnAdo As New SqlConnection(g_strConnectionString)
                 cnAdo.Open()
@@ -643,7 +642,7 @@ Partial Friend NotInheritable Class clsDbTransactionHold
             ' Checked after the WHERE clause is built and before the connection opens, so a
             ' rejected sort never reaches the server.
             If Not System.Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid sort order: " & strOrderBy)
-            mc_strSQL &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then mc_strSQL &= " ORDER BY " & strOrderBy
 
             Using cnAdo As New SqlConnection(g_strConnectionString)
                 cnAdo.Open()
@@ -803,7 +802,7 @@ Partial Friend NotInheritable Class clsDbTransactionHold
                 "[SyncGuid] " & _
                 "FROM [TransactionHold] " & _
                 "WHERE [ID] = @ID " & _
-                "ORDER BY " & strOrderBy
+                "ORDER BY " & If(String.IsNullOrWhiteSpace(strOrderBy), "(SELECT NULL)", strOrderBy)
 
             Using cnAdo As New SqlConnection(g_strConnectionString)
                 cnAdo.Open()

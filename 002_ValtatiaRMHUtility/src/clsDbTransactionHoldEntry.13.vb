@@ -118,7 +118,7 @@ Partial Friend NotInheritable Class clsDbTransactionHoldEntry
 				strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 			End If
 
-			' Only word characters, square brackets, whitespace, commas and dots pass this check.
+			' Only column names, each optionally followed by ASC or DESC, pass this check.
 			' "[TransactionTime] DESC, [ID]" and "[TransactionHoldEntry].[ID]" are accepted, while
 			' a semicolon, quote, parenthesis or hyphen is rejected. The key is then appended to
 			' the SQL text exactly as written, so it must also be valid ORDER BY syntax for this
@@ -128,7 +128,7 @@ Partial Friend NotInheritable Class clsDbTransactionHoldEntry
 			End If
 			' ORDER BY has to follow the WHERE clause in the statement, so it is appended only
 			' after the filter is complete.
-			strSQL &= " ORDER BY " & strOrderBy
+			If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
 
 			Using cnDB As New SqlConnection(mdlDeclaration.g_strConnectionString)
 				cnDB.Open()
@@ -212,7 +212,7 @@ Partial Friend NotInheritable Class clsDbTransactionHoldEntry
 				"[DBTimeStamp], [DiscountReasonCodeID], [ReturnReasonCodeID], [TaxChangeReasonCodeID], [ItemTaxID], [ComponentQuantityReserved], " & _
 				"[TransactionTime], [IsAddMoney], [VoucherID], [SyncGuid] FROM [TransactionHoldEntry]" & _
 				" WHERE [ID] = @ID" & _
-				" ORDER BY " & strOrderBy
+				" ORDER BY " & If(String.IsNullOrWhiteSpace(strOrderBy), "(SELECT NULL)", strOrderBy)
 
 			Using cnDB As New SqlConnection(mdlDeclaration.g_strConnectionString)
 				cnDB.Open()
@@ -289,7 +289,7 @@ Partial Friend NotInheritable Class clsDbTransactionHoldEntry
 				"[ItemID], [SalesRepID], [SerialNumber1], [SerialNumber2], [SerialNumber3], [VoucherNumber], [VoucherExpirationDate], " & _
 				"[DBTimeStamp], [DiscountReasonCodeID], [ReturnReasonCodeID], [TaxChangeReasonCodeID], [ItemTaxID], [ComponentQuantityReserved], " & _
 				"[TransactionTime], [IsAddMoney], [VoucherID], [SyncGuid] FROM [TransactionHoldEntry]" & _
-				" ORDER BY " & strOrderBy
+				" ORDER BY " & If(String.IsNullOrWhiteSpace(strOrderBy), "(SELECT NULL)", strOrderBy)
 
 			Using cmDB As New SqlCommand(strSQL, scConnection)
 				Using sdaDataAdapter As New SqlDataAdapter(cmDB)
@@ -393,7 +393,7 @@ Partial Friend NotInheritable Class clsDbTransactionHoldEntry
 			If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then
 				Throw New ApplicationException("Invalid sort key: " & strOrderBy)
 			End If
-			strSQL &= " ORDER BY " & strOrderBy
+			If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
 
 			Using cmDB As New SqlCommand(strSQL, scConnection)
 				cmDB.Parameters.AddRange(aspParams)
@@ -503,7 +503,7 @@ Partial Friend NotInheritable Class clsDbTransactionHoldEntry
 			End If
 			' The validated key goes after the WHERE clause. With no search parameters the
 			' statement is just the SELECT plus the ORDER BY.
-			strSQL &= " ORDER BY " & strOrderBy
+			If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
 
 			Using cmDB As New SqlCommand(strSQL, scConnection)
 				cmDB.Parameters.AddRange(aspParams)
@@ -580,7 +580,7 @@ Partial Friend NotInheritable Class clsDbTransactionHoldEntry
 				"[DBTimeStamp], [DiscountReasonCodeID], [ReturnReasonCodeID], [TaxChangeReasonCodeID], [ItemTaxID], [ComponentQuantityReserved], " & _
 				"[TransactionTime], [IsAddMoney], [VoucherID], [SyncGuid] FROM [TransactionHoldEntry]" & _
 				" WHERE [ID] = @ID" & _
-				" ORDER BY " & strOrderBy
+				" ORDER BY " & If(String.IsNullOrWhiteSpace(strOrderBy), "(SELECT NULL)", strOrderBy)
 
 			Using cmDB As New SqlCommand(strSQL, scConnection)
 				cmDB.Parameters.AddWithValue("@ID", intID)
@@ -654,7 +654,7 @@ Partial Friend NotInheritable Class clsDbTransactionHoldEntry
 				"[ItemID], [SalesRepID], [SerialNumber1], [SerialNumber2], [SerialNumber3], [VoucherNumber], [VoucherExpirationDate], " & _
 				"[DBTimeStamp], [DiscountReasonCodeID], [ReturnReasonCodeID], [TaxChangeReasonCodeID], [ItemTaxID], [ComponentQuantityReserved], " & _
 				"[TransactionTime], [IsAddMoney], [VoucherID], [SyncGuid] FROM [TransactionHoldEntry]" & _
-				" ORDER BY " & strOrderBy
+				" ORDER BY " & If(String.IsNullOrWhiteSpace(strOrderBy), "(SELECT NULL)", strOrderBy)
 
 			' The same transaction rules apply here: the connection must be open and must own
 			' stTransaction. The ORDER BY key has already been checked above.

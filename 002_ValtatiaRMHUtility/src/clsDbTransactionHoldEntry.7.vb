@@ -347,8 +347,7 @@ Partial Friend NotInheritable Class clsDbTransactionHoldEntry
       ' by ASC or DESC. So "[Price] DESC, [ID]" passes, but text with a semicolon, quote, dash or
       ' parenthesis throws. Only the shape is checked: a word that is not a column still fails
       ' when the query runs.
-      ' Nothing and "" pass here. Callers then append "ORDER BY " with no column, which SQL Server
-      ' rejects, and that error is wrapped like any other.
+      ' Nothing and "" pass here, and callers then leave the order unspecified.
       If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then
          Throw New ApplicationException("Invalid sort columns: " & strOrderBy)
       End If
@@ -485,7 +484,7 @@ Partial Friend NotInheritable Class clsDbTransactionHoldEntry
                "[VoucherID], " & _
                "[SyncGuid] " & _
             "FROM [TransactionHoldEntry] " & _
-            "ORDER BY " & strOrderBy
+            "ORDER BY " & If(String.IsNullOrWhiteSpace(strOrderBy), "(SELECT NULL)", strOrderBy)
          
          'Execute the query.
          Using cnn As New SqlConnection(g_strConnectionString)
@@ -687,7 +686,7 @@ Partial Friend NotInheritable Class clsDbTransactionHoldEntry
          ' ORDER BY must follow the WHERE clause in SQL Server, so it is appended only after the
          ' criteria. The check on the line above runs first, so unchecked sort text never reaches
          ' the query.
-         strQuery &= " ORDER BY " & strOrderBy
+         If Not String.IsNullOrWhiteSpace(strOrderBy) Then strQuery &= " ORDER BY " & strOrderBy
          
          'Execute the query.
          Using cnn As New SqlConnection(g_strConnectionString)
@@ -896,7 +895,7 @@ Partial Friend NotInheritable Class clsDbTransactionHoldEntry
          CheckOrderByColumns(strOrderBy)
          ' Appended after the WHERE clause, as SQL Server requires, and only once the check above
          ' has passed.
-         strQuery &= " ORDER BY " & strOrderBy
+         If Not String.IsNullOrWhiteSpace(strOrderBy) Then strQuery &= " ORDER BY " & strOrderBy
          
          'Execute the query.
          Using cnn As New SqlConnection(g_strConnectionString)
@@ -1067,7 +1066,7 @@ Partial Friend NotInheritable Class clsDbTransactionHoldEntry
                "[SyncGuid] " & _
             "FROM [TransactionHoldEntry] " & _
             "WHERE [ID] = @ID " & _
-            "ORDER BY " & strOrderBy
+            "ORDER BY " & If(String.IsNullOrWhiteSpace(strOrderBy), "(SELECT NULL)", strOrderBy)
          
          'Execute the query.
          Using cnn As New SqlConnection(g_strConnectionString)

@@ -37,7 +37,7 @@ Partial Friend NotInheritable Class clsDbWorksheet_PurchaseOrder
                         "[SyncGuid] " & _
                     "FROM [Worksheet_PurchaseOrder] " & _
                     "WHERE [ID] = @ID " & _
-                    "ORDER BY " & strOrderBy
+                    "ORDER BY " & If(String.IsNullOrWhiteSpace(strOrderBy), "(SELECT NULL)", strOrderBy)
 
             ' Each call opens its own connection from g_strConnectionString and releases it at End
             ' Using, even when Fill throws.
@@ -827,7 +827,7 @@ Partial Friend NotInheritable Class clsDbWorksheet_PurchaseOrder
                         "[DBTimeStamp], " & _
                         "[SyncGuid] " & _
                     "FROM [Worksheet_PurchaseOrder] " & _
-                    "ORDER BY " & strOrderBy
+                    "ORDER BY " & If(String.IsNullOrWhiteSpace(strOrderBy), "(SELECT NULL)", strOrderBy)
 
             Using sqlCommand As New SqlClient.SqlCommand(strSQL, scConnection)
 
@@ -1005,7 +1005,7 @@ Partial Friend NotInheritable Class clsDbWorksheet_PurchaseOrder
                 Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
             End If
             '*** Add ORDER BY clause to SQL statement. ***
-            strSQL &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
 
             ' The command carries both the bound filter values and the screened ORDER BY text.
             Using sqlCommand As New SqlClient.SqlCommand(strSQL, scConnection)
@@ -1212,7 +1212,7 @@ Partial Friend NotInheritable Class clsDbWorksheet_PurchaseOrder
                 Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
             End If
             '*** Add ORDER BY clause to SQL statement. ***
-            strSQL &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
 
             ' LIKE patterns and equality values are both bound here, so wildcard text never enters
             ' the SQL string.

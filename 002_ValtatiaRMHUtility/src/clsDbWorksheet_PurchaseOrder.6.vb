@@ -21,11 +21,11 @@ Partial Friend NotInheritable Class clsDbWorksheet_PurchaseOrder
     ''' </summary>
     Private Shared Sub ValidateOrderBy(ByVal strOrderBy As String)
 
-        ' Nothing is not checked here, and the caller still appends it after "ORDER BY ".
+        ' Nothing is not checked here, and the caller then leaves the order unspecified.
         If strOrderBy Is Nothing Then Exit Sub
 
-        ' Only word characters, whitespace, square brackets, commas and dots pass. "[Price] DESC,
-        ' [ID]" is accepted, while anything holding ';', quotes, parentheses or '-' is rejected
+        ' Only column names, each optionally followed by ASC or DESC, pass. "[Price] DESC, [ID]"
+        ' is accepted, while anything holding ';', quotes, parentheses or '-' is rejected
         ' before it reaches the SQL text.
         If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then
 
@@ -95,7 +95,7 @@ Partial Friend NotInheritable Class clsDbWorksheet_PurchaseOrder
                    & "[OrderNumber], [Price], [StoreID], [TaxRate], [DBTimeStamp], [SyncGuid] " _
                    & "FROM [Worksheet_PurchaseOrder] " _
                    & "WHERE [ID] = @ID " _
-                   & "ORDER BY " & strOrderBy
+                   & "ORDER BY " & If(String.IsNullOrWhiteSpace(strOrderBy), "(SELECT NULL)", strOrderBy)
 
             Using sqlCommand As New SqlClient.SqlCommand(strSql, scConnection)
 
@@ -166,7 +166,7 @@ Partial Friend NotInheritable Class clsDbWorksheet_PurchaseOrder
             strSql = "SELECT [ID], [WorksheetID], [ItemDescription], [QuantityOrdered], [ItemID], [DetailID], " _
                    & "[OrderNumber], [Price], [StoreID], [TaxRate], [DBTimeStamp], [SyncGuid] " _
                    & "FROM [Worksheet_PurchaseOrder] " _
-                   & "ORDER BY " & strOrderBy
+                   & "ORDER BY " & If(String.IsNullOrWhiteSpace(strOrderBy), "(SELECT NULL)", strOrderBy)
 
             Using sqlCommand As New SqlClient.SqlCommand(strSql, scConnection)
 
@@ -287,7 +287,7 @@ Partial Friend NotInheritable Class clsDbWorksheet_PurchaseOrder
             ' before a bad sort clause.
             ValidateOrderBy(strOrderBy)
 
-            strSql &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSql &= " ORDER BY " & strOrderBy
 
             Using sqlCommand As New SqlClient.SqlCommand(strSql, scConnection)
 
@@ -416,7 +416,7 @@ Partial Friend NotInheritable Class clsDbWorksheet_PurchaseOrder
 
             ValidateOrderBy(strOrderBy)
 
-            strSql &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSql &= " ORDER BY " & strOrderBy
 
             Using sqlCommand As New SqlClient.SqlCommand(strSql, scConnection)
 
@@ -493,7 +493,7 @@ Partial Friend NotInheritable Class clsDbWorksheet_PurchaseOrder
                    & "[OrderNumber], [Price], [StoreID], [TaxRate], [DBTimeStamp], [SyncGuid] " _
                    & "FROM [Worksheet_PurchaseOrder] " _
                    & "WHERE [ID] = @ID " _
-                   & "ORDER BY " & strOrderBy
+                   & "ORDER BY " & If(String.IsNullOrWhiteSpace(strOrderBy), "(SELECT NULL)", strOrderBy)
 
             Using sqlCommand As New SqlClient.SqlCommand(strSql, scConnection)
 

@@ -109,5 +109,20 @@ Public Class DataAccessTests
         Next
     End Sub
 
+    <Fact>
+    Public Sub AnEmptySortReturnsTheRowsUnsorted()
+        InsertRow(New clsDbCustomer.clsDtCustomer, "LastName", "Adams")
+        Execute("INSERT INTO [Batch] ([StoreID]) VALUES (1)")
+        Dim dsCustomer As New DataSet, dsBatch As New DataSet
+        Dim tX As SqlTransaction = Nothing
+        clsDbCustomer.FillSort(dsCustomer, "", New SqlParameter("@Company", ""))
+        Using cn As New SqlConnection(g_strConnectionString)
+            Assert.Equal(1, clsDbCustomer.GetDataSetSort("", cn, tX, New SqlParameter("@Company", "")).Tables("Customer").Rows.Count)
+            clsDbBatch.FillLikeSort(dsBatch, "", cn, tX)
+        End Using
+        Assert.Equal(1, dsCustomer.Tables("Customer").Rows.Count)
+        Assert.Equal(1, dsBatch.Tables("Batch").Rows.Count)
+    End Sub
+
 
 End Class

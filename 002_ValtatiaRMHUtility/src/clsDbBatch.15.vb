@@ -452,7 +452,7 @@ Partial Friend Class clsDtBatch
         Dim rowclsDrBatch As clsDrBatch = CType(Me.NewRow,clsDrBatch)
         ' ItemArray assigns values by position, not by name. Element i goes into column i in the
         ' order InitClass adds the columns, so this array must follow that order exactly.
-        Dim columnValuesArray() As Object = New Object() {CustomerDepositMade, CustomerDepositRedeemed, LastUpdated, StoreID, BatchNumber, Status, RegisterID, OpeningTime, ClosingTime, OpeningTotal, ClosingTotal, Sales, Returns, Tax, SalesPlusTax, Commission, PaidOut, Dropped, PaidOnAccount, PaidToAccount, CustomerCount, NoSalesCount, AbortedTransCount, TotalTendered, TotalChange, Discounts, CostOfGoods, LayawayPaid, LayawayClosed, Shipping, TenderRoundingError, DebitSurcharge, CashBackSurcharge, Vouchers, SyncGuid}
+        Dim columnValuesArray() As Object = New Object() {CustomerDepositMade, CustomerDepositRedeemed, LastUpdated, StoreID, BatchNumber, Status, RegisterID, OpeningTime, ClosingTime, OpeningTotal, ClosingTotal, Sales, Returns, Tax, SalesPlusTax, Commission, PaidOut, Dropped, PaidOnAccount, PaidToAccount, CustomerCount, NoSalesCount, AbortedTransCount, TotalTendered, TotalChange, Discounts, CostOfGoods, LayawayPaid, LayawayClosed, Shipping, Nothing, TenderRoundingError, DebitSurcharge, CashBackSurcharge, Vouchers, SyncGuid}
         rowclsDrBatch.ItemArray = columnValuesArray
         ' Adding the row fires BatchRowChanging and BatchRowChanged with the Add action, and runs
         ' the non-null checks on every column.

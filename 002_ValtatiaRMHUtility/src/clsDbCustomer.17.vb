@@ -110,14 +110,14 @@ Partial Friend NotInheritable Class clsDbCustomer
             ' The conditions are joined with AND, so a row must match all of them. For example,
             ' "@StoreID" and "@City" give "WHERE [StoreID] = @StoreID AND [City] = @City".
             If lstParams.Count > 0 Then strSQL &= " WHERE " & Join(lstParams.ToArray, " AND ")
-            ' The sort text is pasted into the SQL, so it may hold only word characters,
-            ' whitespace, square brackets, commas and periods. "[LastName] DESC, [FirstName]"
+            ' The sort text is pasted into the SQL, so it may hold only column names, each
+            ' optionally followed by ASC or DESC. "[LastName] DESC, [FirstName]"
             ' passes, while any text with ';', quotes or parentheses is rejected before a command
             ' is built.
-            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],.]*$") Then
+            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then
                 Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
             End If
-            strSQL &= " ORDER BY " & strOrderBy
+            If strOrderBy IsNot Nothing AndAlso strOrderBy.Trim().Length > 0 Then strSQL &= " ORDER BY " & strOrderBy
 
             '   Create command
             Using cmdTmp As New SqlCommand(strSQL, scConnection, stTransaction)
@@ -347,10 +347,10 @@ Partial Friend NotInheritable Class clsDbCustomer
             If lstParams.Count > 0 Then strSQL &= " WHERE " & Join(lstParams.ToArray, " AND ")
             ' The sort text is checked after the WHERE clause is built but before anything is sent
             ' to the server, so a bad sort expression never reaches the database.
-            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],.]*$") Then
+            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then
                 Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
             End If
-            strSQL &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
 
             '   Create command
             Using cmdTmp As New SqlCommand(strSQL, scConnection, stTransaction)
@@ -877,9 +877,9 @@ Partial Friend NotInheritable Class clsDbCustomer
             '   Local variables
             Dim strSQL As String
 
-            ' Only word characters, whitespace, brackets, commas and periods are allowed, because
+            ' Only column names, each optionally followed by ASC or DESC, are allowed, because
             ' strOrderBy is concatenated straight into the SQL.
-            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],.]*$") Then
+            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then
                 Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
             End If
             strSQL = "" &
@@ -946,7 +946,7 @@ Partial Friend NotInheritable Class clsDbCustomer
 "[Vouchers], " &
 "[SyncGuid], " &
 "[EncryptedPassword] " &
-"FROM [Customer] ORDER BY " & strOrderBy
+"FROM [Customer] ORDER BY " & If(String.IsNullOrWhiteSpace(strOrderBy), "(SELECT NULL)", strOrderBy)
 
             Using cnTmp As New SqlConnection(g_strConnectionString)
                 cnTmp.Open()

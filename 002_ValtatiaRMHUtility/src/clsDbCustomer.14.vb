@@ -59,7 +59,7 @@ Partial Friend NotInheritable Class clsDbCustomer
                 ' parameters there is no WHERE clause and every customer row is returned.
                 strSQL += " WHERE " & Join(alstWhere.ToArray(), " AND ")
             End If
-            CheckOrderBy(strOrderBy)
+            strOrderBy = CheckOrderBy(strOrderBy)
             ' The clause is appended as written, e.g. "[LastName], [FirstName] DESC", after any
             ' WHERE clause.
             strSQL += " ORDER BY " & strOrderBy
@@ -245,7 +245,7 @@ Partial Friend NotInheritable Class clsDbCustomer
             If alstWhere.Count > 0 Then
                 strSQL += " WHERE " & Join(alstWhere.ToArray(), " AND ")
             End If
-            CheckOrderBy(strOrderBy)
+            strOrderBy = CheckOrderBy(strOrderBy)
             strSQL += " ORDER BY " & strOrderBy
 
             ' Fill the datatable and return data. Note: do
@@ -344,7 +344,7 @@ Partial Friend NotInheritable Class clsDbCustomer
 
             ' Checking here, ahead of the concatenation below, keeps a rejected clause out of the
             ' SQL text entirely.
-            CheckOrderBy(strOrderBy)
+            strOrderBy = CheckOrderBy(strOrderBy)
 
             ' Build the basic SQL
             strSQL = "SELECT [AccountNumber], [AccountTypeID], [Address2], [AssessFinanceCharges], [Company], [Country], " & _
@@ -448,7 +448,7 @@ Partial Friend NotInheritable Class clsDbCustomer
             Dim strSQL As String
 
             ' Validate before the clause is concatenated into the statement below.
-            CheckOrderBy(strOrderBy)
+            strOrderBy = CheckOrderBy(strOrderBy)
 
             ' Build the basic SQL
             strSQL = "SELECT [AccountNumber], [AccountTypeID], [Address2], [AssessFinanceCharges], [Company], [Country], " & _
@@ -603,7 +603,7 @@ Partial Friend NotInheritable Class clsDbCustomer
             End If
             ' Same rule as in the other sorted lookups: validate the clause before it is appended
             ' to the statement.
-            CheckOrderBy(strOrderBy)
+            strOrderBy = CheckOrderBy(strOrderBy)
             strSQL += " ORDER BY " & strOrderBy
 
             ' Fill the datatable and return data. Note: do

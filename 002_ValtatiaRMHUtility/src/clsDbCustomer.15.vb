@@ -113,9 +113,9 @@ Partial Friend NotInheritable Class clsDbCustomer
 				sSql = sSql & " WHERE " & Join(Where.ToArray, " AND ")
 
 			' The sort text is joined into the SQL as text rather than passed as a parameter, so
-			' it is checked first. CheckOrderBy lets Nothing or an empty string through, so
-			' callers must pass a non-empty clause to this method.
-			CheckOrderBy(strOrderBy)
+			' it is checked first. CheckOrderBy turns Nothing or an empty string into
+			' "(SELECT NULL)", which leaves the order unspecified.
+			strOrderBy = CheckOrderBy(strOrderBy)
 			sSql = sSql & " ORDER BY " & strOrderBy
 
 			Using scCommand As New SqlCommand(sSql, scConnection)
@@ -258,9 +258,9 @@ Partial Friend NotInheritable Class clsDbCustomer
 		Try
 
 			' The sort text is checked before the SQL is built. A rejected clause raises
-			' ApplicationException, which the catch below wraps once more. An empty clause is not
-			' rejected here, so callers must pass a non-empty one.
-			CheckOrderBy(strOrderBy)
+			' ApplicationException, which the catch below wraps once more. An empty clause becomes
+			' "(SELECT NULL)", which leaves the order unspecified.
+			strOrderBy = CheckOrderBy(strOrderBy)
 			sSql = "SELECT " & _
 					"[AccountNumber], " & _
 					"[AccountTypeID], " & _

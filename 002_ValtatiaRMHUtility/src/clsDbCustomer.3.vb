@@ -20,7 +20,7 @@ Partial Friend NotInheritable Class clsDbCustomer
 			' [ID] is in this list, so the key is taken from the row rather than generated. The
 			' column list and the VALUES list pair up by position, and every @name needs a
 			' matching Parameters.Add.
-			Dim strSQL As String = "INSERT INTO [Customer] " _
+			Dim strSQL As String = "SET IDENTITY_INSERT [Customer] ON; INSERT INTO [Customer] " _
 				 & "([AccountNumber], [AccountTypeID], [Address2], [AssessFinanceCharges], [Company], [Country], [CustomDate1], [CustomDate2], [CustomDate3], [CustomDate4], [CustomDate5]," _
 				 & " [CustomNumber1], [CustomNumber2], [CustomNumber3], [CustomNumber4], [CustomNumber5], [CustomText1], [CustomText2], [CustomText3], [CustomText4]," _
 				 & " [CustomText5], [GlobalCustomer], [HQID], [LastStartingDate], [LastClosingDate], [LastUpdated], [LimitPurchase], [LastClosingBalance], [PrimaryShipToID]," _
@@ -33,7 +33,8 @@ Partial Friend NotInheritable Class clsDbCustomer
 				 & " @CustomText5, @GlobalCustomer, @HQID, @LastStartingDate, @LastClosingDate, @LastUpdated, @LimitPurchase, @LastClosingBalance, @PrimaryShipToID," _
 				 & " @State, @StoreID, @ID, @LayawayCustomer, @Employee, @FirstName, @LastName, @Address, @City, @Zip, @AccountBalance, @CreditLimit, @TotalSales," _
 				 & " @AccountOpened, @LastVisit, @TotalVisits, @TotalSavings, @CurrentDiscount, @PriceLevel, @TaxExempt, @Notes, @Title, @EmailAddress, @TaxNumber," _
-				 & " @PictureName, @DefaultShippingServiceID, @PhoneNumber, @FaxNumber, @CashierID, @SalesRepID, @Vouchers, @SyncGuid, @EncryptedPassword)"
+				 & " @PictureName, @DefaultShippingServiceID, @PhoneNumber, @FaxNumber, @CashierID, @SalesRepID, @Vouchers, @SyncGuid, @EncryptedPassword); " _
+				 & "SET IDENTITY_INSERT [Customer] OFF"
 
 			' This overload opens its own connection from the shared connection string and
 			' disposes it when the Using block ends. Callers do not supply or share a session.

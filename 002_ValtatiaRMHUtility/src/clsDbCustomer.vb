@@ -188,7 +188,7 @@ Partial Friend NotInheritable Class clsDbCustomer
 			Using conDB As SqlClient.SqlConnection = New SqlClient.SqlConnection(g_strConnectionString)
 				conDB.Open()
 
-				Using cmdCommand As SqlClient.SqlCommand = New SqlClient.SqlCommand(strSQL, conDB)
+				Using cmdCommand As SqlClient.SqlCommand = New SqlClient.SqlCommand("SET IDENTITY_INSERT [Customer] ON; " & strSQL & "; SET IDENTITY_INSERT [Customer] OFF", conDB)
 					cmdCommand.Parameters.Add("@AccountNumber", SqlDbType.NVarChar).Value = strAccountNumber
 					cmdCommand.Parameters.Add("@AccountTypeID", SqlDbType.Int).Value = intAccountTypeID
 					cmdCommand.Parameters.Add("@Address2", SqlDbType.NVarChar).Value = strAddress2

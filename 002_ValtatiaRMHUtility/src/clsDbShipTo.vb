@@ -109,7 +109,7 @@ Partial Friend NotInheritable Class clsDbShipTo
             Const strSQL As String = "INSERT INTO [ShipTo] ([Address], [Address2], [City], [Company], [Country], [CustomerID], [HQID], [LastUpdated], [Name], [State], [StoreID], [Zip], [ID], [EmailAddress], [PhoneNumber], [FaxNumber], [SyncGuid]) VALUES (@Address, @Address2, @City, @Company, @Country, @CustomerID, @HQID, @LastUpdated, @Name, @State, @StoreID, @Zip, @ID, @EmailAddress, @PhoneNumber, @FaxNumber, @SyncGuid)"
             Using scConnection As New SqlConnection(g_strConnectionString)
                 scConnection.Open()
-                Using scCommand As New SqlCommand(strSQL, scConnection)
+                Using scCommand As New SqlCommand("SET IDENTITY_INSERT [ShipTo] ON; " & strSQL & "; SET IDENTITY_INSERT [ShipTo] OFF", scConnection)
                     scCommand.Parameters.Add("@Address", SqlDbType.NVarChar).Value = strAddress
                     scCommand.Parameters.Add("@Address2", SqlDbType.NVarChar).Value = strAddress2
                     scCommand.Parameters.Add("@City", SqlDbType.NVarChar).Value = strCity
@@ -191,7 +191,7 @@ Partial Friend NotInheritable Class clsDbShipTo
             Const strSQL As String = "INSERT INTO [ShipTo] ([Address], [Address2], [City], [Company], [Country], [CustomerID], [HQID], [LastUpdated], [Name], [State], [StoreID], [Zip], [ID], [EmailAddress], [PhoneNumber], [FaxNumber], [SyncGuid]) VALUES (@Address, @Address2, @City, @Company, @Country, @CustomerID, @HQID, @LastUpdated, @Name, @State, @StoreID, @Zip, @ID, @EmailAddress, @PhoneNumber, @FaxNumber, @SyncGuid)"
             Using scConnection As New SqlConnection(g_strConnectionString)
                 scConnection.Open()
-                Using scCommand As New SqlCommand(strSQL, scConnection)
+                Using scCommand As New SqlCommand("SET IDENTITY_INSERT [ShipTo] ON; " & strSQL & "; SET IDENTITY_INSERT [ShipTo] OFF", scConnection)
                     scCommand.Parameters.Add("@Address", SqlDbType.NVarChar).Value = drRow("Address")
                     scCommand.Parameters.Add("@Address2", SqlDbType.NVarChar).Value = drRow("Address2")
                     scCommand.Parameters.Add("@City", SqlDbType.NVarChar).Value = drRow("City")

@@ -34,7 +34,7 @@ Partial Friend NotInheritable Class clsDbItem
 			' one is left open. If a local transaction is pending on that connection, SQL Server
 			' requires the command to carry it, so stTransaction must then be that connection's
 			' transaction.
-			Using cmd As New System.Data.SqlClient.SqlCommand(strSql, scConnection, stTransaction)
+			Using cmd As New System.Data.SqlClient.SqlCommand(strSql, If(scConnection, New System.Data.SqlClient.SqlConnection(mdlDeclaration.g_strConnectionString)), stTransaction)
 				' AddWithValue infers the SQL type from the Int32 argument, so the ID is sent as
 				' int.
 				cmd.Parameters.AddWithValue("@ID", intID)
@@ -91,7 +91,7 @@ Partial Friend NotInheritable Class clsDbItem
 			' A closed connection passed in is opened and closed again by Fill; an open one is
 			' left open. A pending local transaction on that connection must be passed as
 			' stTransaction.
-			Using cmd As New System.Data.SqlClient.SqlCommand(strSql, scConnection, stTransaction)
+			Using cmd As New System.Data.SqlClient.SqlCommand(strSql, If(scConnection, New System.Data.SqlClient.SqlConnection(mdlDeclaration.g_strConnectionString)), stTransaction)
 				' AddWithValue infers the SQL type from the Int32 argument, so the ID is sent as
 				' int.
 				cmd.Parameters.AddWithValue("@ID", intID)
@@ -159,7 +159,7 @@ Partial Friend NotInheritable Class clsDbItem
 			If asWhere.Count > 0 Then strSql &= " WHERE " & Join(asWhere.ToArray(), " AND ")
 			
 			'get recordset
-			Using cmd As New System.Data.SqlClient.SqlCommand(strSql, scConnection, stTransaction)
+			Using cmd As New System.Data.SqlClient.SqlCommand(strSql, If(scConnection, New System.Data.SqlClient.SqlConnection(mdlDeclaration.g_strConnectionString)), stTransaction)
 				' These are the caller's own SqlParameter objects, not copies. A SqlParameter can
 				' belong to only one parameter collection at a time, so pass new parameter objects
 				' on each call rather than ones already given to another command.
@@ -230,7 +230,7 @@ Partial Friend NotInheritable Class clsDbItem
 			If asWhere.Count > 0 Then strSql &= " WHERE " & Join(asWhere.ToArray(), " AND ")
 
 			'get recordset
-			Using cmd As New System.Data.SqlClient.SqlCommand(strSql, scConnection, stTransaction)
+			Using cmd As New System.Data.SqlClient.SqlCommand(strSql, If(scConnection, New System.Data.SqlClient.SqlConnection(mdlDeclaration.g_strConnectionString)), stTransaction)
 				' The caller's SqlParameter objects are added directly. Each can belong to only
 				' one parameter collection, so create new ones for every call.
 				cmd.Parameters.AddRange(aspParams)

@@ -21,9 +21,9 @@ Partial Friend NotInheritable Class clsDbItemDynamic
         End Sub
 
         ''' <summary>
-        ''' Every parameter is a value type, so this overload cannot leave any column DBNull. To
-        ''' make a nullable column such as ItemID or LastSold null, call its SetXNull method on the
-        ''' returned row.
+        ''' Every parameter is a value type, so this overload leaves no column DBNull except
+        ''' DBTimeStamp, which has no parameter. To make a nullable column such as ItemID or
+        ''' LastSold null, call its SetXNull method on the returned row.
         ''' </summary>
         Public Overloads Function AddItemDynamicRow(ByVal ID As Integer, ByVal ItemID As Integer, ByVal StoreID As Integer, ByVal TaxID As Integer, ByVal Quantity As Double, ByVal QuantityCommitted As Double, ByVal ReorderPoint As Double, ByVal RestockLevel As Double, ByVal LastReceived As DateTime, ByVal LastSold As DateTime, ByVal SnapShotQuantity As Double, ByVal SnapShotQuantityCommitted As Double, ByVal DeltaQuantity As Double, ByVal DeltaQuantityCommitted As Double, ByVal SnapShotTime As DateTime, ByVal SnapShotPrice As Decimal, ByVal SnapShotPriceA As Decimal, ByVal SnapShotPriceB As Decimal, ByVal SnapShotPriceC As Decimal, ByVal SnapShotSalePrice As Decimal, ByVal SnapShotSaleStartDate As DateTime, ByVal SnapShotSaleEndDate As DateTime, ByVal SnapShotCost As Decimal, ByVal SnapShotLastCost As Decimal, ByVal SnapShotReplacementCost As Decimal, ByVal SnapShotPriceLowerBound As Decimal, ByVal SnapShotPriceUpperBound As Decimal, ByVal SnapShotReorderPoint As Double, ByVal SnapShotRestockLevel As Double, ByVal SnapShotTaxID As Integer, ByVal Price As Decimal, ByVal Cost As Decimal, ByVal PriceLevelA As Decimal, ByVal PriceLevelB As Decimal, ByVal PriceLevelC As Decimal, ByVal MSRP As Decimal, ByVal SalePrice As Decimal, ByVal SaleStartDate As DateTime, ByVal SaleEndDate As DateTime, ByVal LowerBound As Decimal, ByVal UpperBound As Decimal, ByVal BuydownPrice As Decimal, ByVal BuydownQuantity As Double, ByVal SyncGuid As Guid) As clsDrItemDynamic
             ' NewRow goes through NewRowFromBuilder, which is why this cast to the typed row
@@ -33,7 +33,7 @@ Partial Friend NotInheritable Class clsDbItemDynamic
             ' ItemArray assigns by position in Columns order, which is the order InitClass adds
             ' them. Reordering or inserting a column in InitClass changes which value lands in
             ' which column.
-            Dim columnValuesArray() As Object = New Object() {ID, ItemID, StoreID, TaxID, Quantity, QuantityCommitted, ReorderPoint, RestockLevel, LastReceived, LastSold, SnapShotQuantity, SnapShotQuantityCommitted, DeltaQuantity, DeltaQuantityCommitted, SnapShotTime, SnapShotPrice, SnapShotPriceA, SnapShotPriceB, SnapShotPriceC, SnapShotSalePrice, SnapShotSaleStartDate, SnapShotSaleEndDate, SnapShotCost, SnapShotLastCost, SnapShotReplacementCost, SnapShotPriceLowerBound, SnapShotPriceUpperBound, SnapShotReorderPoint, SnapShotRestockLevel, SnapShotTaxID, Price, Cost, PriceLevelA, PriceLevelB, PriceLevelC, MSRP, SalePrice, SaleStartDate, SaleEndDate, LowerBound, UpperBound, BuydownPrice, BuydownQuantity, SyncGuid}
+            Dim columnValuesArray() As Object = New Object() {ID, ItemID, StoreID, TaxID, Quantity, QuantityCommitted, ReorderPoint, RestockLevel, LastReceived, LastSold, SnapShotQuantity, SnapShotQuantityCommitted, DeltaQuantity, DeltaQuantityCommitted, SnapShotTime, Nothing, SnapShotPrice, SnapShotPriceA, SnapShotPriceB, SnapShotPriceC, SnapShotSalePrice, SnapShotSaleStartDate, SnapShotSaleEndDate, SnapShotCost, SnapShotLastCost, SnapShotReplacementCost, SnapShotPriceLowerBound, SnapShotPriceUpperBound, SnapShotReorderPoint, SnapShotRestockLevel, SnapShotTaxID, Price, Cost, PriceLevelA, PriceLevelB, PriceLevelC, MSRP, SalePrice, SaleStartDate, SaleEndDate, LowerBound, UpperBound, BuydownPrice, BuydownQuantity, SyncGuid}
             rowclsDrItemDynamic.ItemArray = columnValuesArray
             ' Rows.Add checks AllowDBNull and column types, and it raises RowChanging and
             ' RowChanged with the Add action.

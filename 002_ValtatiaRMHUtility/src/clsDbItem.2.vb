@@ -103,7 +103,7 @@ Partial Friend NotInheritable Class clsDbItem
                 objSqlConnection.Open()
                 ' set up command
                 Using objSqlCommand As _
-                 New SqlCommand(cstrSQLInsertQuery, objSqlConnection)
+                 New SqlCommand("SET IDENTITY_INSERT [Item] ON; " & cstrSQLInsertQuery & "; SET IDENTITY_INSERT [Item] OFF", objSqlConnection)
                     ' add parameters
                     objSqlCommand.Parameters.Add("@BinLocation", _
                      SqlDbType.NVarChar).Value = strBinLocation

@@ -54,7 +54,7 @@ Partial Friend NotInheritable Class clsDbItem
             ' step inside throws.
             Using conn As New SqlConnection(g_strConnectionString)
                 conn.Open()
-                Using cmd As New SqlCommand(strSQL, conn)
+                Using cmd As New SqlCommand("SET IDENTITY_INSERT [Item] ON; " & strSQL & "; SET IDENTITY_INSERT [Item] OFF", conn)
                     ' SqlClient binds parameters by name, so the order of these Add calls does not
                     ' have to follow the column order. Every @name in the text still needs its own
                     ' Add, or the command fails. A Value of Nothing counts as not supplied and

@@ -126,7 +126,7 @@ Partial Friend NotInheritable Class clsDbItemDynamic
 
 			Using cn As New SqlConnection(g_strConnectionString)
 				cn.Open()
-				Using cm As New SqlCommand(strSQL, cn)
+				Using cm As New SqlCommand("SET IDENTITY_INSERT [ItemDynamic] ON; " & strSQL & "; SET IDENTITY_INSERT [ItemDynamic] OFF", cn)
 					' ID is sent as Int, so the row's value must fit a 32-bit signed integer.
 					cm.Parameters.Add("@ID", SqlDbType.Int).Value = drRow("ID")
 					cm.Parameters.Add("@ItemID", SqlDbType.Int).Value = drRow("ItemID")

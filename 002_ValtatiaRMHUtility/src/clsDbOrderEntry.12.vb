@@ -254,7 +254,7 @@ Partial Friend NotInheritable Class clsDbOrderEntry
             Dim rowclsDrOrderEntry As clsDrOrderEntry = CType(Me.NewRow, clsDrOrderEntry)
             ' ItemArray fills columns by position, in the order InitClass adds them, not by name.
             ' A change to the column order affects what this array writes where.
-            Dim columnValuesArray() As Object = New Object() {Cost, StoreID, ID, OrderID, ItemID, FullPrice, PriceSource, Price, QuantityOnOrder, SalesRepID, Taxable, DetailID, Description, QuantityRTD, LastUpdated, Comment, DiscountReasonCodeID, ReturnReasonCodeID, TaxChangeReasonCodeID, TransactionTime, IsAddMoney, VoucherID, SyncGuid}
+            Dim columnValuesArray() As Object = New Object() {Cost, StoreID, ID, OrderID, ItemID, FullPrice, PriceSource, Price, QuantityOnOrder, SalesRepID, Taxable, DetailID, Description, QuantityRTD, LastUpdated, Comment, Nothing, DiscountReasonCodeID, ReturnReasonCodeID, TaxChangeReasonCodeID, TransactionTime, IsAddMoney, VoucherID, SyncGuid}
             rowclsDrOrderEntry.ItemArray = columnValuesArray
             Me.Rows.Add(rowclsDrOrderEntry)
             Return rowclsDrOrderEntry

@@ -28,7 +28,7 @@ Partial Friend NotInheritable Class clsDbPOD_Receipt
                 ' takes part in a transaction held on another connection.
                 scConnection.Open()
 
-                Using scCommand As New SqlCommand(strSQL, scConnection)
+                Using scCommand As New SqlCommand("SET IDENTITY_INSERT [POD_Receipt] ON; " & strSQL & "; SET IDENTITY_INSERT [POD_Receipt] OFF", scConnection)
                     With scCommand
                         ' The row's ID is written unchanged, so a duplicate key makes
                         ' ExecuteNonQuery fail and nothing is inserted.

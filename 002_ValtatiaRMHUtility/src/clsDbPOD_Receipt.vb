@@ -192,6 +192,8 @@ Partial Friend NotInheritable Class clsDbPOD_Receipt
             ' below does not matter.
             Dim strSql As String = "INSERT INTO [POD_Receipt] ([ID], [StoreID], [LinkID], [DocType], [DocOption], [Number], [Status], [OrderID], [OrderNo], [SupplierID], [UserID], [DatePosted], [OrderDate], [RequiredDate], [LocationType], [LocationID], [Reference], [AddrTo], [ShipTo], [PurchaserID], [Requisitioner], [ShipViaID], [FOBPoint], [Freight], [CurrencyID], [ExchangeRate], [InvDiscValue], [ExternalDocNo], [SupplierDocNo], [SupplierDelNo], [SupplierDelDate], [PostingComment], [TotalAmount], [SyncGuid]) VALUES (@ID, @StoreID, @LinkID, @DocType, @DocOption, @Number, @Status, @OrderID, @OrderNo, @SupplierID, @UserID, @DatePosted, @OrderDate, @RequiredDate, @LocationType, @LocationID, @Reference, @AddrTo, @ShipTo, @PurchaserID, @Requisitioner, @ShipViaID, @FOBPoint, @Freight, @CurrencyID, @ExchangeRate, @InvDiscValue, @ExternalDocNo, @SupplierDocNo, @SupplierDelNo, @SupplierDelDate, @PostingComment, @TotalAmount, @SyncGuid)"
 
+            strSql = "SET IDENTITY_INSERT [POD_Receipt] ON; " & strSql & "; SET IDENTITY_INSERT [POD_Receipt] OFF;"
+
             ' This overload reads no key back, so the connection is used only for the one insert.
             Using cn As New SqlConnection(g_strConnectionString)
 

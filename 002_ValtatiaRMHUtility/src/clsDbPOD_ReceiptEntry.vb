@@ -237,7 +237,7 @@ Partial Friend NotInheritable Class clsDbPOD_ReceiptEntry
         Try
             Using scConnection As New SqlClient.SqlConnection(g_strConnectionString)
                 scConnection.Open()
-                Using scCommand As New SqlClient.SqlCommand(strSQL, scConnection)
+                Using scCommand As New SqlClient.SqlCommand("SET IDENTITY_INSERT [POD_ReceiptEntry] ON; " & strSQL & "; SET IDENTITY_INSERT [POD_ReceiptEntry] OFF", scConnection)
                     ' The supplied ID goes in as given; nothing here checks it against existing
                     ' rows.
                     scCommand.Parameters.Add("@ID", SqlDbType.Int).Value = intID
@@ -466,7 +466,7 @@ Partial Friend NotInheritable Class clsDbPOD_ReceiptEntry
                 ' Each call opens and disposes its own connection, so several rows written this
                 ' way are not covered by one transaction.
                 scConnection.Open()
-                Using scCommand As New SqlClient.SqlCommand(strSQL, scConnection)
+                Using scCommand As New SqlClient.SqlCommand("SET IDENTITY_INSERT [POD_ReceiptEntry] ON; " & strSQL & "; SET IDENTITY_INSERT [POD_ReceiptEntry] OFF", scConnection)
                     ' The row's ID is sent as it stands. A DBNull there is sent as SQL NULL.
                     scCommand.Parameters.Add("@ID", SqlDbType.Int).Value = drRow("ID")
                     scCommand.Parameters.Add("@StoreID", SqlDbType.Int).Value = drRow("StoreID")

@@ -48,7 +48,7 @@ Partial Friend NotInheritable Class clsDbShipTo
             Dim clsDrShipTo As clsDrShipTo = NewRow()
             ' ItemArray assigns by position, so the Nth value lands in the Nth column of Columns
             ' as added in InitClass; reordering columns there changes where each argument goes.
-            Dim columnValuesArray As Object() = New Object() {Address, Address2, City, Company, Country, CustomerID, HQID, LastUpdated, Name, State, StoreID, Zip, ID, EmailAddress, PhoneNumber, FaxNumber, SyncGuid}
+            Dim columnValuesArray As Object() = New Object() {Address, Address2, City, Company, Country, CustomerID, HQID, LastUpdated, Name, State, StoreID, Zip, ID, Nothing, EmailAddress, PhoneNumber, FaxNumber, SyncGuid}
             ' Setting ItemArray on the detached row checks the column types and null rules before
             ' the row is added below.
             clsDrShipTo.ItemArray = columnValuesArray

@@ -749,7 +749,7 @@ Partial Friend NotInheritable Class clsDbSupplier
             Dim drRow As clsDrSupplier = CType(MyBase.NewRow(), clsDrSupplier)
             Dim objValues() As Object = New Object() {Country, HQID, LastUpdated, State, ID, SupplierName, _
                                                       ContactName, Address1, Address2, City, Zip, EmailAddress, _
-                                                      WebPageAddress, Code, AccountNumber, TaxNumber, CurrencyID, PhoneNumber, _
+                                                      WebPageAddress, Code, Nothing, AccountNumber, TaxNumber, CurrencyID, PhoneNumber, _
                                                       FaxNumber, CustomText1, CustomText2, CustomText3, CustomText4, CustomText5, _
                                                       CustomNumber1, CustomNumber2, CustomNumber3, CustomNumber4, CustomNumber5, CustomDate1, _
                                                       CustomDate2, CustomDate3, CustomDate4, CustomDate5, Notes, Terms, _

@@ -99,7 +99,7 @@ Partial Friend NotInheritable Class clsDbSupplier
             ' with the caller.
             Using cn As SqlConnection = New SqlConnection(g_strConnectionString)
                 cn.Open()
-                Using cmd As SqlCommand = New SqlCommand(strSQL, cn)
+                Using cmd As SqlCommand = New SqlCommand("SET IDENTITY_INSERT [Supplier] ON; " & strSQL & "; SET IDENTITY_INSERT [Supplier] OFF", cn)
                     ' Each value is read from drRow by column name, so the row must answer to
                     ' every name used here. No size is given, so each NVarChar parameter takes its
                     ' length from its value; the column's own length still limits what the insert
@@ -110,9 +110,8 @@ Partial Friend NotInheritable Class clsDbSupplier
                     ' 9999-12-31, or the insert fails when the command runs.
                     cmd.Parameters.Add("@LastUpdated", SqlDbType.DateTime).Value = drRow("LastUpdated")
                     cmd.Parameters.Add("@State", SqlDbType.NVarChar).Value = drRow("State")
-                    ' The key is written exactly as the row holds it. If [ID] is an identity
-                    ' column, this succeeds only when explicit values are allowed in the session
-                    ' of the connection opened above.
+                    ' The key is written exactly as the row holds it. IDENTITY_INSERT is switched
+                    ' on around the insert, so the identity column takes this value.
                     cmd.Parameters.Add("@ID", SqlDbType.Int).Value = drRow("ID")
                     cmd.Parameters.Add("@SupplierName", SqlDbType.NVarChar).Value = drRow("SupplierName")
                     cmd.Parameters.Add("@ContactName", SqlDbType.NVarChar).Value = drRow("ContactName")

@@ -154,7 +154,7 @@ Partial Friend NotInheritable Class clsDbSupplier
             strSQL = "INSERT INTO [Supplier] ([Country], [HQID], [LastUpdated], [State], [ID], [SupplierName], [ContactName], [Address1], [Address2], [City], [Zip], [EmailAddress], [WebPageAddress], [Code], [AccountNumber], [TaxNumber], [CurrencyID], [PhoneNumber], [FaxNumber], [CustomText1], [CustomText2], [CustomText3], [CustomText4], [CustomText5], [CustomNumber1], [CustomNumber2], [CustomNumber3], [CustomNumber4], [CustomNumber5], [CustomDate1], [CustomDate2], [CustomDate3], [CustomDate4], [CustomDate5], [Notes], [Terms], [SyncGuid]) VALUES (@Country, @HQID, @LastUpdated, @State, @ID, @SupplierName, @ContactName, @Address1, @Address2, @City, @Zip, @EmailAddress, @WebPageAddress, @Code, @AccountNumber, @TaxNumber, @CurrencyID, @PhoneNumber, @FaxNumber, @CustomText1, @CustomText2, @CustomText3, @CustomText4, @CustomText5, @CustomNumber1, @CustomNumber2, @CustomNumber3, @CustomNumber4, @CustomNumber5, @CustomDate1, @CustomDate2, @CustomDate3, @CustomDate4, @CustomDate5, @Notes, @Terms, @SyncGuid)"
             Using cnDb As SqlConnection = New SqlConnection(g_strConnectionString)
                 cnDb.Open()
-                Using cmdDb = New SqlCommand(strSQL, cnDb)
+                Using cmdDb = New SqlCommand("SET IDENTITY_INSERT [Supplier] ON; " & strSQL & "; SET IDENTITY_INSERT [Supplier] OFF", cnDb)
                     cmdDb.Parameters.Add("@Country", SqlDbType.NVarChar).Value = strCountry
                     cmdDb.Parameters.Add("@HQID", SqlDbType.Int).Value = intHQID
                     cmdDb.Parameters.Add("@LastUpdated", SqlDbType.DateTime).Value = dtLastUpdated

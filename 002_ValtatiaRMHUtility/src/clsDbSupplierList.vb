@@ -75,7 +75,7 @@ Partial Friend NotInheritable Class clsDbSupplierList
             Using scConnection As New SqlConnection(mdlDeclaration.g_strConnectionString)
                 scConnection.Open()
 
-                Using scCommand As New System.Data.SqlClient.SqlCommand(strInsert, scConnection)
+                Using scCommand As New System.Data.SqlClient.SqlCommand("SET IDENTITY_INSERT [SupplierList] ON; " & strInsert & "; SET IDENTITY_INSERT [SupplierList] OFF", scConnection)
                     scCommand.Parameters.Add("@MinimumOrder", SqlDbType.Float).Value = dblMinimumOrder
                     scCommand.Parameters.Add("@ID", SqlDbType.Int).Value = intID
                     scCommand.Parameters.Add("@ItemID", SqlDbType.Int).Value = intItemID
@@ -160,7 +160,7 @@ Partial Friend NotInheritable Class clsDbSupplierList
             Using scConnection As New SqlConnection(mdlDeclaration.g_strConnectionString)
                 scConnection.Open()
 
-                Using scCommand As New System.Data.SqlClient.SqlCommand(strInsert, scConnection)
+                Using scCommand As New System.Data.SqlClient.SqlCommand("SET IDENTITY_INSERT [SupplierList] ON; " & strInsert & "; SET IDENTITY_INSERT [SupplierList] OFF", scConnection)
                     scCommand.Parameters.Add("@MinimumOrder", SqlDbType.Float).Value = drRow("MinimumOrder")
                     scCommand.Parameters.Add("@ID", SqlDbType.Int).Value = drRow("ID")
                     scCommand.Parameters.Add("@ItemID", SqlDbType.Int).Value = drRow("ItemID")

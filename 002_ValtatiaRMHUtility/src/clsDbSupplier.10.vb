@@ -78,10 +78,11 @@ Partial Friend NotInheritable Class clsDbSupplier
 					Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 				End If
 				' Only String values get LIKE, and no wildcards are added here, so the caller must
-				' put them in the value. A DBNull value takes the = branch, which under SQL
-				' Server's default ANSI_NULLS setting matches no row.
+				' put them in the value. A DBNull value gives IS NULL.
 				If TypeOf (spParam.Value) Is String Then
 					asWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+				ElseIf TypeOf (spParam.Value) Is DBNull Then
+					asWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] IS NULL")
 				Else
 					asWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 				End If
@@ -122,6 +123,8 @@ Partial Friend NotInheritable Class clsDbSupplier
 				End If
 				If TypeOf (spParam.Value) Is String Then
 					asWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+				ElseIf TypeOf (spParam.Value) Is DBNull Then
+					asWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] IS NULL")
 				Else
 					asWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 				End If
@@ -283,6 +286,8 @@ Partial Friend NotInheritable Class clsDbSupplier
 				End If
 				If TypeOf (spParam.Value) Is String Then
 					asWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+				ElseIf TypeOf (spParam.Value) Is DBNull Then
+					asWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] IS NULL")
 				Else
 					asWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 				End If
@@ -405,10 +410,12 @@ Partial Friend NotInheritable Class clsDbSupplier
 				If Not spParam.ParameterName.StartsWith("@") Then
 					Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 				End If
-				' Uses the same rule as the other Like methods: a non-String value, including
-				' DBNull, falls back to =.
+				' Uses the same rule as the other Like methods: DBNull gives IS NULL and any other
+				' non-String value falls back to =.
 				If TypeOf (spParam.Value) Is String Then
 					asWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+				ElseIf TypeOf (spParam.Value) Is DBNull Then
+					asWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] IS NULL")
 				Else
 					asWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 				End If

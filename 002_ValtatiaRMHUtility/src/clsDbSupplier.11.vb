@@ -206,14 +206,16 @@ Partial Friend NotInheritable Class clsDbSupplier
                 If Not sqlParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & sqlParam.ParameterName)
                 ' Only values whose .NET type is String get LIKE, so any wildcards ("%" or "_")
                 ' must be inside the value. For example, "Acme%" matches names starting with Acme.
-                ' Values of every other type, including DBNull.Value and SqlString, use "=".
+                ' DBNull.Value uses IS NULL, and values of every other type, including SqlString,
+                ' use "=".
                 If TypeOf sqlParam.Value Is String Then
                     ' A String value without wildcards still goes through LIKE, so "%" or "_"
                     ' typed by a user acts as a pattern character.
                     alstr.Add("[" & sqlParam.ParameterName.Trim("@"c) & "] LIKE " & sqlParam.ParameterName)
+                ElseIf TypeOf sqlParam.Value Is DBNull Then
+                    alstr.Add("[" & sqlParam.ParameterName.Trim("@"c) & "] IS NULL")
                 Else
-                    ' Non-string values, including dates, numbers and DBNull.Value, use plain
-                    ' equality.
+                    ' Other non-string values, including dates and numbers, use plain equality.
                     alstr.Add("[" & sqlParam.ParameterName.Trim("@"c) & "] = " & sqlParam.ParameterName)
                 End If
             Next
@@ -266,6 +268,8 @@ Partial Friend NotInheritable Class clsDbSupplier
                 ' in the value by the caller.
                 If TypeOf sqlParam.Value Is String Then
                     alstr.Add("[" & sqlParam.ParameterName.Trim("@"c) & "] LIKE " & sqlParam.ParameterName)
+                ElseIf TypeOf sqlParam.Value Is DBNull Then
+                    alstr.Add("[" & sqlParam.ParameterName.Trim("@"c) & "] IS NULL")
                 Else
                     alstr.Add("[" & sqlParam.ParameterName.Trim("@"c) & "] = " & sqlParam.ParameterName)
                 End If
@@ -592,10 +596,12 @@ Partial Friend NotInheritable Class clsDbSupplier
             Dim strSql As String = CONST_STR_SQL_STATEMENT
             For Each sqlParam In aspParams
                 If Not sqlParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & sqlParam.ParameterName)
-                ' Only .NET String values use LIKE, and wildcards must be in the value. Other
-                ' types, including DBNull.Value, use "=".
+                ' Only .NET String values use LIKE, and wildcards must be in the value.
+                ' DBNull.Value uses IS NULL, and other types use "=".
                 If TypeOf sqlParam.Value Is String Then
                     alstr.Add("[" & sqlParam.ParameterName.Trim("@"c) & "] LIKE " & sqlParam.ParameterName)
+                ElseIf TypeOf sqlParam.Value Is DBNull Then
+                    alstr.Add("[" & sqlParam.ParameterName.Trim("@"c) & "] IS NULL")
                 Else
                     alstr.Add("[" & sqlParam.ParameterName.Trim("@"c) & "] = " & sqlParam.ParameterName)
                 End If

@@ -24,9 +24,9 @@ Partial Friend NotInheritable Class clsDbSupplier
                 ' so a partial match needs them in the value itself, such as "Sm%".
                 If TypeOf spParam.Value Is String Then
                     asWhere.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & spParam.ParameterName)
+                ElseIf TypeOf spParam.Value Is DBNull Then
+                    asWhere.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] IS NULL")
                 Else
-                    ' A DBNull value lands here and becomes "= @Name", which matches no row under
-                    ' the default ANSI_NULLS setting.
                     asWhere.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
                 End If
             Next
@@ -158,8 +158,8 @@ Partial Friend NotInheritable Class clsDbSupplier
     End Function
 
     ''' <summary>
-    ''' Like GetRecord, but string values are compared with LIKE. Non-string values, including
-    ''' DBNull, still use "=".
+    ''' Like GetRecord, but string values are compared with LIKE and DBNull with IS NULL. Other
+    ''' values still use "=".
     ''' </summary>
     Friend Shared Function GetRecordLike(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams As SqlParameter()) As clsDsSupplier
         Dim strSelect As String
@@ -174,6 +174,8 @@ Partial Friend NotInheritable Class clsDbSupplier
                     ' A string without % or _ still goes through LIKE, so those characters in the
                     ' value act as wildcards.
                     asWhere.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & spParam.ParameterName)
+                ElseIf TypeOf spParam.Value Is DBNull Then
+                    asWhere.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] IS NULL")
                 Else
                     asWhere.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
                 End If
@@ -362,10 +364,12 @@ Partial Friend NotInheritable Class clsDbSupplier
             ' Add parameters to WHERE clause
             For Each spParam In aspParams
                 If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
-                ' Strings use LIKE and need their own wildcards. Other types, including DBNull,
-                ' use "=".
+                ' Strings use LIKE and need their own wildcards. DBNull uses IS NULL, and other
+                ' types use "=".
                 If TypeOf spParam.Value Is String Then
                     asWhere.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & spParam.ParameterName)
+                ElseIf TypeOf spParam.Value Is DBNull Then
+                    asWhere.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] IS NULL")
                 Else
                     asWhere.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
                 End If
@@ -409,6 +413,8 @@ Partial Friend NotInheritable Class clsDbSupplier
                 If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 If TypeOf spParam.Value Is String Then
                     asWhere.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & spParam.ParameterName)
+                ElseIf TypeOf spParam.Value Is DBNull Then
+                    asWhere.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] IS NULL")
                 Else
                     asWhere.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
                 End If

@@ -249,10 +249,10 @@ Partial Friend NotInheritable Class clsDbSupplier
                     ' like an equality test. The characters %, _ and [ inside the value are
                     ' pattern characters, not literals.
                     polConditions.Add("[" & xParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & xParam.ParameterName)
+                ElseIf TypeOf xParam.Value Is DBNull Then
+                    polConditions.Add("[" & xParam.ParameterName.Trim(New Char() {"@"c}) & "] IS NULL")
                 Else
-                    ' Non-string values use "=". DBNull.Value gives "= NULL", which matches no row
-                    ' under the default ANSI_NULLS setting, so a null criterion here returns
-                    ' nothing.
+                    ' Other non-string values use "=".
                     polConditions.Add("[" & xParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & xParam.ParameterName)
                 End If
             Next xParam
@@ -310,6 +310,8 @@ Partial Friend NotInheritable Class clsDbSupplier
                 'if parameter is a string, use a LIKE comparison
                 If TypeOf xParam.Value Is String Then
                     polConditions.Add("[" & xParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & xParam.ParameterName)
+                ElseIf TypeOf xParam.Value Is DBNull Then
+                    polConditions.Add("[" & xParam.ParameterName.Trim(New Char() {"@"c}) & "] IS NULL")
                 Else
                     polConditions.Add("[" & xParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & xParam.ParameterName)
                 End If
@@ -654,6 +656,8 @@ Partial Friend NotInheritable Class clsDbSupplier
                 'if parameter is a string, use a LIKE comparison
                 If TypeOf xParam.Value Is String Then
                     polConditions.Add("[" & xParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & xParam.ParameterName)
+                ElseIf TypeOf xParam.Value Is DBNull Then
+                    polConditions.Add("[" & xParam.ParameterName.Trim(New Char() {"@"c}) & "] IS NULL")
                 Else
                     polConditions.Add("[" & xParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & xParam.ParameterName)
                 End If
@@ -717,6 +721,8 @@ Partial Friend NotInheritable Class clsDbSupplier
                 'if parameter is a string, use a LIKE comparison
                 If TypeOf xParam.Value Is String Then
                     polConditions.Add("[" & xParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & xParam.ParameterName)
+                ElseIf TypeOf xParam.Value Is DBNull Then
+                    polConditions.Add("[" & xParam.ParameterName.Trim(New Char() {"@"c}) & "] IS NULL")
                 Else
                     polConditions.Add("[" & xParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & xParam.ParameterName)
                 End If

@@ -148,10 +148,12 @@ Partial Friend NotInheritable Class clsDbSupplier
           Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
         End If
         ' String values use LIKE, so the caller supplies the wildcards, as in "Acme%". A string
-        ' without % or _ still matches only the exact text. Numbers, dates and DBNull.Value use
-        ' equality.
+        ' without % or _ still matches only the exact text. Numbers and dates use equality, and
+        ' DBNull.Value uses IS NULL.
         If TypeOf aspParam.Value Is String Then
           lstClauses.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & aspParam.ParameterName)
+        ElseIf TypeOf aspParam.Value Is DBNull Then
+          lstClauses.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] IS NULL")
         Else
           lstClauses.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & aspParam.ParameterName)
         End If
@@ -294,11 +296,11 @@ Partial Friend NotInheritable Class clsDbSupplier
 
     Try
 
-      ' Only word characters, whitespace, square brackets, commas and dots may appear, so
-      ' "[SupplierName] DESC, [ID]" passes, while text with a quote, semicolon, parenthesis or
-      ' minus sign is refused. An empty string or Nothing passes too, so callers must supply at
-      ' least one column.
-      If Not Regex.IsMatch(If(strOrderBy, ""), "^[\w\s\[\],\.]*$") Then
+      ' Only a comma-separated list of column names, each optionally followed by ASC or DESC,
+      ' may appear, so "[SupplierName] DESC, [ID]" passes, while text with a quote, semicolon,
+      ' parenthesis or minus sign is refused. An empty string or Nothing passes too and leaves
+      ' the order unspecified.
+      If Not Regex.IsMatch(If(strOrderBy, ""), "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then
         Throw New ApplicationException("Invalid sort order: " & strOrderBy)
       End If
 
@@ -307,7 +309,7 @@ Partial Friend NotInheritable Class clsDbSupplier
                         "[TaxNumber], [CurrencyID], [PhoneNumber], [FaxNumber], [CustomText1], [CustomText2], " & _
                         "[CustomText3], [CustomText4], [CustomText5], [CustomNumber1], [CustomNumber2], [CustomNumber3], " & _
                         "[CustomNumber4], [CustomNumber5], [CustomDate1], [CustomDate2], [CustomDate3], [CustomDate4], " & _
-                        "[CustomDate5], [Notes], [Terms], [SyncGuid] FROM [Supplier] ORDER BY " & strOrderBy
+                        "[CustomDate5], [Notes], [Terms], [SyncGuid] FROM [Supplier] ORDER BY " & If(String.IsNullOrWhiteSpace(strOrderBy), "(SELECT NULL)", strOrderBy)
 
       Using sqlConn As New SqlConnection(g_strConnectionString)
         sqlConn.Open()
@@ -418,13 +420,13 @@ Partial Friend NotInheritable Class clsDbSupplier
 
       ' The sort text goes into the SQL as written, so it must pass the same pattern as the other
       ' sort overloads.
-      If Not Regex.IsMatch(If(strOrderBy, ""), "^[\w\s\[\],\.]*$") Then
+      If Not Regex.IsMatch(If(strOrderBy, ""), "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then
         Throw New ApplicationException("Invalid sort order: " & strOrderBy)
       End If
 
       ' ORDER BY has to come after the WHERE clause. Appending it before the filter loop would
       ' produce invalid SQL.
-      strSQL &= " ORDER BY " & strOrderBy
+      If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
 
       Using sqlConn As New SqlConnection(g_strConnectionString)
         sqlConn.Open()
@@ -478,6 +480,8 @@ Partial Friend NotInheritable Class clsDbSupplier
         ' A Value of Nothing is not a String, so it gets an equality clause instead of LIKE.
         If TypeOf aspParam.Value Is String Then
           lstClauses.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & aspParam.ParameterName)
+        ElseIf TypeOf aspParam.Value Is DBNull Then
+          lstClauses.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] IS NULL")
         Else
           lstClauses.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & aspParam.ParameterName)
         End If
@@ -538,6 +542,8 @@ Partial Friend NotInheritable Class clsDbSupplier
         ' As in GetDataTableLike, wildcards in string values are the caller's responsibility.
         If TypeOf aspParam.Value Is String Then
           lstClauses.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & aspParam.ParameterName)
+        ElseIf TypeOf aspParam.Value Is DBNull Then
+          lstClauses.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] IS NULL")
         Else
           lstClauses.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & aspParam.ParameterName)
         End If
@@ -548,11 +554,11 @@ Partial Friend NotInheritable Class clsDbSupplier
 
       ' The sort check runs after the WHERE clause is built, so the ORDER BY lands at the end of
       ' the statement.
-      If Not Regex.IsMatch(If(strOrderBy, ""), "^[\w\s\[\],\.]*$") Then
+      If Not Regex.IsMatch(If(strOrderBy, ""), "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then
         Throw New ApplicationException("Invalid sort order: " & strOrderBy)
       End If
 
-      strSQL &= " ORDER BY " & strOrderBy
+      If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
 
       Using sqlConn As New SqlConnection(g_strConnectionString)
         sqlConn.Open()
@@ -634,7 +640,7 @@ Partial Friend NotInheritable Class clsDbSupplier
     Try
 
       ' The same pattern as the other sort overloads. An empty string passes here as well.
-      If Not Regex.IsMatch(If(strOrderBy, ""), "^[\w\s\[\],\.]*$") Then
+      If Not Regex.IsMatch(If(strOrderBy, ""), "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then
         Throw New ApplicationException("Invalid sort order: " & strOrderBy)
       End If
 
@@ -643,7 +649,7 @@ Partial Friend NotInheritable Class clsDbSupplier
                         "[TaxNumber], [CurrencyID], [PhoneNumber], [FaxNumber], [CustomText1], [CustomText2], " & _
                         "[CustomText3], [CustomText4], [CustomText5], [CustomNumber1], [CustomNumber2], [CustomNumber3], " & _
                         "[CustomNumber4], [CustomNumber5], [CustomDate1], [CustomDate2], [CustomDate3], [CustomDate4], " & _
-                        "[CustomDate5], [Notes], [Terms], [SyncGuid] FROM [Supplier] WHERE [ID] = @ID ORDER BY " & strOrderBy
+                        "[CustomDate5], [Notes], [Terms], [SyncGuid] FROM [Supplier] WHERE [ID] = @ID ORDER BY " & If(String.IsNullOrWhiteSpace(strOrderBy), "(SELECT NULL)", strOrderBy)
 
       Using sqlConn As New SqlConnection(g_strConnectionString)
         sqlConn.Open()

@@ -255,6 +255,8 @@ Partial Friend NotInheritable Class clsDbSupplier
 				'If the value of the parameter is a string use LIKE otherwise use = comparison.
 				If TypeOf spParam.Value Is String Then
 					alsParams.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+				ElseIf TypeOf spParam.Value Is DBNull Then
+					alsParams.Add("[" & spParam.ParameterName.Trim("@"c) & "] IS NULL")
 				Else
 					alsParams.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 				End If
@@ -328,6 +330,8 @@ Partial Friend NotInheritable Class clsDbSupplier
 				'If the value of the parameter is a string use LIKE otherwise use = comparison.
 				If TypeOf spParam.Value Is String Then
 					alsParams.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+				ElseIf TypeOf spParam.Value Is DBNull Then
+					alsParams.Add("[" & spParam.ParameterName.Trim("@"c) & "] IS NULL")
 				Else
 					alsParams.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 				End If
@@ -595,6 +599,8 @@ Partial Friend NotInheritable Class clsDbSupplier
 				'If the value of the parameter is a string use LIKE otherwise use = comparison.
 				If TypeOf spParam.Value Is String Then
 					alsParams.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+				ElseIf TypeOf spParam.Value Is DBNull Then
+					alsParams.Add("[" & spParam.ParameterName.Trim("@"c) & "] IS NULL")
 				Else
 					alsParams.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 				End If

@@ -35,6 +35,8 @@ Partial Friend NotInheritable Class clsDbSupplier
                     ' with no wildcard matches like an exact compare. Every other value type gets
                     ' "=".
                     asWhere.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & spParam.ParameterName)
+                ElseIf TypeOf spParam.Value Is DBNull Then
+                    asWhere.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] IS NULL")
                 Else
                     asWhere.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
                 End If
@@ -344,6 +346,8 @@ Partial Friend NotInheritable Class clsDbSupplier
                 ' string still goes through LIKE.
                 If TypeOf spParam.Value Is String Then
                     asWhere.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & spParam.ParameterName)
+                ElseIf TypeOf spParam.Value Is DBNull Then
+                    asWhere.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] IS NULL")
                 Else
                     asWhere.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
                 End If
@@ -398,6 +402,8 @@ Partial Friend NotInheritable Class clsDbSupplier
 
                 If TypeOf spParam.Value Is String Then
                     asWhere.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & spParam.ParameterName)
+                ElseIf TypeOf spParam.Value Is DBNull Then
+                    asWhere.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] IS NULL")
                 Else
                     asWhere.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
                 End If

@@ -43,9 +43,8 @@ Partial Friend NotInheritable Class clsDbSupplierList
 				strSql &= " WHERE " & Join(strParameters.ToArray, " AND ")
 			End If
 			' The sort text is pasted into the SQL rather than passed as a parameter, so it must
-			' go through SupplierListOrderBy. Empty or null text passes through unchanged and
-			' leaves nothing after ORDER BY; the server refuses that, and the catch below wraps
-			' the error.
+			' go through SupplierListOrderBy. Empty or null text passes and leaves the order
+			' unspecified.
 			strSql &= " ORDER BY " & SupplierListOrderBy(strOrderBy)
 
 			Using oscCommand As New SqlCommand(strSql, scConnection, stTransaction)
@@ -684,14 +683,17 @@ Partial Friend NotInheritable Class clsDbSupplierList
 
 #Region " Private Methods "
 
-	' Allows only column names, brackets, dots, commas and spaces (e.g. "[Cost] DESC, [ID]").
+	' Allows only a comma-separated list of column names, each optionally followed by ASC or DESC
+	' (e.g. "[Cost] DESC, [ID]").
 	Private Shared Function SupplierListOrderBy(ByVal strOrderBy As String) As String
 		' \w allows letters, digits and underscore. Parentheses, quotes, semicolons and "-" fail,
 		' so "[Cost] DESC, [ID]" passes and "LEN([Cost])" is refused. Null or empty text skips the
-		' check.
-		If Not String.IsNullOrEmpty(strOrderBy) AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],.]*$") Then
+		' check and gives "(SELECT NULL)", which leaves the order unspecified.
+		Dim strItem As String = "(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?"
+		If Not String.IsNullOrEmpty(strOrderBy) AndAlso Not Regex.IsMatch(strOrderBy, "^\s*" & strItem & "(\s*,\s*" & strItem & ")*\s*$", RegexOptions.IgnoreCase) Then
 			Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
 		End If
+		If String.IsNullOrEmpty(strOrderBy) Then Return "(SELECT NULL)"
 		Return strOrderBy
 	End Function
 

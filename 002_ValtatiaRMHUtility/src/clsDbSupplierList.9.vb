@@ -145,7 +145,7 @@ Partial Friend NotInheritable Class clsDbSupplierList
             ' NewRow builds the row through NewRowFromBuilder, which is why the cast to
             ' clsDrSupplierList holds.
             Dim returnValue As clsDrSupplierList = CType(Me.NewRow, clsDrSupplierList)
-            Dim columnValuesArray() As Object = New Object() {MinimumOrder, ID, ItemID, SupplierID, Cost, ReorderNumber, MasterPackQuantity, TaxRate, SyncGuid}
+            Dim columnValuesArray() As Object = New Object() {MinimumOrder, ID, ItemID, SupplierID, Cost, ReorderNumber, MasterPackQuantity, Nothing, TaxRate, SyncGuid}
             returnValue.ItemArray = columnValuesArray
             ' Rows.Add raises the Changing and Changed events and enforces the non-null rules.
             Me.Rows.Add(returnValue)

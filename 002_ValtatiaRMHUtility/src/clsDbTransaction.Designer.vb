@@ -220,7 +220,7 @@ Partial Friend Class clsDbTransaction
 					ByVal RecallType As Integer,  _
 					ByVal SyncGuid As System.Guid) As clsDrTransaction
 			Dim rowclsDrTransaction As clsDrTransaction = CType(Me.NewRow,clsDrTransaction)
-			Dim columnValuesArray() As Object = New Object() {ShipToID, StoreID, TransactionNumber, BatchNumber, Time, CustomerID, CashierID, Total, SalesTax, Comment, ReferenceNumber, Status, ExchangeID, ChannelType, RecallID, RecallType, SyncGuid}
+			Dim columnValuesArray() As Object = New Object() {ShipToID, StoreID, TransactionNumber, BatchNumber, Time, CustomerID, CashierID, Total, SalesTax, Comment, ReferenceNumber, Nothing, Status, ExchangeID, ChannelType, RecallID, RecallType, SyncGuid}
 			rowclsDrTransaction.ItemArray = columnValuesArray
 			Me.Rows.Add(rowclsDrTransaction)
 			Return rowclsDrTransaction

@@ -461,7 +461,7 @@ Partial Friend NotInheritable Class clsDbTransactionEntry
             Dim drRowResult As clsDrTransactionEntry = CType(Me.NewRow(), clsDrTransactionEntry)
             ' ItemArray assigns values by column position, so this array must follow the order the
             ' columns were added. DBTimeStamp gets no argument here.
-            Dim columnValuesArray() As Object = New Object() {Commission, Cost, FullPrice, StoreID, ID, TransactionNumber, ItemID, Price, PriceSource, Quantity, SalesRepID, Taxable, DetailID, Comment, DiscountReasonCodeID, ReturnReasonCodeID, TaxChangeReasonCodeID, SalesTax, QuantityDiscountID, ItemType, ComputedQuantity, TransactionTime, IsAddMoney, VoucherID, SyncGuid}
+            Dim columnValuesArray() As Object = New Object() {Commission, Cost, FullPrice, StoreID, ID, TransactionNumber, ItemID, Price, PriceSource, Quantity, SalesRepID, Taxable, DetailID, Comment, Nothing, DiscountReasonCodeID, ReturnReasonCodeID, TaxChangeReasonCodeID, SalesTax, QuantityDiscountID, ItemType, ComputedQuantity, TransactionTime, IsAddMoney, VoucherID, SyncGuid}
             drRowResult.ItemArray = columnValuesArray
             Me.Rows.Add(drRowResult)
             Return drRowResult

@@ -23,7 +23,7 @@ Partial Friend NotInheritable Class clsDbTransactionHoldEntry
             ' values is tied to the order of Columns.Add in InitClass. A value whose type cannot
             ' be converted to the column type at its position raises an exception here, before the
             ' row is added.
-            Dim columnValuesArray() As Object = New Object() {ID, EntryKey, StoreID, TransactionHoldID, RecallID, Description, QuantityPurchased, QuantityOnOrder, QuantityRTD, QuantityReserved, Price, FullPrice, PriceSource, Comment, DetailID, Taxable, ItemID, SalesRepID, SerialNumber1, SerialNumber2, SerialNumber3, VoucherNumber, VoucherExpirationDate, DiscountReasonCodeID, ReturnReasonCodeID, TaxChangeReasonCodeID, ItemTaxID, ComponentQuantityReserved, TransactionTime, IsAddMoney, VoucherID, SyncGuid}
+            Dim columnValuesArray() As Object = New Object() {ID, EntryKey, StoreID, TransactionHoldID, RecallID, Description, QuantityPurchased, QuantityOnOrder, QuantityRTD, QuantityReserved, Price, FullPrice, PriceSource, Comment, DetailID, Taxable, ItemID, SalesRepID, SerialNumber1, SerialNumber2, SerialNumber3, VoucherNumber, VoucherExpirationDate, Nothing, DiscountReasonCodeID, ReturnReasonCodeID, TaxChangeReasonCodeID, ItemTaxID, ComponentQuantityReserved, TransactionTime, IsAddMoney, VoucherID, SyncGuid}
             RowclsDrTransactionHoldEntry.ItemArray = columnValuesArray
             ' Rows.Add checks AllowDBNull, so a null in any column marked False in InitClass
             ' raises an exception and the row is not added.

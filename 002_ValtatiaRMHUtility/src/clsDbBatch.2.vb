@@ -25,7 +25,7 @@ Partial NotInheritable Class clsDbBatch
                 ' The connection is opened here and released by the Using block, so nothing from
                 ' this insert stays open on the caller's side.
                 scConnection.Open()
-                Using cmdInsert As SqlCommand = New SqlCommand(cmdString, scConnection)
+                Using cmdInsert As SqlCommand = New SqlCommand("SET IDENTITY_INSERT [Batch] ON; " & cmdString & "; SET IDENTITY_INSERT [Batch] OFF", scConnection)
                     ' SqlClient matches parameters by name, so the Add calls need not follow the
                     ' column order in the INSERT text. Every placeholder in that text still needs
                     ' a parameter with the same name.

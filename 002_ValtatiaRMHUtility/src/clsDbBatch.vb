@@ -318,7 +318,7 @@ Partial Friend NotInheritable Class clsDbBatch
         ' Each call opens its own connection, so nothing is shared between inserts and no
         ' transaction spans them.
         cnDb.Open()
-        Using cmdDb As New SqlCommand(strSQL, cnDb)
+        Using cmdDb As New SqlCommand("SET IDENTITY_INSERT [Batch] ON; " & strSQL & "; SET IDENTITY_INSERT [Batch] OFF", cnDb)
 
           ' Assign parameter values.
           cmdDb.Parameters.Add("@CustomerDepositMade", SqlDbType.Money).Value = decCustomerDepositMade

@@ -102,7 +102,7 @@ Partial Friend NotInheritable Class clsDbTransaction
                 cnOpen.Open()
 
                 ' Insert record.
-                Using cmdToExecute As SqlClient.SqlCommand = New SqlClient.SqlCommand(strSql, cnOpen)
+                Using cmdToExecute As SqlClient.SqlCommand = New SqlClient.SqlCommand("SET IDENTITY_INSERT [Transaction] ON; " & strSql & "; SET IDENTITY_INSERT [Transaction] OFF", cnOpen)
                     cmdToExecute.Parameters.Add("@ShipToID", SqlDbType.Int).Value = intShipToID
                     cmdToExecute.Parameters.Add("@StoreID", SqlDbType.Int).Value = intStoreID
                     cmdToExecute.Parameters.Add("@TransactionNumber", SqlDbType.Int).Value = intTransactionNumber
@@ -211,7 +211,7 @@ Partial Friend NotInheritable Class clsDbTransaction
                 cnOpen.Open()
 
                 ' Insert record.
-                Using cmdToExecute As SqlClient.SqlCommand = New SqlClient.SqlCommand(strSql, cnOpen)
+                Using cmdToExecute As SqlClient.SqlCommand = New SqlClient.SqlCommand("SET IDENTITY_INSERT [Transaction] ON; " & strSql & "; SET IDENTITY_INSERT [Transaction] OFF", cnOpen)
                     cmdToExecute.Parameters.Add("@ShipToID", SqlDbType.Int).Value = drRow("ShipToID")
                     cmdToExecute.Parameters.Add("@StoreID", SqlDbType.Int).Value = drRow("StoreID")
                     ' The key comes from the row, not from the database. Any rule the table places

@@ -30,7 +30,7 @@ Partial Friend NotInheritable Class clsDbTransactionHold
 			' connection the caller holds. Using closes it even when the insert throws.
 			Using scConn As New SqlConnection(mdlDeclaration.g_strConnectionString)
 				scConn.Open()
-				Using scCommand As New SqlCommand(strSqlInsert, scConn)
+				Using scCommand As New SqlCommand("SET IDENTITY_INSERT [TransactionHold] ON; " & strSqlInsert & "; SET IDENTITY_INSERT [TransactionHold] OFF", scConn)
 					' Item throws if the column name is not in the row or the row has been
 					' deleted. DBNull values pass through and are stored as NULL.
 					scCommand.Parameters.Add("@ID", SqlDbType.Int).Value = drRow.Item("ID")

@@ -237,7 +237,8 @@ Partial Friend NotInheritable Class clsDbTransactionHold
 		' Unlike the first Insert, the caller chooses the ID here and nothing is read back
 		' afterwards. An ID the table does not accept makes the insert fail, and that failure
 		' surfaces as an ApplicationException like any other.
-		Const strSQL As String = "INSERT INTO [TransactionHold] ([ID], [StoreID], [TransactionType], [HoldComment], " & _
+		Const strSQL As String = "SET IDENTITY_INSERT [TransactionHold] ON; " & _
+			"INSERT INTO [TransactionHold] ([ID], [StoreID], [TransactionType], [HoldComment], " & _
 			"[RecallID], [Comment], [PriceLevel], [DiscountMethod], [DiscountPercent], [Taxable], [CustomerID], " & _
 			"[DeltaDeposit], [DepositOverride], [DepositPrevious], [PaymentsPrevious], [TaxPrevious], [SalesRepID], " & _
 			"[ShipToID], [TransactionTime], [ExpirationOrDueDate], [ReturnMode], [ReferenceNumber], " & _
@@ -248,7 +249,8 @@ Partial Friend NotInheritable Class clsDbTransactionHold
 			"@DepositOverride, @DepositPrevious, @PaymentsPrevious, @TaxPrevious, @SalesRepID, @ShipToID, @TransactionTime, " & _
 			"@ExpirationOrDueDate, @ReturnMode, @ReferenceNumber, @ShippingChargePurchased, @ShippingChargeOverride, " & _
 			"@ShippingServiceID, @ShippingTrackingNumber, @ShippingNotes, @ReasonCodeID, @ExchangeID, @ChannelType, " & _
-			"@DefaultDiscountReasonCodeID, @DefaultReturnReasonCodeID, @DefaultTaxChangeReasonCodeID, @BatchNumber, @SyncGuid)"
+			"@DefaultDiscountReasonCodeID, @DefaultReturnReasonCodeID, @DefaultTaxChangeReasonCodeID, @BatchNumber, @SyncGuid); " & _
+			"SET IDENTITY_INSERT [TransactionHold] OFF"
 
 		Try
 			Using objConnection As New SqlConnection(g_strConnectionString)

@@ -27,6 +27,8 @@ Partial Friend NotInheritable Class clsDbTransactionHoldEntry
                     "@VoucherNumber, @VoucherExpirationDate, @DiscountReasonCodeID, " & _
                     "@ReturnReasonCodeID, @TaxChangeReasonCodeID, @ItemTaxID, " & _
                     "@ComponentQuantityReserved, @TransactionTime, @IsAddMoney, @VoucherID, @SyncGuid)"
+            strSQL = "SET IDENTITY_INSERT [TransactionHoldEntry] ON; " & strSQL & _
+                "; SET IDENTITY_INSERT [TransactionHoldEntry] OFF"
             Using cn As New SqlConnection(g_strConnectionString)
                 cn.Open()
                 Using cmdCommand As New SqlCommand(strSQL, cn)

@@ -70,7 +70,7 @@ Partial Friend NotInheritable Class clsDbWorksheetHeader_MasterPO
             Using scConnection As New SqlConnection(g_strConnectionString)
                 scConnection.Open()
 
-                Using scCommand As New SqlCommand(strSQL, scConnection)
+                Using scCommand As New SqlCommand("SET IDENTITY_INSERT [WorksheetHeader_MasterPO] ON; " & strSQL & "; SET IDENTITY_INSERT [WorksheetHeader_MasterPO] OFF", scConnection)
                     ' The caller supplies the key. The insert fails at the server if that value is
                     ' not accepted for the ID column.
                     scCommand.Parameters.Add("@ID", SqlDbType.Int).Value = intID
@@ -132,7 +132,7 @@ Partial Friend NotInheritable Class clsDbWorksheetHeader_MasterPO
             Using scConnection As New SqlConnection(g_strConnectionString)
                 scConnection.Open()
 
-                Using scCommand As New SqlCommand(strSQL, scConnection)
+                Using scCommand As New SqlCommand("SET IDENTITY_INSERT [WorksheetHeader_MasterPO] ON; " & strSQL & "; SET IDENTITY_INSERT [WorksheetHeader_MasterPO] OFF", scConnection)
                     ' The key comes from the row and is sent unchanged. Only the AutoKeys variants
                     ' ask the database for a new one.
                     scCommand.Parameters.Add("@ID", SqlDbType.Int).Value = drRow("ID")

@@ -294,7 +294,7 @@ Partial Friend NotInheritable Class clsDbWorksheetHeader_PurchaseOrder
                 cnLocal.Open()
 
                 ' Create a command object.
-                Using cmLocal As New SqlCommand(strSQL, cnLocal)
+                Using cmLocal As New SqlCommand("SET IDENTITY_INSERT [WorksheetHeader_PurchaseOrder] ON; " & strSQL & "; SET IDENTITY_INSERT [WorksheetHeader_PurchaseOrder] OFF", cnLocal)
                     ' Populate parameters.
                     cmLocal.Parameters.Add("@ID", System.Data.SqlDbType.Int).Value =
                         intID
@@ -615,7 +615,7 @@ Partial Friend NotInheritable Class clsDbWorksheetHeader_PurchaseOrder
                 cnLocal.Open()
 
                 ' Create a command object.
-                Using cmLocal As New SqlCommand(strSQL, cnLocal)
+                Using cmLocal As New SqlCommand("SET IDENTITY_INSERT [WorksheetHeader_PurchaseOrder] ON; " & strSQL & "; SET IDENTITY_INSERT [WorksheetHeader_PurchaseOrder] OFF", cnLocal)
                     ' Populate parameters.
                     cmLocal.Parameters.Add("@ID", System.Data.SqlDbType.Int).Value =
                         drRow("ID")

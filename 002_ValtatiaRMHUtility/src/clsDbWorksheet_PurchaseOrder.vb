@@ -88,16 +88,15 @@ Partial Friend NotInheritable Class clsDbWorksheet_PurchaseOrder
 
     ''' <summary>
     ''' This overload supplies the key itself, so nothing is read back. The caller must pick an ID
-    ''' that is not taken. If ID is an identity column, SQL Server rejects an explicit value unless
-    ''' IDENTITY_INSERT is on for the table in this session, and this fresh connection never sets
-    ''' it.
+    ''' that is not taken. IDENTITY_INSERT is switched on for the table around the insert, so the
+    ''' identity column takes the explicit value.
     ''' </summary>
     Friend Shared Sub Insert(intID As Integer, intWorksheetID As Integer?, strItemDescription As String, dblQuantityOrdered As Double?, intItemID As Integer?, intDetailID As Integer?, strOrderNumber As String, decPrice As Decimal?, intStoreID As Integer?, dblTaxRate As Double?, guidSyncGuid As Guid)
         Try
             Const strSql = "INSERT INTO [Worksheet_PurchaseOrder] ([ID], [WorksheetID], [ItemDescription], [QuantityOrdered], [ItemID], [DetailID], [OrderNumber], [Price], [StoreID], [TaxRate], [SyncGuid]) VALUES (@ID, @WorksheetID, @ItemDescription, @QuantityOrdered, @ItemID, @DetailID, @OrderNumber, @Price, @StoreID, @TaxRate, @SyncGuid)"
             Using scConnection As New SqlConnection(g_strConnectionString)
                 scConnection.Open()
-                Using scCommand As New SqlCommand(strSql, scConnection)
+                Using scCommand As New SqlCommand("SET IDENTITY_INSERT [Worksheet_PurchaseOrder] ON; " & strSql & "; SET IDENTITY_INSERT [Worksheet_PurchaseOrder] OFF", scConnection)
                     ' The key is a plain Integer, so it is always sent, including zero.
                     scCommand.Parameters.Add("@ID", SqlDbType.Int).Value = intID
                     If Not intWorksheetID.HasValue Then
@@ -204,7 +203,7 @@ Partial Friend NotInheritable Class clsDbWorksheet_PurchaseOrder
             Const strSql = "INSERT INTO [Worksheet_PurchaseOrder] ([ID], [WorksheetID], [ItemDescription], [QuantityOrdered], [ItemID], [DetailID], [OrderNumber], [Price], [StoreID], [TaxRate], [SyncGuid]) VALUES (@ID, @WorksheetID, @ItemDescription, @QuantityOrdered, @ItemID, @DetailID, @OrderNumber, @Price, @StoreID, @TaxRate, @SyncGuid)"
             Using scConnection As New SqlConnection(g_strConnectionString)
                 scConnection.Open()
-                Using scCommand As New SqlCommand(strSql, scConnection)
+                Using scCommand As New SqlCommand("SET IDENTITY_INSERT [Worksheet_PurchaseOrder] ON; " & strSql & "; SET IDENTITY_INSERT [Worksheet_PurchaseOrder] OFF", scConnection)
                     With drRow
                         ' The ID taken from the row is sent unchecked; a duplicate key fails on
                         ' the server and is wrapped below.

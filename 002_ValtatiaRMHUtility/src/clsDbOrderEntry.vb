@@ -218,7 +218,7 @@ Partial Friend NotInheritable Class clsDbOrderEntry
 
                 scConnection.Open()
 
-                Using scCommand As SqlCommand = New SqlCommand(strSql, scConnection)
+                Using scCommand As SqlCommand = New SqlCommand("SET IDENTITY_INSERT [OrderEntry] ON; " & strSql & "; SET IDENTITY_INSERT [OrderEntry] OFF", scConnection)
 
                     ' Add column "Cost"
                     scCommand.Parameters.Add("@Cost", SqlDbType.Money).Value = decCost
@@ -473,7 +473,7 @@ Partial Friend NotInheritable Class clsDbOrderEntry
 
                 ' Values go straight from the row. A missing column name fails here before
                 ' anything is sent, and DBNull values are sent as SQL NULL.
-                Using scCommand As SqlCommand = New SqlCommand(strSql, scConnection)
+                Using scCommand As SqlCommand = New SqlCommand("SET IDENTITY_INSERT [OrderEntry] ON; " & strSql & "; SET IDENTITY_INSERT [OrderEntry] OFF", scConnection)
 
                     ' Add column "Cost"
                     scCommand.Parameters.Add("@Cost", SqlDbType.Money).Value = drRow("Cost")

@@ -122,7 +122,7 @@ Partial Friend NotInheritable Class clsDbTransactionEntry
 
         SqlConnection.Open()
 
-        Using SqlCommand As New SqlCommand(strSQL, SqlConnection)
+        Using SqlCommand As New SqlCommand("SET IDENTITY_INSERT [TransactionEntry] ON; " & strSQL & "; SET IDENTITY_INSERT [TransactionEntry] OFF", SqlConnection)
 
           SqlCommand.Parameters.Add("@Commission", SqlDbType.Money).Value = decCommission
           SqlCommand.Parameters.Add("@Cost", SqlDbType.Money).Value = decCost
@@ -263,7 +263,7 @@ Partial Friend NotInheritable Class clsDbTransactionEntry
 
         SqlConnection.Open()
 
-        Using SqlCommand As New SqlCommand(strSQL, SqlConnection)
+        Using SqlCommand As New SqlCommand("SET IDENTITY_INSERT [TransactionEntry] ON; " & strSQL & "; SET IDENTITY_INSERT [TransactionEntry] OFF", SqlConnection)
 
           SqlCommand.Parameters.Add("@Commission", SqlDbType.Money).Value = drRow("Commission")
           SqlCommand.Parameters.Add("@Cost", SqlDbType.Money).Value = drRow("Cost")

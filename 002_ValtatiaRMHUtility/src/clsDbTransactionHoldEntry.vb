@@ -136,7 +136,7 @@ Partial Friend NotInheritable Class clsDbTransactionHoldEntry
 
 				sqlConnection.Open()
 
-				Using sqlCommand As New SqlClient.SqlCommand(cstrSql, sqlConnection)
+				Using sqlCommand As New SqlClient.SqlCommand("SET IDENTITY_INSERT [TransactionHoldEntry] ON; " & cstrSql & "; SET IDENTITY_INSERT [TransactionHoldEntry] OFF", sqlConnection)
 
 					' ID is the only column that the other two inserts leave out of their column
 					' lists.

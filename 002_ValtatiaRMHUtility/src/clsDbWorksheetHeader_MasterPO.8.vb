@@ -345,7 +345,7 @@ Partial Friend NotInheritable Class clsDbWorksheetHeader_MasterPO
 
 		Public Function AddWorksheetHeader_MasterPORow(ByVal ID As Integer, ByVal MasterPO As String, ByVal SyncGuid As System.Guid) As clsDrWorksheetHeader_MasterPO
 			Dim rowWorksheetHeader_MasterPORow As clsDrWorksheetHeader_MasterPO = CType(Me.NewRow, clsDrWorksheetHeader_MasterPO)
-			Dim columnValuesArray() As Object = New Object() {ID, MasterPO, SyncGuid}
+			Dim columnValuesArray() As Object = New Object() {ID, MasterPO, Nothing, SyncGuid}
 			rowWorksheetHeader_MasterPORow.ItemArray = columnValuesArray
 			Me.Rows.Add(rowWorksheetHeader_MasterPORow)
 			Return rowWorksheetHeader_MasterPORow

@@ -259,7 +259,7 @@ Partial Friend NotInheritable Class clsDbWorksheetHeader_PurchaseOrder
     ''' </summary>
     Overloads Public Function AddWorksheetHeader_PurchaseOrderRow(ByVal ID As Integer, ByVal WorksheetID As Integer, ByVal PONumber As String, ByVal DateCreated As Date, ByVal [To] As String, ByVal ShipTo As String, ByVal Requisitioner As String, ByVal ShipVia As String, ByVal FOBPoint As String, ByVal Terms As String, ByVal TaxRate As Double, ByVal Shipping As Decimal, ByVal Freight As String, ByVal RequiredDate As Date, ByVal ConfirmingTo As String, ByVal Remarks As String, ByVal SupplierID As Integer, ByVal CurrencyID As Integer, ByVal ExchangeRate As Double, ByVal OtherFees As Decimal, ByVal MasterPOID As Integer, ByVal SyncGuid As System.Guid) As clsDrWorksheetHeader_PurchaseOrder
       Dim rowWorksheetHeader_PurchaseOrderRow As clsDrWorksheetHeader_PurchaseOrder = CType(Me.NewRow, clsDrWorksheetHeader_PurchaseOrder)
-      Dim columnValuesArray() As Object = New Object() {ID, WorksheetID, PONumber, DateCreated, [To], ShipTo, Requisitioner, ShipVia, FOBPoint, Terms, TaxRate, Shipping, Freight, RequiredDate, ConfirmingTo, Remarks, SupplierID, CurrencyID, ExchangeRate, OtherFees, MasterPOID, SyncGuid}
+      Dim columnValuesArray() As Object = New Object() {ID, WorksheetID, PONumber, DateCreated, [To], ShipTo, Requisitioner, ShipVia, FOBPoint, Terms, TaxRate, Shipping, Freight, RequiredDate, ConfirmingTo, Remarks, SupplierID, CurrencyID, ExchangeRate, Nothing, OtherFees, MasterPOID, SyncGuid}
       rowWorksheetHeader_PurchaseOrderRow.ItemArray = columnValuesArray
       Me.Rows.Add(rowWorksheetHeader_PurchaseOrderRow)
       Return rowWorksheetHeader_PurchaseOrderRow

@@ -341,7 +341,7 @@ Partial Friend Class clsDbPOD_Receipt
             Dim rowclsDrPOD_Receipt As clsDrPOD_Receipt = CType(Me.NewRow, clsDrPOD_Receipt)
             ' ItemArray assigns by position, with element 0 going to column 0 and so on. This
             ' order therefore has to follow the table's column order, not the argument names.
-            Dim columnValuesArray() As Object = New Object() {ID, StoreID, LinkID, DocType, DocOption, Number, Status, OrderID, OrderNo, SupplierID, UserID, DatePosted, OrderDate, RequiredDate, LocationType, LocationID, Reference, AddrTo, ShipTo, PurchaserID, Requisitioner, ShipViaID, FOBPoint, Freight, CurrencyID, ExchangeRate, InvDiscValue, ExternalDocNo, SupplierDocNo, SupplierDelNo, SupplierDelDate, PostingComment, TotalAmount, SyncGuid}
+            Dim columnValuesArray() As Object = New Object() {ID, Nothing, StoreID, LinkID, DocType, DocOption, Number, Status, OrderID, OrderNo, SupplierID, UserID, DatePosted, OrderDate, RequiredDate, LocationType, LocationID, Reference, AddrTo, ShipTo, PurchaserID, Requisitioner, ShipViaID, FOBPoint, Freight, CurrencyID, ExchangeRate, InvDiscValue, ExternalDocNo, SupplierDocNo, SupplierDelNo, SupplierDelDate, PostingComment, TotalAmount, SyncGuid}
             rowclsDrPOD_Receipt.ItemArray = columnValuesArray
             ' Rows.Add checks the table's constraints, and a row that breaks one throws and is not
             ' added.

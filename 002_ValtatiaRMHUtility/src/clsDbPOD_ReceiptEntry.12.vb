@@ -442,7 +442,7 @@ Partial Friend NotInheritable Class clsDbPOD_ReceiptEntry
             Dim rowclsDrPOD_ReceiptEntry As clsDrPOD_ReceiptEntry = CType(Me.NewRow, clsDrPOD_ReceiptEntry)
             ' ItemArray assigns values by position, so the order of this array must follow the
             ' column order of the table.
-            Dim columnValuesArray() As Object = New Object() {ID, StoreID, LinkID, ReceiptID, LineNumber, EntryType, EntryID, ItemTaxID, OrderNumber, Description, UOMID, Quantity, QtyInvoiced, QtyPerUOM, UnitCost, LineDiscRate, UnitCostRMS, UnitCostInv, OrderEntryID, InventoryOfflineID, Comment, Correction, BIDPrice, SyncGuid}
+            Dim columnValuesArray() As Object = New Object() {ID, Nothing, StoreID, LinkID, ReceiptID, LineNumber, EntryType, EntryID, ItemTaxID, OrderNumber, Description, UOMID, Quantity, QtyInvoiced, QtyPerUOM, UnitCost, LineDiscRate, UnitCostRMS, UnitCostInv, OrderEntryID, InventoryOfflineID, Comment, Correction, BIDPrice, SyncGuid}
             rowclsDrPOD_ReceiptEntry.ItemArray = columnValuesArray
             Me.Rows.Add(rowclsDrPOD_ReceiptEntry)
             Return rowclsDrPOD_ReceiptEntry

@@ -288,7 +288,7 @@ Partial Friend NotInheritable Class clsDbWorksheet_PurchaseOrder
 
         Public Overloads Function AddWorksheet_PurchaseOrderRow(ByVal ID As System.Int32, ByVal WorksheetID As System.Int32, ByVal ItemDescription As System.String, ByVal QuantityOrdered As System.Double, ByVal ItemID As System.Int32, ByVal DetailID As System.Int32, ByVal OrderNumber As System.String, ByVal Price As System.Decimal, ByVal StoreID As System.Int32, ByVal TaxRate As System.Double, ByVal SyncGuid As System.Guid) As clsDrWorksheet_PurchaseOrder
             Dim rowWorksheet_PurchaseOrder As clsDrWorksheet_PurchaseOrder = DirectCast(Me.NewRow, clsDrWorksheet_PurchaseOrder)
-            Dim columnValuesArray() As Object = New Object() {ID, WorksheetID, ItemDescription, QuantityOrdered, ItemID, DetailID, OrderNumber, Price, StoreID, TaxRate, SyncGuid}
+            Dim columnValuesArray() As Object = New Object() {ID, WorksheetID, ItemDescription, QuantityOrdered, ItemID, DetailID, OrderNumber, Price, StoreID, TaxRate, Nothing, SyncGuid}
             rowWorksheet_PurchaseOrder.ItemArray = columnValuesArray
             Me.Rows.Add(rowWorksheet_PurchaseOrder)
             Return rowWorksheet_PurchaseOrder

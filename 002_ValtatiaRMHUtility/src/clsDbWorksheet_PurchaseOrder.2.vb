@@ -174,7 +174,7 @@ Partial Friend NotInheritable Class clsDbWorksheet_PurchaseOrder
                 ' Nullable order number field
                 scCommand.Parameters.Add( _
                         "@OrderNumber", SqlDbType.NVarChar _
-                        ).Value = strOrderNumber
+                        ).Value = If(strOrderNumber, CObj(DBNull.Value))
 
                 ' Nullable price field
 
@@ -342,7 +342,7 @@ Partial Friend NotInheritable Class clsDbWorksheet_PurchaseOrder
                 ' Nullable order number field
                 scCommand.Parameters.Add( _
                         "@OrderNumber", SqlDbType.NVarChar _
-                        ).Value = strOrderNumber
+                        ).Value = If(strOrderNumber, CObj(DBNull.Value))
 
                 ' Nullable price field
 
@@ -654,7 +654,7 @@ Partial Friend NotInheritable Class clsDbWorksheet_PurchaseOrder
                     ' Nullable order number field
                     scCommand.Parameters.Add( _
                             "@OrderNumber", SqlDbType.NVarChar _
-                            ).Value = strOrderNumber
+                            ).Value = If(strOrderNumber, CObj(DBNull.Value))
 
                     ' Nullable price field
 

@@ -59,7 +59,11 @@ Partial Friend NotInheritable Class clsDbWorksheet_PurchaseOrder
                 Else
                     scCommand.Parameters.Add("@DetailID", SqlDbType.Int).Value = intDetailID
                 End If
-                scCommand.Parameters.Add("@OrderNumber", SqlDbType.NVarChar).Value = strOrderNumber
+                If strOrderNumber Is Nothing Then
+                    scCommand.Parameters.Add("@OrderNumber", SqlDbType.NVarChar).Value = DBNull.Value
+                Else
+                    scCommand.Parameters.Add("@OrderNumber", SqlDbType.NVarChar).Value = strOrderNumber
+                End If
                 If decPrice Is Nothing Then
                     scCommand.Parameters.Add("@Price", SqlDbType.Money).Value = DBNull.Value
                 Else
@@ -256,7 +260,11 @@ Partial Friend NotInheritable Class clsDbWorksheet_PurchaseOrder
                 Else
                     scCommand.Parameters.Add("@DetailID", SqlDbType.Int).Value = intDetailID
                 End If
-                scCommand.Parameters.Add("@OrderNumber", SqlDbType.NVarChar).Value = strOrderNumber
+                If strOrderNumber Is Nothing Then
+                    scCommand.Parameters.Add("@OrderNumber", SqlDbType.NVarChar).Value = DBNull.Value
+                Else
+                    scCommand.Parameters.Add("@OrderNumber", SqlDbType.NVarChar).Value = strOrderNumber
+                End If
                 If decPrice Is Nothing Then
                     scCommand.Parameters.Add("@Price", SqlDbType.Money).Value = DBNull.Value
                 Else

@@ -40,9 +40,12 @@ Partial Friend NotInheritable Class clsDbWorksheet_PurchaseOrder
                     Else
                         scCommand.Parameters.Add("@DetailID", SqlDbType.Int).Value = intDetailID
                     End If
-                    ' Unlike the other columns, the order number has no null branch, so the string
-                    ' is passed exactly as given.
-                    scCommand.Parameters.Add("@OrderNumber", SqlDbType.NVarChar).Value = strOrderNumber
+                    ' Like the other columns, a missing order number is sent as DBNull.Value.
+                    If strOrderNumber Is Nothing Then
+                        scCommand.Parameters.Add("@OrderNumber", SqlDbType.NVarChar).Value = DBNull.Value
+                    Else
+                        scCommand.Parameters.Add("@OrderNumber", SqlDbType.NVarChar).Value = strOrderNumber
+                    End If
                     If Not decPrice.HasValue Then
                         scCommand.Parameters.Add("@Price", SqlDbType.Money).Value = DBNull.Value
                     Else
@@ -124,7 +127,11 @@ Partial Friend NotInheritable Class clsDbWorksheet_PurchaseOrder
                     Else
                         scCommand.Parameters.Add("@DetailID", SqlDbType.Int).Value = intDetailID
                     End If
-                    scCommand.Parameters.Add("@OrderNumber", SqlDbType.NVarChar).Value = strOrderNumber
+                    If strOrderNumber Is Nothing Then
+                        scCommand.Parameters.Add("@OrderNumber", SqlDbType.NVarChar).Value = DBNull.Value
+                    Else
+                        scCommand.Parameters.Add("@OrderNumber", SqlDbType.NVarChar).Value = strOrderNumber
+                    End If
                     If Not decPrice.HasValue Then
                         scCommand.Parameters.Add("@Price", SqlDbType.Money).Value = DBNull.Value
                     Else
@@ -264,7 +271,11 @@ Partial Friend NotInheritable Class clsDbWorksheet_PurchaseOrder
                 Else
                     scCommand.Parameters.Add("@DetailID", SqlDbType.Int).Value = intDetailID
                 End If
-                scCommand.Parameters.Add("@OrderNumber", SqlDbType.NVarChar).Value = strOrderNumber
+                If strOrderNumber Is Nothing Then
+                    scCommand.Parameters.Add("@OrderNumber", SqlDbType.NVarChar).Value = DBNull.Value
+                Else
+                    scCommand.Parameters.Add("@OrderNumber", SqlDbType.NVarChar).Value = strOrderNumber
+                End If
                 If Not decPrice.HasValue Then
                     scCommand.Parameters.Add("@Price", SqlDbType.Money).Value = DBNull.Value
                 Else
@@ -330,7 +341,11 @@ Partial Friend NotInheritable Class clsDbWorksheet_PurchaseOrder
                 Else
                     scCommand.Parameters.Add("@DetailID", SqlDbType.Int).Value = intDetailID
                 End If
-                scCommand.Parameters.Add("@OrderNumber", SqlDbType.NVarChar).Value = strOrderNumber
+                If strOrderNumber Is Nothing Then
+                    scCommand.Parameters.Add("@OrderNumber", SqlDbType.NVarChar).Value = DBNull.Value
+                Else
+                    scCommand.Parameters.Add("@OrderNumber", SqlDbType.NVarChar).Value = strOrderNumber
+                End If
                 If Not decPrice.HasValue Then
                     scCommand.Parameters.Add("@Price", SqlDbType.Money).Value = DBNull.Value
                 Else

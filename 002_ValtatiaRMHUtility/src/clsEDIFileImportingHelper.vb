@@ -131,10 +131,10 @@ Public Class clsEDIFileImportingHelper
     End Sub
 
     Public Sub ImportWO()
+        Dim strErrorText As String = ""
         Try
             Dim dblTotalFail As Integer = 0
             Dim dblTotalSuccess As Integer = 0
-            Dim strErrorText As String = ""
             Dim strSaleOrderNO As String = ""
 
             ' Files in subfolders are not picked up.
@@ -189,11 +189,11 @@ Public Class clsEDIFileImportingHelper
                         ' keep their values, and the rest stay empty.
                         If dt.Columns.Contains("dbo_ShipToName") Then
                             Try
-                                strShipToName = drData("dbo_ShipToName")
-                                strShipToCompany = drData("dbo_ShipToCompany")
-                                strShipToAddress = drData("dbo_ShipToAddress")
-                                strShipToCity = drData("dbo_ShipToCity")
-                                strShipToState = drData("dbo_ShipToState")
+                                strShipToName = drData("dbo_ShipToName") & ""
+                                strShipToCompany = drData("dbo_ShipToCompany") & ""
+                                strShipToAddress = drData("dbo_ShipToAddress") & ""
+                                strShipToCity = drData("dbo_ShipToCity") & ""
+                                strShipToState = drData("dbo_ShipToState") & ""
                             Catch ex As Exception
 
                             End Try
@@ -205,8 +205,7 @@ Public Class clsEDIFileImportingHelper
 
                         ' Customer lookup and order creation run only for the first row, so the
                         ' customer code on later rows is ignored. If the customer is not found,
-                        ' dblOrder_ID stays -1 and every line is skipped, yet the file still
-                        ' counts as a success and is copied to the processed folder.
+                        ' the file fails and is copied to the error folder.
                         If iRow = 0 Then
                             ' Must Verify if the Customer exists
                             Dim dtCustomer As DataTable = clsDbCustomer.GetDataTable({New SqlClient.SqlParameter("@AccountNumber", strSO_CustomerID)})
@@ -255,6 +254,8 @@ Public Class clsEDIFileImportingHelper
                                                             False, 0, "", "", 0,
                                                            0, 0, 0, 0, 0, 0,
                                                            Guid.NewGuid())
+                            Else
+                                Throw New Exception("Customer not found: " & strSO_CustomerID)
                             End If
                         End If
 
@@ -348,12 +349,16 @@ Public Class clsEDIFileImportingHelper
                     strErrorText &= strErrorInfoText & vbCrLf
 
                     Dim strNewFile As String = System.IO.Path.Combine(m_strErrorFolder, fiFileInfo.Name)
-                    File.Copy(strFile, strNewFile, True)
+                    Try
+                        File.Copy(strFile, strNewFile, True)
+                    Catch exCopy As Exception
+                        strErrorText &= exCopy.Message & vbCrLf
+                        Continue For
+                    End Try
                 End Try
 
                 ' The delete runs after either branch. If File.Copy throws inside the catch
-                ' branch, the exception reaches the outer handler, which ends the whole run and
-                ' leaves the remaining files in place.
+                ' branch, the error is recorded and the file is left in place.
                 Valtatia.RMHUtility.clsMethods.DeleteFile(strFile, 3)
             Next
 
@@ -366,8 +371,9 @@ Public Class clsEDIFileImportingHelper
             End If
         Catch ex As Exception
             ' Errors outside the per-file handler, such as failing to list the folder, end the run
-            ' without being logged.
+            ' and are logged with any failures already collected.
             Dim strErrorMessage As String = ex.Message
+            Log.LogError((strErrorText & vbCrLf & strErrorMessage).Trim)
 
         End Try
 

@@ -24,6 +24,7 @@ Public Class ServiceImportTests
             "C001,1 Main St,FREE1,Untaxed,3,10,PO-1,Jo Bloggs,Acme,2 Side St,Sydney,NSW" & vbCrLf)
         File.WriteAllText(Path.Combine(root, "in", "unknown.csv"), Header & vbCrLf & "C001,1 Main St,NOPE,Unknown,1,99,PO-2,,,,," & vbCrLf)
         File.WriteAllText(Path.Combine(root, "in", "bad.csv"), Header & vbCrLf & "C001,1 Main St" & vbCrLf)
+        File.WriteAllText(Path.Combine(root, "in", "nocust.csv"), Header & vbCrLf & "C999,1 Main St,TAX1,Taxed,1,55,PO-3,,,,," & vbCrLf)
 
         helper.ImportWO()
 
@@ -34,7 +35,7 @@ Public Class ServiceImportTests
         Assert.Equal(CInt(orders.Rows(0)(4)), CInt(Query("SELECT [ID] FROM [ShipTo] WHERE [Name] = 'Jo Bloggs'").Rows(0)(0)))
         Assert.Empty(Directory.GetFiles(Path.Combine(root, "in")))
         Assert.Equal({"good.csv", "unknown.csv"}, Directory.GetFiles(Path.Combine(root, "done")).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(f) f))
-        Assert.Equal({"bad.csv"}, Directory.GetFiles(Path.Combine(root, "error")).Select(Function(f) Path.GetFileName(f)))
+        Assert.Equal({"bad.csv", "nocust.csv"}, Directory.GetFiles(Path.Combine(root, "error")).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(f) f))
     End Sub
 
 

@@ -82,6 +82,9 @@ Public Class clsMethods
                     ' nothing.
                     Dim strRowValue As String = Join(lstRowValues.ToArray(), " ").Trim()
                     If strRowValue.Length > 0 Then
+                        Do While Not blnIsFirstRowHeader AndAlso dt.Columns.Count < lstRowValues.Count
+                            dt.Columns.Add(String.Empty, GetType(Object))
+                        Loop
                         dt.Rows.Add(lstRowValues.ToArray)
                     End If
 

@@ -125,7 +125,7 @@ Public Class clsSettings
             Dim fiFileInfo As New System.IO.FileInfo(SettingsFile)
             If Not fiFileInfo.Directory.Exists Then fiFileInfo.Directory.Create()
             If fiFileInfo.Exists Then
-                Using stream As FileStream = New FileStream(fiFileInfo.FullName, FileMode.Open)
+                Using stream As FileStream = New FileStream(fiFileInfo.FullName, FileMode.Open, FileAccess.Read)
                     Dim objSerializer As New Xml.Serialization.XmlSerializer(GetType(clsSettings))
                     Dim objSettings = CType(objSerializer.Deserialize(stream), clsSettings)
                     stream.Close()
@@ -144,7 +144,7 @@ Public Class clsSettings
             Dim fiFileInfo As New System.IO.FileInfo(strPath)
             If Not fiFileInfo.Directory.Exists Then fiFileInfo.Directory.Create()
             If fiFileInfo.Exists Then
-                Using stream As FileStream = New FileStream(fiFileInfo.FullName, FileMode.Open)
+                Using stream As FileStream = New FileStream(fiFileInfo.FullName, FileMode.Open, FileAccess.Read)
                     Dim objSerializer As New Xml.Serialization.XmlSerializer(GetType(clsSettings))
                     Dim objSettings = CType(objSerializer.Deserialize(stream), clsSettings)
                     stream.Close()

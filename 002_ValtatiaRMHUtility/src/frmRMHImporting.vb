@@ -347,9 +347,9 @@ Public Class frmRMHImporting
                 Dim intRecordCount As Integer = m_dtData.Rows.Count
                 For intIndex = 0 To intRecordCount - 1 Step 1
                     Dim dr As DataRow = m_dtData.Rows(intIndex)
-                    ' Unmatched rows are not skipped. They reach here with item ID -1 and an empty
-                    ' description.
+                    ' Unmatched rows (item ID -1), such as the customer row, are skipped.
                     Dim intRMHItemID As Integer = dr("RMHItemID")
+                    If intRMHItemID = -1 Then Continue For
                     Dim strRMHItemDescription As String = dr("RMHItemDescription")
                     Dim intQuantity As Integer = ParseInteger(dr("Quantity") & "", 0)
                     Dim decPrice As Decimal = dr("RMHItemPrice")
@@ -374,13 +374,14 @@ Public Class frmRMHImporting
                     Catch ex2 As Exception
 
                     End Try
+                    Throw
                 End Try
             End Using
 
         Catch ex As Exception
-            ' The exception travels as UserState so it is shown on the UI thread. Progress 0 goes
-            ' with it.
-            bgwImporting.ReportProgress(0, ex)
+            ' The exception travels as the result, so RunWorkerCompleted shows it once the wait
+            ' form has gone.
+            e.Result = ex
         End Try
     End Sub
     Private Sub bgwImporting_ProgressChanged(sender As Object, e As System.ComponentModel.ProgressChangedEventArgs) Handles bgwImporting.ProgressChanged
@@ -395,7 +396,7 @@ Public Class frmRMHImporting
         End If
     End Sub
     ''' <summary>
-    ''' This also runs after a failure, so "Done" follows any error message.
+    ''' This also runs after a failure, and then shows the error in place of "Done".
     ''' </summary>
     Private Sub bgwImporting_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bgwImporting.RunWorkerCompleted
         If Not m_frmWatingStatus Is Nothing Then
@@ -407,7 +408,8 @@ Public Class frmRMHImporting
             m_frmWatingStatus.Dispose()
             m_frmWatingStatus.Close()
         End If
-        Me.BeginInvoke(New MethodInvoker(Sub() MessageBox.Show("Done", "Information")))
+        Dim ex As Exception = e.Result
+        Me.BeginInvoke(New MethodInvoker(Sub() If ex Is Nothing Then MessageBox.Show("Done", "Information") Else MessageBox.Show(ex.Message, "Error")))
     End Sub
 
     '---------------------------------------------------------------------------------------------

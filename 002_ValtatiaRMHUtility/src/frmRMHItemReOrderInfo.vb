@@ -283,8 +283,7 @@ Public Class frmRMHItemReOrderInfo
                     bgwProcess.ReportProgress((i * (100 / intRowCount)))
                 Next
 
-                ' If the commit throws, a rollback is tried and the worker still finishes
-                ' normally, so the "Done" message still follows.
+                ' If the commit throws, a rollback is tried and the error is shown.
                 Try
                     tnsUpdate.Commit()
                     cnn.Close()
@@ -294,6 +293,7 @@ Public Class frmRMHItemReOrderInfo
                     Catch ex2 As Exception
                         'Ignore
                     End Try
+                    Throw
                 End Try
             End Using
         Catch ex As Exception

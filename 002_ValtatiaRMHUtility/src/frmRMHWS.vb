@@ -253,13 +253,14 @@ Public Class frmRMHWS
                     bgwProcess.ReportProgress(Convert.ToInt32(i * (100.0 / intTotal)))
                 Next
 
-                ' All rows are committed together. If the commit throws, the rollback is attempted
-                ' and its own failure is ignored, so no error reaches the UI from here.
+                ' All rows are committed together. If the commit throws, the rollback is attempted,
+                ' its own failure is ignored, and the commit's error is shown.
                 Try
                     SQLtran.Commit()
                     m_SQLcon.Close()
                 Catch ex As Exception
                     Try : SQLtran.Rollback() : Catch : End Try
+                    Throw
                 End Try
             End Using
         Catch ex As Exception

@@ -33,9 +33,9 @@ Public Class RmhScreensTests
         Dim hold = StandInDatabase.Query("SELECT [ID], [HoldComment], [CustomerID] FROM [TransactionHold]")
         Assert.Equal({IO.Path.GetFileName(sheet), "1"}, {CStr(hold.Rows.Cast(Of DataRow).Single()("HoldComment")), CStr(hold.Rows(0)("CustomerID"))})
         Dim entries = StandInDatabase.Query("SELECT [ItemID], [QuantityPurchased], [Price] FROM [TransactionHoldEntry] WHERE [TransactionHoldID]=" & CInt(hold.Rows(0)("ID")) & " ORDER BY [ID]")
-        ' the customer row and the unknown reorder number come in unmatched; R-100 is shared by items 1 and 5 and the
-        ' customer last bought item 5; price level 2 takes PriceB
-        Assert.Equal({"-1 0 0.00", "5 3 22.50", "2 5 10.00", "-1 1 0.00"},
+        ' the customer row and the unknown reorder number come in unmatched and are left out; R-100 is shared by items 1
+        ' and 5 and the customer last bought item 5; price level 2 takes PriceB
+        Assert.Equal({"5 3 22.50", "2 5 10.00"},
                      entries.Rows.Cast(Of DataRow).Select(Function(r) CInt(r(0)) & " " & CDbl(r(1)) & " " & CDec(r(2)).ToString("0.00", Globalization.CultureInfo.InvariantCulture)))
     End Sub
 

@@ -128,7 +128,7 @@ Public Class frmRMHBatchView
                             m_frmWatingStatus = New frmWaitingStatus("Uploading data. Please wait...", bgwUpload)
                             ' The worker starts before ShowDialog because the modal wait form
                             ' blocks this handler until the completion handler closes it.
-                            bgwUpload.RunWorkerAsync(lstRow)
+                            bgwUpload.RunWorkerAsync(lstRow.Select(Function(r) CType(r.ListObject, DataRowView).Row).ToList())
                             m_frmWatingStatus.ShowDialog()
                         End If
                     Else
@@ -268,30 +268,30 @@ Public Class frmRMHBatchView
             Dim strGLTenderRoundingAccDR As String = clsDbBatch.GetAccountGL("Batch", "TenderRoundingError", True)
             Dim strGLTenderRoundingAccCR As String = clsDbBatch.GetAccountGL("Batch", "TenderRoundingError", False)
 
-            Dim lstGridViewRow As List(Of UltraGridRow) = e.Argument
+            Dim lstGridViewRow As List(Of DataRow) = e.Argument
             Dim intTotal As Integer = lstGridViewRow.Count
 
             For intIdx = 0 To intTotal - 1
                 ' Reset for every batch, so the rounding line only evens out the lines of its own
                 ' invoice.
                 Dim decRunningBalance As Decimal = 0
-                Dim grRow As Infragistics.Win.UltraWinGrid.UltraGridRow = lstGridViewRow(intIdx)
+                Dim grRow As DataRow = lstGridViewRow(intIdx)
                 ' Appending "" turns a DBNull cell into an empty string.
-                Dim strBatchNumber As String = grRow.Cells("BatchNumber").Value & ""
-                Dim dtClosingTime As Date = grRow.Cells("ClosingTime").Value
-                Dim strRegisterName As String = grRow.Cells("RegisterName").Value & ""
-                Dim strRegisterNumber As String = grRow.Cells("RegisterNumber").Value & ""
+                Dim strBatchNumber As String = grRow("BatchNumber") & ""
+                Dim dtClosingTime As Date = grRow("ClosingTime")
+                Dim strRegisterName As String = grRow("RegisterName") & ""
+                Dim strRegisterNumber As String = grRow("RegisterNumber") & ""
 
                 ' Each amount is rounded to 2 places before use. Math.Round rounds halves to even
                 ' by default, so a Decimal 2.345 becomes 2.34 and 2.355 becomes 2.36.
-                Dim decOpeningTotal As Decimal = Math.Round(grRow.Cells("OpeningTotal").Value, m_intRoundingDecimalPlaces)
-                Dim decClosingTotal As Decimal = Math.Round(grRow.Cells("ClosingTotal").Value, m_intRoundingDecimalPlaces)
-                Dim decTotalTendered As Decimal = Math.Round(grRow.Cells("TotalTendered").Value, m_intRoundingDecimalPlaces)
-                Dim decPaidOnAccount As Decimal = Math.Round(grRow.Cells("PaidOnAccount").Value, m_intRoundingDecimalPlaces)
-                Dim decPaidToAccount As Decimal = Math.Round(grRow.Cells("PaidToAccount").Value, m_intRoundingDecimalPlaces)
-                Dim decDepositMade As Decimal = Math.Round(grRow.Cells("CustomerDepositMade").Value, m_intRoundingDecimalPlaces)
-                Dim decDepositRedeemed As Decimal = Math.Round(grRow.Cells("CustomerDepositRedeemed").Value, m_intRoundingDecimalPlaces)
-                Dim decTenderRoundingError As Decimal = Math.Round(grRow.Cells("TenderRoundingError").Value, m_intRoundingDecimalPlaces)
+                Dim decOpeningTotal As Decimal = Math.Round(grRow("OpeningTotal"), m_intRoundingDecimalPlaces)
+                Dim decClosingTotal As Decimal = Math.Round(grRow("ClosingTotal"), m_intRoundingDecimalPlaces)
+                Dim decTotalTendered As Decimal = Math.Round(grRow("TotalTendered"), m_intRoundingDecimalPlaces)
+                Dim decPaidOnAccount As Decimal = Math.Round(grRow("PaidOnAccount"), m_intRoundingDecimalPlaces)
+                Dim decPaidToAccount As Decimal = Math.Round(grRow("PaidToAccount"), m_intRoundingDecimalPlaces)
+                Dim decDepositMade As Decimal = Math.Round(grRow("CustomerDepositMade"), m_intRoundingDecimalPlaces)
+                Dim decDepositRedeemed As Decimal = Math.Round(grRow("CustomerDepositRedeemed"), m_intRoundingDecimalPlaces)
+                Dim decTenderRoundingError As Decimal = Math.Round(grRow("TenderRoundingError"), m_intRoundingDecimalPlaces)
 
                 Dim batchInvoice As Xero.NetStandard.OAuth2.Model.Accounting.Invoice = New Xero.NetStandard.OAuth2.Model.Accounting.Invoice()
                 Dim lstLineItem As New List(Of Xero.NetStandard.OAuth2.Model.Accounting.LineItem)
@@ -633,10 +633,10 @@ Public Class frmRMHBatchView
                 m_lstReturnInvoices = xeroApp.ImportInvoices(lstInvoices, False, 3).Result
             End If
 
-        Catch ex As Xero.NetStandard.OAuth2.Client.ApiException
+        Catch ex As AggregateException When TypeOf ex.InnerException Is Xero.NetStandard.OAuth2.Client.ApiException
             ' When the import call fails, m_lstReturnInvoices stays Nothing, so no batch is
             ' flagged exported and the grid is not reloaded.
-            m_strMessage &= ex.Message
+            m_strMessage &= ex.InnerException.Message
         Catch ex As Exception
             m_strMessage &= "Error : " & ex.Message & vbCrLf
             ' Only errors other than ApiException mark the worker as cancelled.
@@ -678,7 +678,7 @@ Public Class frmRMHBatchView
                     End If
                 Next
             End If
-            m_strMessage.TrimEnd(vbCrLf)
+            m_strMessage = m_strMessage.TrimEnd(vbCrLf.ToCharArray())
 
             If m_strMessage.Trim.Length > 0 Then
                 MessageBox.Show(m_strMessage, "Error")

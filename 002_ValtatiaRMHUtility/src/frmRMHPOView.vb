@@ -98,7 +98,7 @@ Public Class frmRMHPOView
             Dim strButtonName As String = e.Tool.Key
             Select Case strButtonName
                 Case "Export Excel"
-                    If (m_dtData IsNot Nothing And m_dtData.Rows.Count > 0) Then
+                    If (m_dtData IsNot Nothing AndAlso m_dtData.Rows.Count > 0) Then
                         If (SaveFileDialog1.ShowDialog() = DialogResult.OK) Then
                             Dim strFileName As String = SaveFileDialog1.FileName
 
@@ -130,7 +130,7 @@ Public Class frmRMHPOView
                             m_frmWatingStatus = New frmWaitingStatus("Uploading data. Please wait...", bgwUpload)
                             ' The modal waiting form below stays open until the completed handler
                             ' closes it.
-                            bgwUpload.RunWorkerAsync(lstSelectedRows)
+                            bgwUpload.RunWorkerAsync(lstSelectedRows.Select(Function(r) CType(r.ListObject, DataRowView).Row).ToList())
 
                             'Display Waiting Status
                             m_frmWatingStatus.ShowDialog()
@@ -284,27 +284,27 @@ Public Class frmRMHPOView
             ' in the catch blocks and no bill is sent.
             objAPI.ConnectToXero(False, False).Wait()
 
-            Dim lstSelectedItem As List(Of UltraGridRow) = CType(e.Argument, List(Of UltraGridRow))
+            Dim lstSelectedItem As List(Of DataRow) = CType(e.Argument, List(Of DataRow))
             Dim intTotalSelectedItems As Integer = lstSelectedItem.Count
             For i As Integer = 0 To intTotalSelectedItems - 1
                 '' Create Invoice base on selected PO
-                Dim objSelectedRow As UltraGridRow = lstSelectedItem(i)
+                Dim objSelectedRow As DataRow = lstSelectedItem(i)
 
                 'Get field value from selected PO Receipt row
-                Dim intReceiptID As Integer = CType(objSelectedRow.Cells("POD_ReceiptID").Value, Integer)
+                Dim intReceiptID As Integer = CType(objSelectedRow("POD_ReceiptID"), Integer)
                 ' Appending "" turns a null cell into an empty string.
-                Dim strReceiptNo As String = objSelectedRow.Cells("ReceiptNo").Value & ""
-                Dim decAmount As Decimal = CType(objSelectedRow.Cells("TotalAmount").Value, Decimal)
-                Dim strPONumber As String = objSelectedRow.Cells("PONo").Value & ""
-                Dim dtmInvDate As DateTime = CType(objSelectedRow.Cells("DatePosted").Value, DateTime)
+                Dim strReceiptNo As String = objSelectedRow("ReceiptNo") & ""
+                Dim decAmount As Decimal = CType(objSelectedRow("TotalAmount"), Decimal)
+                Dim strPONumber As String = objSelectedRow("PONo") & ""
+                Dim dtmInvDate As DateTime = CType(objSelectedRow("DatePosted"), DateTime)
                 Dim dtmDueDate As Date? = Nothing
                 ' The delivery date is used only when clsMethods.IsDateValid accepts it.
-                If clsMethods.IsDateValid(objSelectedRow.Cells("SupplierDelDate").Value) Then
-                    dtmDueDate = CType(objSelectedRow.Cells("SupplierDelDate").Value, Date?)
+                If clsMethods.IsDateValid(objSelectedRow("SupplierDelDate")) Then
+                    dtmDueDate = CType(objSelectedRow("SupplierDelDate"), Date?)
                 End If
-                Dim strPostingComment As String = objSelectedRow.Cells("PostingComment").Value & ""
-                Dim strSupplierInvNo As String = objSelectedRow.Cells("Reference").Value & ""
-                Dim strSupplierName As String = objSelectedRow.Cells("SupplierName").Value & ""
+                Dim strPostingComment As String = objSelectedRow("PostingComment") & ""
+                Dim strSupplierInvNo As String = objSelectedRow("Reference") & ""
+                Dim strSupplierName As String = objSelectedRow("SupplierName") & ""
 
                 'Create a new Bill info
                 Dim objNewInvoice As New Invoice
@@ -407,10 +407,10 @@ Public Class frmRMHPOView
 
             End If
 
-        Catch ex As ApiException
+        Catch ex As AggregateException When TypeOf ex.InnerException Is ApiException
 
             ' An API error keeps only its message and does not set Cancel.
-            m_strMessage &= ex.Message
+            m_strMessage &= ex.InnerException.Message
 
         Catch ex As Exception
             m_strMessage &= "Error : " & ex.ToString & vbCrLf
@@ -457,7 +457,7 @@ Public Class frmRMHPOView
                     End If
                 Next
             End If
-            m_strMessage.TrimEnd(vbCrLf)
+            m_strMessage = m_strMessage.TrimEnd(vbCrLf.ToCharArray())
 
             ' Any collected text, whether skipped suppliers, validation errors or exceptions, is
             ' shown as an error; otherwise the status reads "Completed!".

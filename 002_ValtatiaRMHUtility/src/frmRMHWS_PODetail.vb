@@ -345,6 +345,9 @@ Public Class frmRMHWS_PODetail
                 Dim StoreID As Integer = CInt(m_wsRow.Row.Item("StoreID"))
 
                 For Each dr As DataRow In m_dtData.Rows
+                    ' Lines whose item was not in the reorder report have no suggestion and are
+                    ' left as they are.
+                    If dr.IsNull("SuggestedOrderQty") Then Continue For
                     Dim ID = CInt(dr("ID"))
                     Dim ItemID = CInt(dr("ItemID"))
                     Dim ItemLookupCode As String = CStr(dr("ItemLookupCode"))

@@ -118,6 +118,23 @@ Public Class RmhScreensTests
     End Sub
 
     <Fact>
+    Public Sub POPlannerFixUp_ProcessLeavesALineWithoutSuggestionAsItIs()
+        ScreensData.NewSeededCatalog()
+        ' item 3 is not this supplier's, so Re-calculate gives its line no suggestion
+        StandInDatabase.Execute("INSERT INTO [Worksheet_PurchaseOrder] ([WorksheetID], [ItemDescription], [QuantityOrdered], [ItemID], [DetailID], [OrderNumber], [Price], [StoreID], [TaxRate]) VALUES (7, 'Garden Rake', 2, 3, 0, 'R-300', 15, 1, 0)")
+        FormDriver.Run(
+            Sub(d)
+                Dim p As New frmRMHWS_PODetail(clsDbWorksheetHeader_PurchaseOrder.GetPendingApprovePOPlanner().DefaultView(0))
+                p.Show()
+                p.btnRecalculate.PerformClick()
+                p.btnProcess.PerformClick()
+            End Sub)
+        Assert.Equal({"1 7 R-100", "3 2 R-300", "6 2 R-600"},
+                     StandInDatabase.Query("SELECT [ItemID], [QuantityOrdered], [OrderNumber] FROM [Worksheet_PurchaseOrder] WHERE [WorksheetID]=7 ORDER BY [ItemID]").
+                     Rows.Cast(Of DataRow).Select(Function(r) r(0) & " " & CDbl(r(1)) & " " & r(2)))
+    End Sub
+
+    <Fact>
     Public Sub SuggestedOrderQuantity_IsLevelLessStock_ZeroAtOrAboveLevel_NewLineForMissingItem()
         ScreensData.NewSeededCatalog()
         FormDriver.Run(

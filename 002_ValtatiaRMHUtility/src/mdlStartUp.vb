@@ -31,7 +31,11 @@ Module mdlStartUp
                 ' An upgrade exception does not stop startup.
                 DoUpgradeDatabase(g_strConnectionString, upgradeInfo)
             Catch ex As Exception
-
+                ' Logged to log.txt; a failing log write must not stop startup either.
+                Try
+                    Valtatia.Logging.Log.LogError("Database upgrade failed: " & ex.Message)
+                Catch
+                End Try
             End Try
 
             '' add command line

@@ -149,7 +149,7 @@ Public Module mdlUpgrade
             "SELECT c.[name], c.[precision], c.[scale], isc.[CHARACTER_MAXIMUM_LENGTH] AS size, c.[is_nullable], c.[is_identity], " & _
             "ISNULL(i.[is_primary_key], 0) AS is_primary_key, isc.[DATA_TYPE] AS datatype, isc.[COLUMN_DEFAULT] AS [default] " & _
             "FROM sys.columns c INNER JOIN INFORMATION_SCHEMA.COLUMNS isc ON isc.[TABLE_NAME] = @TableName AND isc.[COLUMN_NAME] = c.[name] " & _
-            "LEFT JOIN sys.indexes i ON i.[object_id] = c.[object_id] AND i.[index_id] = c.[column_id] " & _
+            "LEFT JOIN (SELECT ic.[object_id], ic.[column_id], 1 AS is_primary_key FROM sys.index_columns ic INNER JOIN sys.indexes ix ON ix.[object_id] = ic.[object_id] AND ix.[index_id] = ic.[index_id] WHERE ix.[is_primary_key] = 1) i ON i.[object_id] = c.[object_id] AND i.[column_id] = c.[column_id] " & _
             "WHERE c.[object_id] = OBJECT_ID(@TableName)"
 
         Using scCommand As New SqlCommand(strSelectSql, scConnection)
@@ -196,7 +196,7 @@ Public Module mdlUpgrade
 
     Private Sub AlterTableField(ByVal scConnection As SqlConnection, ByVal strTable As String, ByVal ufField As UpgradeField)
         ' Alter field
-        Dim strAlterSql As String = "ALTER TABLE [" & strTable & "] ALTER COLUMN " & ufField.GetAlterTableColumnDefinition()
+        Dim strAlterSql As String = "ALTER TABLE [" & strTable & "] ALTER COLUMN " & ufField.GetAlterTableColumnDefinition(True)
 
         ' Execute the code to alter the field
         Using scCommand As New SqlCommand(strAlterSql, scConnection)
@@ -378,7 +378,7 @@ Public Class UpgradeField
                 strColumnSql &= " DEFAULT '" & CStr(DefaultValue).Replace("'", "''") & "'"
             ElseIf TypeOf DefaultValue Is Date Then
                 ' Dates are written with a fixed pattern, and fractional seconds are dropped.
-                strColumnSql &= " DEFAULT '" & CDate(DefaultValue).ToString("yyyy-MM-dd HH:mm:ss") & "'"
+                strColumnSql &= " DEFAULT '" & CDate(DefaultValue).ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "'"
             ElseIf TypeOf DefaultValue Is Boolean Then
                 If CBool(DefaultValue) = True Then
                     strColumnSql &= " DEFAULT 1"
@@ -390,7 +390,7 @@ Public Class UpgradeField
                 TypeOf DefaultValue Is Integer Or TypeOf DefaultValue Is UInteger Or _
                 TypeOf DefaultValue Is Long Or TypeOf DefaultValue Is ULong Or _
                 TypeOf DefaultValue Is Single Or TypeOf DefaultValue Is Double Or TypeOf DefaultValue Is Decimal Then
-                strColumnSql &= " DEFAULT " & CStr(DefaultValue)
+                strColumnSql &= " DEFAULT " & Convert.ToString(DefaultValue, System.Globalization.CultureInfo.InvariantCulture)
             Else
                 strColumnSql &= " DEFAULT " & CStr(DefaultValue)
             End If
@@ -409,7 +409,7 @@ Public Class UpgradeField
         Return strColumnSql
     End Function
 
-    Friend Function GetAlterTableColumnDefinition() As String
+    Friend Function GetAlterTableColumnDefinition(Optional ByVal blnAlterColumn As Boolean = False) As String
         Dim strColumnSql As String
 
         ' Column name and type
@@ -423,7 +423,7 @@ Public Class UpgradeField
         End If
 
         ' Null
-        If DefaultValue IsNot Nothing Then
+        If DefaultValue IsNot Nothing Or blnAlterColumn Then
             If IsNullable Then
                 strColumnSql &= " NULL"
             Else
@@ -432,6 +432,9 @@ Public Class UpgradeField
         Else
             strColumnSql &= " NULL"
         End If
+
+        ' ALTER COLUMN takes no DEFAULT, IDENTITY or PRIMARY KEY clause
+        If blnAlterColumn Then Return strColumnSql
 
         ' Default
         If DefaultValue IsNot Nothing Then
@@ -442,7 +445,7 @@ Public Class UpgradeField
             ElseIf TypeOf DefaultValue Is String Then
                 strColumnSql &= " DEFAULT '" & CStr(DefaultValue).Replace("'", "''") & "'"
             ElseIf TypeOf DefaultValue Is Date Then
-                strColumnSql &= " DEFAULT '" & CDate(DefaultValue).ToString("yyyy-MM-dd HH:mm:ss") & "'"
+                strColumnSql &= " DEFAULT '" & CDate(DefaultValue).ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "'"
             ElseIf TypeOf DefaultValue Is Boolean Then
                 If CBool(DefaultValue) = True Then
                     strColumnSql &= " DEFAULT 1"
@@ -454,7 +457,7 @@ Public Class UpgradeField
                 TypeOf DefaultValue Is Integer Or TypeOf DefaultValue Is UInteger Or _
                 TypeOf DefaultValue Is Long Or TypeOf DefaultValue Is ULong Or _
                 TypeOf DefaultValue Is Single Or TypeOf DefaultValue Is Double Or TypeOf DefaultValue Is Decimal Then
-                strColumnSql &= " DEFAULT " & CStr(DefaultValue)
+                strColumnSql &= " DEFAULT " & Convert.ToString(DefaultValue, System.Globalization.CultureInfo.InvariantCulture)
             Else
                 strColumnSql &= " DEFAULT " & CStr(DefaultValue)
             End If
@@ -507,7 +510,7 @@ Public Class UpgradeField
         End Select
 
         ' Check nullable
-        If drColDef("is_nullable").ToString.ToUpper = "NO" And Me.IsNullable = True Then Return False
+        If Not CBool(drColDef("is_nullable")) And Me.IsNullable = True Then Return False
 
         ' Check identity
         If CBool(drColDef("is_identity")) <> Me.IsIdentity Then Return False

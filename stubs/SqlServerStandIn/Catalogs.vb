@@ -21,7 +21,8 @@ Public Module Catalogs
         "dflt AS COLUMN_DEFAULT, nullable_yn AS IS_NULLABLE, data_type AS DATA_TYPE, max_len AS CHARACTER_MAXIMUM_LENGTH FROM __columns;" &
         "CREATE VIEW __sys_columns AS SELECT lower(tbl) AS object_id, col AS name, ord AS column_id, prec AS precision, scale AS scale, " &
         "is_nullable AS is_nullable, is_identity AS is_identity FROM __columns;" &
-        "CREATE VIEW __sys_indexes AS SELECT lower(tbl) AS object_id, 1 AS index_id, 1 AS is_primary_key FROM __columns WHERE is_pk = 1 GROUP BY lower(tbl);"
+        "CREATE VIEW __sys_indexes AS SELECT lower(tbl) AS object_id, 1 AS index_id, 1 AS is_primary_key FROM __columns WHERE is_pk = 1 GROUP BY lower(tbl);" &
+        "CREATE VIEW __sys_index_columns AS SELECT lower(tbl) AS object_id, 1 AS index_id, ord AS column_id FROM __columns WHERE is_pk = 1;"
 
     Public Function Open(name As String) As SqliteConnection
         Dim safe = Regex.Replace(name, "[^A-Za-z0-9_.-]", "_")

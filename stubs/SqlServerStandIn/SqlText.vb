@@ -214,7 +214,7 @@ Public Module SqlText
 
     Private ReadOnly s_catalogViews As New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase) From {
         {"INFORMATION_SCHEMA.TABLES", "[__is_tables]"}, {"INFORMATION_SCHEMA.COLUMNS", "[__is_columns]"},
-        {"sys.columns", "[__sys_columns]"}, {"sys.indexes", "[__sys_indexes]"}}
+        {"sys.columns", "[__sys_columns]"}, {"sys.indexes", "[__sys_indexes]"}, {"sys.index_columns", "[__sys_index_columns]"}}
 
     Private Function Rewrite(src As List(Of Tok)) As List(Of Tok)
         Dim out As New List(Of Tok)

@@ -38,4 +38,14 @@ Public Class DatabaseUpgradeTests
         Assert.Equal(1, dtConfig.Rows.Count)
         Assert.Equal("2022.07.0101", dtConfig.Rows(0)("ConfigValue"))
     End Sub
+
+    <Fact>
+    Public Sub AColumnThatIsNotNullButShouldAllowNullsIsAltered()
+        Dim strConnection = UseNewCatalog("upgrade")
+        Execute("ALTER TABLE [Batch] ADD [ValtatiaExported] BIT NOT NULL DEFAULT 0")
+
+        DoUpgradeDatabase(strConnection, GetUpgradeDatabase())
+
+        Assert.Contains("Batch,ValtatiaExported,bit,YES", Schema())
+    End Sub
 End Class

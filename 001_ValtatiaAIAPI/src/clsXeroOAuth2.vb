@@ -151,9 +151,9 @@ Public Class clsXeroOAuth2
                             popupWebview.StartPosition = FormStartPosition.CenterParent
                             popupWebview.ShowDialog(wwParent)
 
-                            ' A page whose URL contains "error?" yields no code, leaving the
+                            ' A page whose URL contains "?error=" yields no code, leaving the
                             ' result Nothing.
-                            If Not webView2Control.Source.AbsoluteUri.Contains("error?") Then
+                            If Not webView2Control.Source.AbsoluteUri.Contains("?error=") Then
                                 strAuthenticationCode = ExtractAuthenticationCode(webView2Control.Source)
                             End If
 
@@ -266,7 +266,7 @@ Public Class clsXeroOAuthKeyService
 
             Dim strJsonStr As String
 
-            Dim storeFile = IsolatedStorageFile.GetStore(
+            Using storeFile = IsolatedStorageFile.GetStore(
                 IsolatedStorageScope.User Or
                 IsolatedStorageScope.Domain Or
                 IsolatedStorageScope.Assembly, Nothing, Nothing)
@@ -279,6 +279,7 @@ Public Class clsXeroOAuthKeyService
                 End Using
                 storeFile.Dispose()
                 storeFile.Close()
+            End Using
             End Using
 
         Catch fileEx As FileNotFoundException

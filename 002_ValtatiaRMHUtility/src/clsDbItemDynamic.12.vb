@@ -611,12 +611,12 @@ Partial Friend NotInheritable Class clsDbItemDynamic
         Try
             Dim strSQL As String
 
-            ' The pattern admits only word characters (letters, digits, underscore), square
-            ' brackets, whitespace, commas and dots. For example, "[StoreID], ItemID DESC" passes,
+            ' The pattern admits only column names, each optionally followed by ASC or DESC,
+            ' separated by commas. For example, "[StoreID], ItemID DESC" passes,
             ' while quotes, semicolons, parentheses and dashes are rejected before any SQL is
             ' built. Column names are not checked against the table, so an unknown one fails at
             ' the server instead.
-            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]*$") Then
+            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then
                 Throw New ArgumentException("Invalid sort order: " & strOrderBy)
             End If
 
@@ -669,7 +669,7 @@ Partial Friend NotInheritable Class clsDbItemDynamic
                 "[BuydownQuantity], " & _
                 "[SyncGuid] " & _
              "FROM [ItemDynamic] " & _
-             "ORDER BY " & strOrderBy
+             "ORDER BY " & If(String.IsNullOrWhiteSpace(strOrderBy), "(SELECT NULL)", strOrderBy)
 
             ' Retrieve the record
             Using scCommand As New SqlCommand(strSQL, scConnection)
@@ -875,13 +875,13 @@ Partial Friend NotInheritable Class clsDbItemDynamic
             ' The check runs after the WHERE clause is built but before the command exists, so a
             ' rejected sort string never reaches the server. The ArgumentException is caught by
             ' the general handler below and reaches the caller wrapped in an ApplicationException.
-            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]*$") Then
+            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then
                 Throw New ArgumentException("Invalid sort order: " & strOrderBy)
             End If
 
             ' ORDER BY has to follow the WHERE clause, so this append must stay after the
             ' parameter loop.
-            strSQL &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
 
             ' Retrieve the record
             Using scCommand As New SqlCommand(strSQL, scConnection)

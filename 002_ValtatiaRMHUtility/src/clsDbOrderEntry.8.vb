@@ -73,12 +73,8 @@ Partial Friend NotInheritable Class clsDbOrderEntry
         ' The rejection thrown inside this Try is caught by the general handler. Callers therefore
         ' receive it wrapped, with the method prefix in front of "Invalid ORDER BY clause".
         Try
-            ' Reject ORDER BY text that could end or comment out the statement
-            If InStr(strOrderBy, ";") > 0 OrElse InStr(strOrderBy, "--") > 0 OrElse _
-               InStr(strOrderBy, "/*") > 0 OrElse InStr(strOrderBy, "'") > 0 Then
-                ' Only these four sequences are screened. Any other text, such as commas, brackets
-                ' and ASC/DESC, reaches the statement as written and must be valid ORDER BY syntax
-                ' for OrderEntry.
+            ' Accept only column names, each optionally followed by ASC or DESC
+            If Not Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", Text.RegularExpressions.RegexOptions.IgnoreCase) Then
                 Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
             End If
 
@@ -92,7 +88,7 @@ Partial Friend NotInheritable Class clsDbOrderEntry
                     "[VoucherID], [SyncGuid] " & _
                 "FROM [OrderEntry] " & _
                 "WHERE [ID] = @ID " & _
-                "ORDER BY " & strOrderBy
+                "ORDER BY " & If(String.IsNullOrWhiteSpace(strOrderBy), "(SELECT NULL)", strOrderBy)
 
             ' Define the SqlCommand object
             Using cmdData As New SqlCommand(strSQL, scConnection)
@@ -716,16 +712,15 @@ Partial Friend NotInheritable Class clsDbOrderEntry
                                            ) As clsDtOrderEntry
         ' The whole table, sorted by strOrderBy, which is appended unparameterized. For example,
         ' "[OrderID], [ID]" gives "... FROM [OrderEntry] ORDER BY [OrderID], [ID]". An empty or
-        ' Nothing strOrderBy leaves a bare ORDER BY, which the server rejects.
+        ' Nothing strOrderBy leaves the order unspecified.
         Dim dtData As clsDtOrderEntry   ' Data table to contain retrieved records
         Dim strSQL As String            ' SQL statement
 
         ' The screen runs inside the Try, so its exception reaches callers wrapped by the general
         ' handler.
         Try
-            ' Reject ORDER BY text that could end or comment out the statement
-            If InStr(strOrderBy, ";") > 0 OrElse InStr(strOrderBy, "--") > 0 OrElse _
-               InStr(strOrderBy, "/*") > 0 OrElse InStr(strOrderBy, "'") > 0 Then
+            ' Accept only column names, each optionally followed by ASC or DESC
+            If Not Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", Text.RegularExpressions.RegexOptions.IgnoreCase) Then
                 Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
             End If
 
@@ -737,7 +732,7 @@ Partial Friend NotInheritable Class clsDbOrderEntry
                          "[TaxChangeReasonCodeID], [TransactionTime], [IsAddMoney], " & _
                          "[VoucherID], [SyncGuid] " & _
                      "FROM [OrderEntry] " & _
-                     "ORDER BY " & strOrderBy
+                     "ORDER BY " & If(String.IsNullOrWhiteSpace(strOrderBy), "(SELECT NULL)", strOrderBy)
             ' Define the SqlCommand object
             Using cmdData As New SqlCommand(strSQL, scConnection, stTransaction)
                 ' Initialize a data adapter for executing the query
@@ -887,16 +882,15 @@ Partial Friend NotInheritable Class clsDbOrderEntry
                 strSQL &= " WHERE " & Join(lstrWhere.ToArray, " AND ")
             End If
 
-            ' Reject ORDER BY text that could end or comment out the statement
-            If InStr(strOrderBy, ";") > 0 OrElse InStr(strOrderBy, "--") > 0 OrElse _
-               InStr(strOrderBy, "/*") > 0 OrElse InStr(strOrderBy, "'") > 0 Then
+            ' Accept only column names, each optionally followed by ASC or DESC
+            If Not Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", Text.RegularExpressions.RegexOptions.IgnoreCase) Then
                 ' Thrown inside the Try, so it reaches callers wrapped with the GetDataTable
-                ' prefix. Only the four listed sequences are screened.
+                ' prefix.
                 Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
             End If
 
             ' Append the ORDER BY clause parameters
-            strSQL &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
 
             ' Define the SqlCommand object
             Using cmdData As New SqlCommand(strSQL, scConnection, stTransaction)

@@ -26,14 +26,13 @@ Partial Friend NotInheritable Class clsDbSupplier
         Try
             Const CONST_STR_SQL_STATEMENT As String = "SELECT [Country], [HQID], [LastUpdated], [State], [ID], [SupplierName], [ContactName], [Address1], [Address2], [City], [Zip], [EmailAddress], [WebPageAddress], [Code], [DBTimeStamp], [AccountNumber], [TaxNumber], [CurrencyID], [PhoneNumber], [FaxNumber], [CustomText1], [CustomText2], [CustomText3], [CustomText4], [CustomText5], [CustomNumber1], [CustomNumber2], [CustomNumber3], [CustomNumber4], [CustomNumber5], [CustomDate1], [CustomDate2], [CustomDate3], [CustomDate4], [CustomDate5], [Notes], [Terms], [SyncGuid] FROM [Supplier] ORDER BY "
             Dim strSql As String = CONST_STR_SQL_STATEMENT
-            ' The pattern admits only letters, digits, underscores, square brackets, whitespace,
-            ' commas and dots. For example, "[SupplierName] DESC, City" passes, while anything
-            ' containing parentheses, quotes, semicolons or hyphens is rejected before any SQL is
-            ' built. Appending "" turns Nothing into an empty string, which passes the check but
-            ' leaves the statement ending in a bare ORDER BY that the server rejects. Callers must
-            ' therefore name at least one column.
-            If Not Regex.IsMatch(strOrderBy & "", "^[\w\[\]\s,\.]*$") Then Throw New ApplicationException("Invalid order by condition: " & strOrderBy)
-            strSql &= strOrderBy
+            ' The pattern admits only a comma-separated list of column names, each optionally
+            ' followed by ASC or DESC. For example, "[SupplierName] DESC, City" passes, while
+            ' anything containing parentheses, quotes, semicolons or hyphens is rejected before any
+            ' SQL is built. Appending "" turns Nothing into an empty string, which passes the check
+            ' and leaves the order unspecified.
+            If Not Regex.IsMatch(strOrderBy & "", "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid order by condition: " & strOrderBy)
+            strSql &= If(String.IsNullOrWhiteSpace(strOrderBy), "(SELECT NULL)", strOrderBy)
             ' Command
             Using scmSelect As SqlCommand = New SqlCommand(strSql, scConnection, stTransaction)
                 ' Fill data set
@@ -155,11 +154,11 @@ Partial Friend NotInheritable Class clsDbSupplier
                 strSql &= " WHERE " & Join(alstr.ToArray(), " AND ")
             End If
             ' The order-by clause is checked only after the WHERE clause is built, so a bad
-            ' parameter name is reported before a bad sort. The same character rule applies here,
-            ' and an empty or Nothing value leaves a bare ORDER BY the server rejects.
-            If Not Regex.IsMatch(strOrderBy & "", "^[\w\[\]\s,\.]*$") Then Throw New ApplicationException("Invalid order by condition: " & strOrderBy)
+            ' parameter name is reported before a bad sort. The same rule applies here, and an empty
+            ' or Nothing value leaves the rows unsorted.
+            If Not Regex.IsMatch(strOrderBy & "", "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid order by condition: " & strOrderBy)
             ' ORDER BY must follow WHERE in the statement, which is why it is appended last.
-            strSql &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSql &= " ORDER BY " & strOrderBy
             ' Command
             Using scmSelect As SqlCommand = New SqlCommand(strSql, scConnection, stTransaction)
                 ' Add parameters
@@ -207,14 +206,16 @@ Partial Friend NotInheritable Class clsDbSupplier
                 If Not sqlParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & sqlParam.ParameterName)
                 ' Only values whose .NET type is String get LIKE, so any wildcards ("%" or "_")
                 ' must be inside the value. For example, "Acme%" matches names starting with Acme.
-                ' Values of every other type, including DBNull.Value and SqlString, use "=".
+                ' DBNull.Value uses IS NULL, and values of every other type, including SqlString,
+                ' use "=".
                 If TypeOf sqlParam.Value Is String Then
                     ' A String value without wildcards still goes through LIKE, so "%" or "_"
                     ' typed by a user acts as a pattern character.
                     alstr.Add("[" & sqlParam.ParameterName.Trim("@"c) & "] LIKE " & sqlParam.ParameterName)
+                ElseIf TypeOf sqlParam.Value Is DBNull Then
+                    alstr.Add("[" & sqlParam.ParameterName.Trim("@"c) & "] IS NULL")
                 Else
-                    ' Non-string values, including dates, numbers and DBNull.Value, use plain
-                    ' equality.
+                    ' Other non-string values, including dates and numbers, use plain equality.
                     alstr.Add("[" & sqlParam.ParameterName.Trim("@"c) & "] = " & sqlParam.ParameterName)
                 End If
             Next
@@ -267,6 +268,8 @@ Partial Friend NotInheritable Class clsDbSupplier
                 ' in the value by the caller.
                 If TypeOf sqlParam.Value Is String Then
                     alstr.Add("[" & sqlParam.ParameterName.Trim("@"c) & "] LIKE " & sqlParam.ParameterName)
+                ElseIf TypeOf sqlParam.Value Is DBNull Then
+                    alstr.Add("[" & sqlParam.ParameterName.Trim("@"c) & "] IS NULL")
                 Else
                     alstr.Add("[" & sqlParam.ParameterName.Trim("@"c) & "] = " & sqlParam.ParameterName)
                 End If
@@ -275,11 +278,11 @@ Partial Friend NotInheritable Class clsDbSupplier
                 strSql &= " WHERE " & Join(alstr.ToArray(), " AND ")
             End If
             ' Validation follows the WHERE build, so parameter errors are reported first. Only
-            ' word characters, brackets, whitespace, commas and dots are allowed, and an empty
-            ' value leaves a bare ORDER BY.
-            If Not Regex.IsMatch(strOrderBy & "", "^[\w\[\]\s,\.]*$") Then Throw New ApplicationException("Invalid order by condition: " & strOrderBy)
+            ' column names, each optionally followed by ASC or DESC, are allowed, and an empty
+            ' value leaves the rows unsorted.
+            If Not Regex.IsMatch(strOrderBy & "", "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid order by condition: " & strOrderBy)
             ' ORDER BY must come after WHERE, hence the append after the conditions.
-            strSql &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSql &= " ORDER BY " & strOrderBy
             ' Command
             Using scmSelect As SqlCommand = New SqlCommand(strSql, scConnection, stTransaction)
                 ' Add parameters
@@ -358,10 +361,9 @@ Partial Friend NotInheritable Class clsDbSupplier
             ' WHERE keeps one ID.
             Const CONST_STR_SQL_STATEMENT As String = "SELECT [Country], [HQID], [LastUpdated], [State], [ID], [SupplierName], [ContactName], [Address1], [Address2], [City], [Zip], [EmailAddress], [WebPageAddress], [Code], [DBTimeStamp], [AccountNumber], [TaxNumber], [CurrencyID], [PhoneNumber], [FaxNumber], [CustomText1], [CustomText2], [CustomText3], [CustomText4], [CustomText5], [CustomNumber1], [CustomNumber2], [CustomNumber3], [CustomNumber4], [CustomNumber5], [CustomDate1], [CustomDate2], [CustomDate3], [CustomDate4], [CustomDate5], [Notes], [Terms], [SyncGuid] FROM [Supplier] WHERE [ID] = @ID ORDER BY "
             Dim strSql As String = CONST_STR_SQL_STATEMENT
-            ' Same character rule as the other sorted overloads. An empty value leaves the
-            ' statement ending in a bare ORDER BY.
-            If Not Regex.IsMatch(strOrderBy & "", "^[\w\[\]\s,\.]*$") Then Throw New ApplicationException("Invalid order by condition: " & strOrderBy)
-            strSql &= strOrderBy
+            ' Same rule as the other sorted overloads. An empty value leaves the order unspecified.
+            If Not Regex.IsMatch(strOrderBy & "", "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid order by condition: " & strOrderBy)
+            strSql &= If(String.IsNullOrWhiteSpace(strOrderBy), "(SELECT NULL)", strOrderBy)
             ' Command
             Using scmSupplier As SqlCommand = New SqlCommand(strSql, scConnection, stTransaction)
                 ' The parameter is added after validation, so an invalid order-by clause never
@@ -440,9 +442,9 @@ Partial Friend NotInheritable Class clsDbSupplier
             Const CONST_STR_SQL_STATEMENT As String = "SELECT [Country], [HQID], [LastUpdated], [State], [ID], [SupplierName], [ContactName], [Address1], [Address2], [City], [Zip], [EmailAddress], [WebPageAddress], [Code], [DBTimeStamp], [AccountNumber], [TaxNumber], [CurrencyID], [PhoneNumber], [FaxNumber], [CustomText1], [CustomText2], [CustomText3], [CustomText4], [CustomText5], [CustomNumber1], [CustomNumber2], [CustomNumber3], [CustomNumber4], [CustomNumber5], [CustomDate1], [CustomDate2], [CustomDate3], [CustomDate4], [CustomDate5], [Notes], [Terms], [SyncGuid] FROM [Supplier] ORDER BY "
             Dim strSql As String = CONST_STR_SQL_STATEMENT
             ' Same check as the table overloads. Appending "" lets Nothing through as empty, which
-            ' ends the statement in a bare ORDER BY that the server rejects.
-            If Not Regex.IsMatch(strOrderBy & "", "^[\w\[\]\s,\.]*$") Then Throw New ApplicationException("Invalid order by condition: " & strOrderBy)
-            strSql &= strOrderBy
+            ' leaves the order unspecified.
+            If Not Regex.IsMatch(strOrderBy & "", "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid order by condition: " & strOrderBy)
+            strSql &= If(String.IsNullOrWhiteSpace(strOrderBy), "(SELECT NULL)", strOrderBy)
             ' Command
             Using scmSupplier As SqlCommand = New SqlCommand(strSql, scConnection, stTransaction)
                 ' Fill data set
@@ -546,11 +548,11 @@ Partial Friend NotInheritable Class clsDbSupplier
             If alstr.Count > 0 Then
                 strSql &= " WHERE " & Join(alstr.ToArray(), " AND ")
             End If
-            ' The order-by clause may contain only word characters, brackets, whitespace, commas
-            ' and dots. An empty value leaves a bare ORDER BY.
-            If Not Regex.IsMatch(strOrderBy & "", "^[\w\[\]\s,\.]*$") Then Throw New ApplicationException("Invalid order by condition: " & strOrderBy)
+            ' The order-by clause may contain only column names, each optionally followed by ASC or
+            ' DESC. An empty value leaves the rows unsorted.
+            If Not Regex.IsMatch(strOrderBy & "", "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid order by condition: " & strOrderBy)
             ' ORDER BY is appended after the WHERE clause because SQL requires that order.
-            strSql &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSql &= " ORDER BY " & strOrderBy
             ' Command
             Using scmSupplier As SqlCommand = New SqlCommand(strSql, scConnection, stTransaction)
                 ' Add parameters
@@ -594,10 +596,12 @@ Partial Friend NotInheritable Class clsDbSupplier
             Dim strSql As String = CONST_STR_SQL_STATEMENT
             For Each sqlParam In aspParams
                 If Not sqlParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & sqlParam.ParameterName)
-                ' Only .NET String values use LIKE, and wildcards must be in the value. Other
-                ' types, including DBNull.Value, use "=".
+                ' Only .NET String values use LIKE, and wildcards must be in the value.
+                ' DBNull.Value uses IS NULL, and other types use "=".
                 If TypeOf sqlParam.Value Is String Then
                     alstr.Add("[" & sqlParam.ParameterName.Trim("@"c) & "] LIKE " & sqlParam.ParameterName)
+                ElseIf TypeOf sqlParam.Value Is DBNull Then
+                    alstr.Add("[" & sqlParam.ParameterName.Trim("@"c) & "] IS NULL")
                 Else
                     alstr.Add("[" & sqlParam.ParameterName.Trim("@"c) & "] = " & sqlParam.ParameterName)
                 End If

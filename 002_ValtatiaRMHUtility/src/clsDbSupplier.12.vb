@@ -24,16 +24,16 @@ Partial Friend NotInheritable Class clsDbSupplier
                 ' so a partial match needs them in the value itself, such as "Sm%".
                 If TypeOf spParam.Value Is String Then
                     asWhere.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & spParam.ParameterName)
+                ElseIf TypeOf spParam.Value Is DBNull Then
+                    asWhere.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] IS NULL")
                 Else
-                    ' A DBNull value lands here and becomes "= @Name", which matches no row under
-                    ' the default ANSI_NULLS setting.
                     asWhere.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
                 End If
             Next
             ' Add WHERE clause to SELECT statement
             If asWhere.Count > 0 Then strSelect &= " WHERE " & Join(asWhere.ToArray, " AND ")
-            If strOrderBy IsNot Nothing AndAlso (strOrderBy.Contains(";") OrElse strOrderBy.Contains("'") OrElse strOrderBy.Contains("--") OrElse strOrderBy.Contains("/*")) Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
-            strSelect &= " ORDER BY " & strOrderBy
+            If strOrderBy IsNot Nothing AndAlso Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", Text.RegularExpressions.RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSelect &= " ORDER BY " & strOrderBy
 
             ' The caller owns the connection and transaction, and neither is opened, committed or
             ' closed here. If the connection is closed, Fill opens it and closes it again. A
@@ -158,8 +158,8 @@ Partial Friend NotInheritable Class clsDbSupplier
     End Function
 
     ''' <summary>
-    ''' Like GetRecord, but string values are compared with LIKE. Non-string values, including
-    ''' DBNull, still use "=".
+    ''' Like GetRecord, but string values are compared with LIKE and DBNull with IS NULL. Other
+    ''' values still use "=".
     ''' </summary>
     Friend Shared Function GetRecordLike(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams As SqlParameter()) As clsDsSupplier
         Dim strSelect As String
@@ -174,6 +174,8 @@ Partial Friend NotInheritable Class clsDbSupplier
                     ' A string without % or _ still goes through LIKE, so those characters in the
                     ' value act as wildcards.
                     asWhere.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & spParam.ParameterName)
+                ElseIf TypeOf spParam.Value Is DBNull Then
+                    asWhere.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] IS NULL")
                 Else
                     asWhere.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
                 End If
@@ -241,8 +243,8 @@ Partial Friend NotInheritable Class clsDbSupplier
         Dim strSelect As String
 
         Try
-            If strOrderBy IsNot Nothing AndAlso (strOrderBy.Contains(";") OrElse strOrderBy.Contains("'") OrElse strOrderBy.Contains("--") OrElse strOrderBy.Contains("/*")) Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
-            strSelect = "SELECT [Country], [HQID], [LastUpdated], [State], [ID], [SupplierName], [ContactName], [Address1], [Address2], [City], [Zip], [EmailAddress], [WebPageAddress], [Code], [DBTimeStamp], [AccountNumber], [TaxNumber], [CurrencyID], [PhoneNumber], [FaxNumber], [CustomText1], [CustomText2], [CustomText3], [CustomText4], [CustomText5], [CustomNumber1], [CustomNumber2], [CustomNumber3], [CustomNumber4], [CustomNumber5], [CustomDate1], [CustomDate2], [CustomDate3], [CustomDate4], [CustomDate5], [Notes], [Terms], [SyncGuid] FROM [Supplier] ORDER BY " & strOrderBy
+            If strOrderBy IsNot Nothing AndAlso Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", Text.RegularExpressions.RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
+            strSelect = "SELECT [Country], [HQID], [LastUpdated], [State], [ID], [SupplierName], [ContactName], [Address1], [Address2], [City], [Zip], [EmailAddress], [WebPageAddress], [Code], [DBTimeStamp], [AccountNumber], [TaxNumber], [CurrencyID], [PhoneNumber], [FaxNumber], [CustomText1], [CustomText2], [CustomText3], [CustomText4], [CustomText5], [CustomNumber1], [CustomNumber2], [CustomNumber3], [CustomNumber4], [CustomNumber5], [CustomDate1], [CustomDate2], [CustomDate3], [CustomDate4], [CustomDate5], [Notes], [Terms], [SyncGuid] FROM [Supplier] ORDER BY " & If(String.IsNullOrWhiteSpace(strOrderBy), "(SELECT NULL)", strOrderBy)
 
             Using scConnection As New SqlConnection(g_strConnectionString)
                 scConnection.Open()
@@ -326,8 +328,8 @@ Partial Friend NotInheritable Class clsDbSupplier
             If asWhere.Count > 0 Then strSelect &= " WHERE " & Join(asWhere.ToArray, " AND ")
             ' The clause is checked only after the WHERE text is built, but always before anything
             ' reaches the database.
-            If strOrderBy IsNot Nothing AndAlso (strOrderBy.Contains(";") OrElse strOrderBy.Contains("'") OrElse strOrderBy.Contains("--") OrElse strOrderBy.Contains("/*")) Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
-            strSelect &= " ORDER BY " & strOrderBy
+            If strOrderBy IsNot Nothing AndAlso Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", Text.RegularExpressions.RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSelect &= " ORDER BY " & strOrderBy
 
             Using scConnection As New SqlConnection(g_strConnectionString)
                 scConnection.Open()
@@ -362,10 +364,12 @@ Partial Friend NotInheritable Class clsDbSupplier
             ' Add parameters to WHERE clause
             For Each spParam In aspParams
                 If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
-                ' Strings use LIKE and need their own wildcards. Other types, including DBNull,
-                ' use "=".
+                ' Strings use LIKE and need their own wildcards. DBNull uses IS NULL, and other
+                ' types use "=".
                 If TypeOf spParam.Value Is String Then
                     asWhere.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & spParam.ParameterName)
+                ElseIf TypeOf spParam.Value Is DBNull Then
+                    asWhere.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] IS NULL")
                 Else
                     asWhere.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
                 End If
@@ -409,6 +413,8 @@ Partial Friend NotInheritable Class clsDbSupplier
                 If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 If TypeOf spParam.Value Is String Then
                     asWhere.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & spParam.ParameterName)
+                ElseIf TypeOf spParam.Value Is DBNull Then
+                    asWhere.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] IS NULL")
                 Else
                     asWhere.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
                 End If
@@ -416,10 +422,10 @@ Partial Friend NotInheritable Class clsDbSupplier
 
             ' Add WHERE clause to SELECT statement
             If asWhere.Count > 0 Then strSelect &= " WHERE " & Join(asWhere.ToArray, " AND ")
-            ' The ORDER BY text is inserted as SQL, since it cannot be a parameter. The same four
-            ' character sequences are refused here as in the other sorting methods.
-            If strOrderBy IsNot Nothing AndAlso (strOrderBy.Contains(";") OrElse strOrderBy.Contains("'") OrElse strOrderBy.Contains("--") OrElse strOrderBy.Contains("/*")) Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
-            strSelect &= " ORDER BY " & strOrderBy
+            ' The ORDER BY text is inserted as SQL, since it cannot be a parameter. The same column
+            ' list check applies here as in the other sorting methods.
+            If strOrderBy IsNot Nothing AndAlso Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", Text.RegularExpressions.RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSelect &= " ORDER BY " & strOrderBy
 
             Using scConnection As New SqlConnection(g_strConnectionString)
                 scConnection.Open()
@@ -476,8 +482,8 @@ Partial Friend NotInheritable Class clsDbSupplier
         Dim strSelect As String
 
         Try
-            If strOrderBy IsNot Nothing AndAlso (strOrderBy.Contains(";") OrElse strOrderBy.Contains("'") OrElse strOrderBy.Contains("--") OrElse strOrderBy.Contains("/*")) Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
-            strSelect = "SELECT [Country], [HQID], [LastUpdated], [State], [ID], [SupplierName], [ContactName], [Address1], [Address2], [City], [Zip], [EmailAddress], [WebPageAddress], [Code], [DBTimeStamp], [AccountNumber], [TaxNumber], [CurrencyID], [PhoneNumber], [FaxNumber], [CustomText1], [CustomText2], [CustomText3], [CustomText4], [CustomText5], [CustomNumber1], [CustomNumber2], [CustomNumber3], [CustomNumber4], [CustomNumber5], [CustomDate1], [CustomDate2], [CustomDate3], [CustomDate4], [CustomDate5], [Notes], [Terms], [SyncGuid] FROM [Supplier] WHERE [ID] = @ID ORDER BY " & strOrderBy
+            If strOrderBy IsNot Nothing AndAlso Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", Text.RegularExpressions.RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
+            strSelect = "SELECT [Country], [HQID], [LastUpdated], [State], [ID], [SupplierName], [ContactName], [Address1], [Address2], [City], [Zip], [EmailAddress], [WebPageAddress], [Code], [DBTimeStamp], [AccountNumber], [TaxNumber], [CurrencyID], [PhoneNumber], [FaxNumber], [CustomText1], [CustomText2], [CustomText3], [CustomText4], [CustomText5], [CustomNumber1], [CustomNumber2], [CustomNumber3], [CustomNumber4], [CustomNumber5], [CustomDate1], [CustomDate2], [CustomDate3], [CustomDate4], [CustomDate5], [Notes], [Terms], [SyncGuid] FROM [Supplier] WHERE [ID] = @ID ORDER BY " & If(String.IsNullOrWhiteSpace(strOrderBy), "(SELECT NULL)", strOrderBy)
 
             Using scConnection As New SqlConnection(g_strConnectionString)
                 scConnection.Open()

@@ -118,17 +118,17 @@ Partial Friend NotInheritable Class clsDbTransactionHoldEntry
 				strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 			End If
 
-			' Only word characters, square brackets, whitespace, commas and dots pass this check.
+			' Only column names, each optionally followed by ASC or DESC, pass this check.
 			' "[TransactionTime] DESC, [ID]" and "[TransactionHoldEntry].[ID]" are accepted, while
 			' a semicolon, quote, parenthesis or hyphen is rejected. The key is then appended to
 			' the SQL text exactly as written, so it must also be valid ORDER BY syntax for this
 			' table.
-			If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]*$") Then
+			If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then
 				Throw New ApplicationException("Invalid sort key: " & strOrderBy)
 			End If
 			' ORDER BY has to follow the WHERE clause in the statement, so it is appended only
 			' after the filter is complete.
-			strSQL &= " ORDER BY " & strOrderBy
+			If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
 
 			Using cnDB As New SqlConnection(mdlDeclaration.g_strConnectionString)
 				cnDB.Open()
@@ -202,7 +202,7 @@ Partial Friend NotInheritable Class clsDbTransactionHoldEntry
 
 			' The sort key is checked before the statement is built, so an invalid key throws
 			' without opening a connection.
-			If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]*$") Then
+			If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then
 				Throw New ApplicationException("Invalid sort key: " & strOrderBy)
 			End If
 
@@ -212,7 +212,7 @@ Partial Friend NotInheritable Class clsDbTransactionHoldEntry
 				"[DBTimeStamp], [DiscountReasonCodeID], [ReturnReasonCodeID], [TaxChangeReasonCodeID], [ItemTaxID], [ComponentQuantityReserved], " & _
 				"[TransactionTime], [IsAddMoney], [VoucherID], [SyncGuid] FROM [TransactionHoldEntry]" & _
 				" WHERE [ID] = @ID" & _
-				" ORDER BY " & strOrderBy
+				" ORDER BY " & If(String.IsNullOrWhiteSpace(strOrderBy), "(SELECT NULL)", strOrderBy)
 
 			Using cnDB As New SqlConnection(mdlDeclaration.g_strConnectionString)
 				cnDB.Open()
@@ -280,7 +280,7 @@ Partial Friend NotInheritable Class clsDbTransactionHoldEntry
 
 			Dim strSQL As String
 
-			If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]*$") Then
+			If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then
 				Throw New ApplicationException("Invalid sort key: " & strOrderBy)
 			End If
 
@@ -289,7 +289,7 @@ Partial Friend NotInheritable Class clsDbTransactionHoldEntry
 				"[ItemID], [SalesRepID], [SerialNumber1], [SerialNumber2], [SerialNumber3], [VoucherNumber], [VoucherExpirationDate], " & _
 				"[DBTimeStamp], [DiscountReasonCodeID], [ReturnReasonCodeID], [TaxChangeReasonCodeID], [ItemTaxID], [ComponentQuantityReserved], " & _
 				"[TransactionTime], [IsAddMoney], [VoucherID], [SyncGuid] FROM [TransactionHoldEntry]" & _
-				" ORDER BY " & strOrderBy
+				" ORDER BY " & If(String.IsNullOrWhiteSpace(strOrderBy), "(SELECT NULL)", strOrderBy)
 
 			Using cmDB As New SqlCommand(strSQL, scConnection)
 				Using sdaDataAdapter As New SqlDataAdapter(cmDB)
@@ -390,10 +390,10 @@ Partial Friend NotInheritable Class clsDbTransactionHoldEntry
 				strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 			End If
 
-			If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]*$") Then
+			If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then
 				Throw New ApplicationException("Invalid sort key: " & strOrderBy)
 			End If
-			strSQL &= " ORDER BY " & strOrderBy
+			If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
 
 			Using cmDB As New SqlCommand(strSQL, scConnection)
 				cmDB.Parameters.AddRange(aspParams)
@@ -498,12 +498,12 @@ Partial Friend NotInheritable Class clsDbTransactionHoldEntry
 				strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 			End If
 
-			If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]*$") Then
+			If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then
 				Throw New ApplicationException("Invalid sort key: " & strOrderBy)
 			End If
 			' The validated key goes after the WHERE clause. With no search parameters the
 			' statement is just the SELECT plus the ORDER BY.
-			strSQL &= " ORDER BY " & strOrderBy
+			If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
 
 			Using cmDB As New SqlCommand(strSQL, scConnection)
 				cmDB.Parameters.AddRange(aspParams)
@@ -570,7 +570,7 @@ Partial Friend NotInheritable Class clsDbTransactionHoldEntry
 			Dim strSQL As String
 
 			' The key is checked before any command is created on the caller's connection.
-			If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]*$") Then
+			If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then
 				Throw New ApplicationException("Invalid sort key: " & strOrderBy)
 			End If
 
@@ -580,7 +580,7 @@ Partial Friend NotInheritable Class clsDbTransactionHoldEntry
 				"[DBTimeStamp], [DiscountReasonCodeID], [ReturnReasonCodeID], [TaxChangeReasonCodeID], [ItemTaxID], [ComponentQuantityReserved], " & _
 				"[TransactionTime], [IsAddMoney], [VoucherID], [SyncGuid] FROM [TransactionHoldEntry]" & _
 				" WHERE [ID] = @ID" & _
-				" ORDER BY " & strOrderBy
+				" ORDER BY " & If(String.IsNullOrWhiteSpace(strOrderBy), "(SELECT NULL)", strOrderBy)
 
 			Using cmDB As New SqlCommand(strSQL, scConnection)
 				cmDB.Parameters.AddWithValue("@ID", intID)
@@ -645,7 +645,7 @@ Partial Friend NotInheritable Class clsDbTransactionHoldEntry
 
 			Dim strSQL As String
 
-			If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]*$") Then
+			If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then
 				Throw New ApplicationException("Invalid sort key: " & strOrderBy)
 			End If
 
@@ -654,7 +654,7 @@ Partial Friend NotInheritable Class clsDbTransactionHoldEntry
 				"[ItemID], [SalesRepID], [SerialNumber1], [SerialNumber2], [SerialNumber3], [VoucherNumber], [VoucherExpirationDate], " & _
 				"[DBTimeStamp], [DiscountReasonCodeID], [ReturnReasonCodeID], [TaxChangeReasonCodeID], [ItemTaxID], [ComponentQuantityReserved], " & _
 				"[TransactionTime], [IsAddMoney], [VoucherID], [SyncGuid] FROM [TransactionHoldEntry]" & _
-				" ORDER BY " & strOrderBy
+				" ORDER BY " & If(String.IsNullOrWhiteSpace(strOrderBy), "(SELECT NULL)", strOrderBy)
 
 			' The same transaction rules apply here: the connection must be open and must own
 			' stTransaction. The ORDER BY key has already been checked above.

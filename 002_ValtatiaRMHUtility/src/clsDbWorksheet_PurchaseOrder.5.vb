@@ -16,7 +16,7 @@ Partial Friend NotInheritable Class clsDbWorksheet_PurchaseOrder
         Try
 
             '*** Reject ORDER BY text that could end or extend the statement. ***
-            If InStr(strOrderBy, ";") > 0 OrElse InStr(strOrderBy, "'") > 0 OrElse InStr(strOrderBy, "--") > 0 OrElse InStr(strOrderBy, "/*") > 0 Then
+            If Not Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", Text.RegularExpressions.RegexOptions.IgnoreCase) Then
                 Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
             End If
 
@@ -37,7 +37,7 @@ Partial Friend NotInheritable Class clsDbWorksheet_PurchaseOrder
                         "[SyncGuid] " & _
                     "FROM [Worksheet_PurchaseOrder] " & _
                     "WHERE [ID] = @ID " & _
-                    "ORDER BY " & strOrderBy
+                    "ORDER BY " & If(String.IsNullOrWhiteSpace(strOrderBy), "(SELECT NULL)", strOrderBy)
 
             ' Each call opens its own connection from g_strConnectionString and releases it at End
             ' Using, even when Fill throws.
@@ -807,7 +807,7 @@ Partial Friend NotInheritable Class clsDbWorksheet_PurchaseOrder
         Try
 
             '*** Reject ORDER BY text that could end or extend the statement. ***
-            If InStr(strOrderBy, ";") > 0 OrElse InStr(strOrderBy, "'") > 0 OrElse InStr(strOrderBy, "--") > 0 OrElse InStr(strOrderBy, "/*") > 0 Then
+            If Not Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", Text.RegularExpressions.RegexOptions.IgnoreCase) Then
                 ' Same screening as in GetDataSetSort. The rejection reaches the caller as the
                 ' inner exception of the wrapped error.
                 Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
@@ -827,7 +827,7 @@ Partial Friend NotInheritable Class clsDbWorksheet_PurchaseOrder
                         "[DBTimeStamp], " & _
                         "[SyncGuid] " & _
                     "FROM [Worksheet_PurchaseOrder] " & _
-                    "ORDER BY " & strOrderBy
+                    "ORDER BY " & If(String.IsNullOrWhiteSpace(strOrderBy), "(SELECT NULL)", strOrderBy)
 
             Using sqlCommand As New SqlClient.SqlCommand(strSQL, scConnection)
 
@@ -999,13 +999,13 @@ Partial Friend NotInheritable Class clsDbWorksheet_PurchaseOrder
 
             End If
             '*** Reject ORDER BY text that could end or extend the statement. ***
-            If InStr(strOrderBy, ";") > 0 OrElse InStr(strOrderBy, "'") > 0 OrElse InStr(strOrderBy, "--") > 0 OrElse InStr(strOrderBy, "/*") > 0 Then
+            If Not Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", Text.RegularExpressions.RegexOptions.IgnoreCase) Then
                 ' The ORDER BY text is appended after the WHERE clause, the order T-SQL requires.
                 ' It gets the same screening and wrapping as in GetDataSetSort.
                 Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
             End If
             '*** Add ORDER BY clause to SQL statement. ***
-            strSQL &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
 
             ' The command carries both the bound filter values and the screened ORDER BY text.
             Using sqlCommand As New SqlClient.SqlCommand(strSQL, scConnection)
@@ -1208,11 +1208,11 @@ Partial Friend NotInheritable Class clsDbWorksheet_PurchaseOrder
 
             End If
             '*** Reject ORDER BY text that could end or extend the statement. ***
-            If InStr(strOrderBy, ";") > 0 OrElse InStr(strOrderBy, "'") > 0 OrElse InStr(strOrderBy, "--") > 0 OrElse InStr(strOrderBy, "/*") > 0 Then
+            If Not Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", Text.RegularExpressions.RegexOptions.IgnoreCase) Then
                 Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
             End If
             '*** Add ORDER BY clause to SQL statement. ***
-            strSQL &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
 
             ' LIKE patterns and equality values are both bound here, so wildcard text never enters
             ' the SQL string.

@@ -82,6 +82,7 @@ Public Class WrapperTests
         Dim hs As New HubSpot.HubSpotAPIWrapper(New OAuth2.clsApiConfiguration With {.APIURL = Base, .PrivateApp = False, .ClientId = "hs-" & Id, .ClientSecret = "s",
             .OAuthServer = Base & "/hubspot/oauth/authorize", .TokenURL = Base & "/hubspot/oauth/v1/token", .RedirectUrl = Base & "/apps/oauth-callback"})
         Assert.True(hs.ConnectToHubSpot(True))
+        Assert.True(hs.ConnectToHubSpot(True)) ' logging in again replaces the token
         Assert.Equal(HttpStatusCode.Created, (Await hs.CreateCompany(New With {.properties = New With {.name = "Harbour"}})).StatusCode)
     End Function
 #End Region
@@ -159,6 +160,15 @@ Public Class WrapperTests
         Dim ex = Await Assert.ThrowsAsync(Of Exception)(Function() ProDocWrapper("wrong").ConnectToProDoc(True))
         Assert.Equal("Invalid user id or password", ex.Message)
     End Function
+
+    <Fact>
+    Public Async Function ProDoc_TokenUnknownToTheService_GivesErrorText() As Task
+        Dim pd = ProDocWrapper()
+        Dim store As New ProDoc.OAuth2.ProDocOAuthKeyService("ProDocTests.json")
+        store.OAuthResponse = New ProDoc.OAuth2.ProDocOAuthTokens With {.AccessToken = "revoked", .ExpiresIn = 3600}
+        Await pd.ConnectToProDoc(False)
+        Assert.Contains("Unauthorized", Await pd.PushShipment(Shipment(New ProDoc.Model.Product With {.product_code = "BEEF", .quantity = 2})))
+    End Function
 #End Region
 
 #Region "SalesForce"
@@ -177,6 +187,17 @@ Public Class WrapperTests
         Dim back = Await sf.GetCustomers(dtSince)
         Assert.Equal("Lee", back.Single().lastName)
         Assert.Empty(Await sf.GetCustomers(Date.UtcNow.AddMinutes(1)))
+    End Function
+
+    <Fact>
+    Public Async Function SalesForce_GetCustomers_InFinnishCulture() As Task
+        Dim sf As New SalesForce.SalesForceWrapper(SalesForceConfig(), "SalesForceTests.json")
+        Await sf.ConnectToSalesForce(True)
+        Dim culture = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("fi-FI") ' time separator "."
+        Dim found = sf.GetCustomers(Date.UtcNow.AddMinutes(-1)) ' the address is made before the first await
+        Threading.Thread.CurrentThread.CurrentCulture = culture
+        Assert.Empty(Await found)
     End Function
 
     <Fact>
@@ -200,6 +221,14 @@ Public Class WrapperTests
         Await sf.ConnectToSalesForce(True)
         Dim customers As New SalesForce.Model.Customers With {.cstmrList = New List(Of SalesForce.Model.Customer) From {New SalesForce.Model.Customer With {.firstName = "Ann"}}}
         Assert.Contains("REQUIRED_FIELD_MISSING", Await sf.ImportCustomers(customers))
+    End Function
+
+    <Fact>
+    Public Async Function SalesForce_WrongPassword_Throws() As Task
+        Await New SalesForce.SalesForceWrapper(SalesForceConfig(), "SalesForceTests.json").ConnectToSalesForce(True)
+        Dim cfg = SalesForceConfig()
+        cfg.Password = "wrong"
+        Await Assert.ThrowsAsync(Of HttpRequestException)(Function() New SalesForce.SalesForceWrapper(cfg, "SalesForceTests.json").ConnectToSalesForce(True))
     End Function
 #End Region
 

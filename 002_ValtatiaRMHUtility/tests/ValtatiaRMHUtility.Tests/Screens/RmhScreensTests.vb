@@ -33,9 +33,9 @@ Public Class RmhScreensTests
         Dim hold = StandInDatabase.Query("SELECT [ID], [HoldComment], [CustomerID] FROM [TransactionHold]")
         Assert.Equal({IO.Path.GetFileName(sheet), "1"}, {CStr(hold.Rows.Cast(Of DataRow).Single()("HoldComment")), CStr(hold.Rows(0)("CustomerID"))})
         Dim entries = StandInDatabase.Query("SELECT [ItemID], [QuantityPurchased], [Price] FROM [TransactionHoldEntry] WHERE [TransactionHoldID]=" & CInt(hold.Rows(0)("ID")) & " ORDER BY [ID]")
-        ' the customer row and the unknown reorder number come in unmatched; R-100 is shared by items 1 and 5 and the
-        ' customer last bought item 5; price level 2 takes PriceB
-        Assert.Equal({"-1 0 0.00", "5 3 22.50", "2 5 10.00", "-1 1 0.00"},
+        ' the customer row and the unknown reorder number come in unmatched and are left out; R-100 is shared by items 1
+        ' and 5 and the customer last bought item 5; price level 2 takes PriceB
+        Assert.Equal({"5 3 22.50", "2 5 10.00"},
                      entries.Rows.Cast(Of DataRow).Select(Function(r) CInt(r(0)) & " " & CDbl(r(1)) & " " & CDec(r(2)).ToString("0.00", Globalization.CultureInfo.InvariantCulture)))
     End Sub
 
@@ -113,6 +113,23 @@ Public Class RmhScreensTests
             End Sub)
         ' item 1 updated to its suggestion, item 2 (enough stock) deleted, item 6 (missing, below its level) inserted
         Assert.Equal({"1 7 R-100", "6 2 R-600"},
+                     StandInDatabase.Query("SELECT [ItemID], [QuantityOrdered], [OrderNumber] FROM [Worksheet_PurchaseOrder] WHERE [WorksheetID]=7 ORDER BY [ItemID]").
+                     Rows.Cast(Of DataRow).Select(Function(r) r(0) & " " & CDbl(r(1)) & " " & r(2)))
+    End Sub
+
+    <Fact>
+    Public Sub POPlannerFixUp_ProcessLeavesALineWithoutSuggestionAsItIs()
+        ScreensData.NewSeededCatalog()
+        ' item 3 is not this supplier's, so Re-calculate gives its line no suggestion
+        StandInDatabase.Execute("INSERT INTO [Worksheet_PurchaseOrder] ([WorksheetID], [ItemDescription], [QuantityOrdered], [ItemID], [DetailID], [OrderNumber], [Price], [StoreID], [TaxRate]) VALUES (7, 'Garden Rake', 2, 3, 0, 'R-300', 15, 1, 0)")
+        FormDriver.Run(
+            Sub(d)
+                Dim p As New frmRMHWS_PODetail(clsDbWorksheetHeader_PurchaseOrder.GetPendingApprovePOPlanner().DefaultView(0))
+                p.Show()
+                p.btnRecalculate.PerformClick()
+                p.btnProcess.PerformClick()
+            End Sub)
+        Assert.Equal({"1 7 R-100", "3 2 R-300", "6 2 R-600"},
                      StandInDatabase.Query("SELECT [ItemID], [QuantityOrdered], [OrderNumber] FROM [Worksheet_PurchaseOrder] WHERE [WorksheetID]=7 ORDER BY [ItemID]").
                      Rows.Cast(Of DataRow).Select(Function(r) r(0) & " " & CDbl(r(1)) & " " & r(2)))
     End Sub

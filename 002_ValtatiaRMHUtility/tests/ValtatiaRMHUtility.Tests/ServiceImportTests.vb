@@ -1,6 +1,6 @@
 Imports System.IO
 
-' Issue "The service": the EDI import that RMHUtilityService runs on its timer, and the clsMethods rules it rests on.
+' The service: the EDI import that RMHUtilityService runs on its timer, and the clsMethods rules it rests on.
 Public Class ServiceImportTests
     Inherits OwnSettings
 

@@ -1,6 +1,6 @@
 Imports System.IO
 
-' Issue "Program start": settings, connection string, the main window's menu and the Configuration dialog.
+' Program start: settings, connection string, the main window's menu and the Configuration dialog.
 Public Class StartUpTests
     Inherits OwnSettings
 

@@ -1,5 +1,5 @@
 ''' <summary>
-''' External Sales Rep Order, Item Re-order Information, PO Planner FixUp and the pickers (issue 9, jobs 3 to 6):
+''' External Sales Rep Order, Item Re-order Information, PO Planner FixUp and the pickers:
 ''' the forms' own handlers and workers against the SQL Server stand-in.
 ''' </summary>
 Public Class RmhScreensTests

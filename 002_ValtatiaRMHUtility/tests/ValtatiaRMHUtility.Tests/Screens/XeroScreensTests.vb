@@ -1,7 +1,7 @@
 Imports Xero.NetStandard.OAuth2.Model.Accounting
 
 ''' <summary>
-''' Batches and PO Receipts (issue 9, jobs 1 and 2): the forms' own search, upload workers and completion
+''' Batches and PO Receipts: the forms' own search, upload workers and completion
 ''' handlers against the SQL Server stand-in and the Xero routes of the API stand-in.
 ''' </summary>
 Public Class XeroScreensTests

@@ -1,4 +1,4 @@
--- Test rows for the data screens (issue 9): one store, two registers, batches with several tenders and departments,
+-- Test rows for the data screens: one store, two registers, batches with several tenders and departments,
 -- customers with price levels, items shared by reorder number, PO receipts, and a PO planner worksheet.
 -- One statement per line (explicit keys with IDENTITY_INSERT); ScreensData runs them one by one after the program's own database upgrade.
 SET IDENTITY_INSERT [Store] ON; INSERT INTO [Store] ([ID], [Name]) VALUES (1, 'Main Street')

@@ -209,7 +209,7 @@ Partial Friend NotInheritable Class clsDbPOD_Receipt
                 Using sqlCommand As New SqlCommand(strSQL, sqlConnection)
                     ' AddWithValue infers an Int parameter from the Int32 value. The name must
                     ' stay "@ID" to match the WHERE clause above.
-                    sqlCommand.Parameters.AddWithValue("@ID", CType(intID, Int32))
+                    sqlCommand.Parameters.AddWithValue("@ID", intID)
 
                     Using sqlAdapter As New SqlDataAdapter(sqlCommand)
                         Using dtRetrieved As New clsDtPOD_Receipt
@@ -676,7 +676,7 @@ Partial Friend NotInheritable Class clsDbPOD_Receipt
                 sqlConnection.Open()
 
                 Using sqlCommand As New SqlCommand(strSQL, sqlConnection)
-                    sqlCommand.Parameters.AddWithValue("@ID", CType(intID, Int32))
+                    sqlCommand.Parameters.AddWithValue("@ID", intID)
 
                     Using sqlAdapter As New SqlDataAdapter(sqlCommand)
                         ' Create the DataTable instance.
@@ -733,7 +733,7 @@ Partial Friend NotInheritable Class clsDbPOD_Receipt
                 sqlConnection.Open()
 
                 Using sqlCommand As New SqlCommand(strSQL, sqlConnection)
-                    sqlCommand.Parameters.AddWithValue("@ID", CType(intID, Int32))
+                    sqlCommand.Parameters.AddWithValue("@ID", intID)
 
                     Using sqlAdapter As New SqlDataAdapter(sqlCommand)
                         ' Create the DataTable instance.

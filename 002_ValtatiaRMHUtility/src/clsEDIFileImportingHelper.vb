@@ -249,7 +249,7 @@ Public Class clsEDIFileImportingHelper
                                                            dtNowPlus2Years,
                                                            blnSO_Taxable,
                                                            0,
-                                                           CStr(strSO_CustOrder),
+                                                           strSO_CustOrder,
                                                            0,
                                                             False, 0, "", "", 0,
                                                            0, 0, 0, 0, 0, 0,

@@ -65,7 +65,7 @@ namespace Valtatia.Utils
 			// Every field must be non-null, because EscapeCsvField calls Contains on it. Each row
 			// ends with WriteLine, which writes CRLF (NewLine is set so in the constructors on every
 			// platform); that is the line ending ReadRow splits on.
-			m_swDest.WriteLine(string.Join(FieldDelimiter.ToString(), from strField in astrRow.Cast<string>() select EscapeCsvField(strField)));
+			m_swDest.WriteLine(string.Join(FieldDelimiter.ToString(), from strField in astrRow select EscapeCsvField(strField)));
 		}
 
 		/// <summary>
@@ -74,7 +74,7 @@ namespace Valtatia.Utils
 		/// <param name="astrRow">A string[] representing the row.</param>
 		public async Task WriteRowAsync(string[] astrRow)
 		{
-			await m_swDest.WriteLineAsync(string.Join(FieldDelimiter.ToString(), from strField in astrRow.Cast<string>() select EscapeCsvField(strField)));
+			await m_swDest.WriteLineAsync(string.Join(FieldDelimiter.ToString(), from strField in astrRow select EscapeCsvField(strField)));
 		}
 
 		/// <summary>

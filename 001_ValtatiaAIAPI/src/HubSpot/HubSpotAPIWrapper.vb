@@ -90,8 +90,7 @@ Namespace HubSpot
         ''' </summary>
         Private Async Function GetData(strRequestURL As String) As Task(Of String)
             Dim hrmResponse As HttpResponseMessage = Await Me.m_hcClient.GetAsync(strRequestURL)
-            Dim strResponse As String = Await hrmResponse.Content.ReadAsStringAsync()
-            Return strResponse
+            Return Await hrmResponse.Content.ReadAsStringAsync()
         End Function
 
         ''' <summary>
@@ -100,9 +99,7 @@ Namespace HubSpot
         Private Async Function PostData(strRequestURL As String, obj As Object, Optional intRetry As Integer = 3) As Task(Of HttpResponseMessage)
             Dim strPost As String = JsonConvert.SerializeObject(obj)
             Dim httpmContent = New StringContent(strPost, Encoding.UTF8, "application/json")
-            Dim hrmResponse As HttpResponseMessage = Await Me.m_hcClient.PostAsync(strRequestURL, httpmContent)
-
-            Return hrmResponse
+            Return Await Me.m_hcClient.PostAsync(strRequestURL, httpmContent)
         End Function
 
         Private Async Function PatchData(strUpdateURL As String, obj As Object, Optional intRetry As Integer = 3) As Task(Of HttpResponseMessage)
@@ -113,8 +110,7 @@ Namespace HubSpot
             Dim requestMessage As HttpRequestMessage = New HttpRequestMessage(New HttpMethod("PATCH"), strUpdateURL)
             requestMessage.Content = httpmContent
 
-            Dim hrmResponse As HttpResponseMessage = Await Me.m_hcClient.SendAsync(requestMessage)
-            Return hrmResponse
+            Return Await Me.m_hcClient.SendAsync(requestMessage)
         End Function
 
 #Region "CRM - Search"
@@ -135,8 +131,7 @@ Namespace HubSpot
             ' An empty string stands for any failure. The status code and error body are dropped
             ' here.
             If hrmResponse.IsSuccessStatusCode AndAlso hrmResponse.Content IsNot Nothing Then
-                Dim strResponse = Await hrmResponse.Content.ReadAsStringAsync()
-                Return strResponse
+                Return Await hrmResponse.Content.ReadAsStringAsync()
             Else
                 Return ""
             End If
@@ -172,9 +167,7 @@ Namespace HubSpot
                 ' "?properties=name,domain", so names must be URL-safe.
                 strURL = strURL & String.Format("?properties={0}", String.Join(",", lstProperties.ToArray))
             End If
-            Dim strResponse As String = Await GetData(strURL)
-
-            Return strResponse
+            Return Await GetData(strURL)
         End Function
 
         ''' <summary>
@@ -188,9 +181,7 @@ Namespace HubSpot
             If Not lstProperties Is Nothing AndAlso lstProperties.Count > 0 Then
                 strURL = strURL & String.Format("?properties={0}", String.Join(",", lstProperties.ToArray))
             End If
-            Dim strResponse As String = Await GetData(strURL)
-
-            Return strResponse
+            Return Await GetData(strURL)
         End Function
 
         ''' <summary>
@@ -203,9 +194,7 @@ Namespace HubSpot
         ''' <returns></returns>
         Public Async Function CreateCompany(objModelCompany As Object, Optional intRetry As Integer = 5) As Task(Of HttpResponseMessage)
             Dim strURL = "/crm/v3/objects/companies"
-            Dim httpResponse As HttpResponseMessage = Await Me.PostData(strURL, objModelCompany, intRetry)
-
-            Return httpResponse
+            Return Await Me.PostData(strURL, objModelCompany, intRetry)
         End Function
 
         ''' <summary>
@@ -218,9 +207,7 @@ Namespace HubSpot
         ''' <returns></returns>
         Public Async Function CreateCompanies(objModelCompanies As Object, Optional intRetry As Integer = 5) As Task(Of HttpResponseMessage)
             Dim strURL = "/crm/v3/objects/companies/batch/create"
-            Dim httpResponse As HttpResponseMessage = Await Me.PostData(strURL, objModelCompanies, intRetry)
-
-            Return httpResponse
+            Return Await Me.PostData(strURL, objModelCompanies, intRetry)
         End Function
 
         ''' <summary>
@@ -235,9 +222,7 @@ Namespace HubSpot
             ' objModelCompany is typed Object, so id is resolved at run time. A model with no id
             ' member throws. The whole object, id included, is also sent as the body.
             Dim strURL As String = CStr("/crm/v3/objects/companies/" & objModelCompany.id)
-            Dim httpResponse As HttpResponseMessage = Await Me.PatchData(strURL, objModelCompany, intRetry)
-
-            Return httpResponse
+            Return Await Me.PatchData(strURL, objModelCompany, intRetry)
         End Function
 
         ''' <summary>
@@ -250,9 +235,7 @@ Namespace HubSpot
         ''' <returns></returns>
         Public Async Function UpdateCompanies(objModelCompanies As Object, Optional intRetry As Integer = 5) As Task(Of HttpResponseMessage)
             Dim strURL = "/crm/v3/objects/companies/batch/update"
-            Dim httpResponse As HttpResponseMessage = Await Me.PostData(strURL, objModelCompanies, intRetry)
-
-            Return httpResponse
+            Return Await Me.PostData(strURL, objModelCompanies, intRetry)
         End Function
 #End Region
 
@@ -267,9 +250,7 @@ Namespace HubSpot
         ''' <returns></returns>
         Public Async Function CreateDeal(objModelDeal As Object, Optional intRetry As Integer = 5) As Task(Of HttpResponseMessage)
             Dim strURL = "/crm/v3/objects/deals"
-            Dim httpResponse As HttpResponseMessage = Await Me.PostData(strURL, objModelDeal, intRetry)
-
-            Return httpResponse
+            Return Await Me.PostData(strURL, objModelDeal, intRetry)
         End Function
 
         ''' <summary>
@@ -296,9 +277,7 @@ Namespace HubSpot
                 strURL = strURL & String.Format("associations={0}", String.Join(",", lstAssociations.ToArray))
             End If
 
-            Dim strResponse As String = Await GetData(strURL)
-
-            Return strResponse
+            Return Await GetData(strURL)
         End Function
 #End Region
 
@@ -332,9 +311,7 @@ Namespace HubSpot
         ''' <returns></returns>
         Public Async Function CreateLineItem(objModelLineItem As Object, Optional intRetry As Integer = 5) As Task(Of HttpResponseMessage)
             Dim strURL = "/crm/v3/objects/line_items"
-            Dim httpResponse As HttpResponseMessage = Await Me.PostData(strURL, objModelLineItem, intRetry)
-
-            Return httpResponse
+            Return Await Me.PostData(strURL, objModelLineItem, intRetry)
         End Function
 
 

@@ -110,9 +110,7 @@ Public Class clsKountaAPIWrapper
             Dim strUrl As String = m_acConfig.APIURL & "/companies/" & lngCompanyID.ToString & "/staff/me/sites.json"
 
             Dim strJson As String = oAuth.GetRequest(strUrl, m_oAuthKeyService.OAuthResponse.AccessToken)
-            Dim objSites As List(Of Site) = JsonConvert.DeserializeObject(Of List(Of Site))(strJson)
-
-            Return objSites
+            Return JsonConvert.DeserializeObject(Of List(Of Site))(strJson)
         Catch ex As Exception
             Throw ex
         End Try
@@ -134,9 +132,7 @@ Public Class clsKountaAPIWrapper
             End If
 
             Dim strJson As String = oAuth.GetRequest(strUrl, m_oAuthKeyService.OAuthResponse.AccessToken)
-            Dim objOrders As List(Of PurchaseOrder) = JsonConvert.DeserializeObject(Of List(Of PurchaseOrder))(strJson)
-
-            Return objOrders
+            Return JsonConvert.DeserializeObject(Of List(Of PurchaseOrder))(strJson)
         Catch ex As Exception
             Throw ex
         End Try
@@ -148,9 +144,7 @@ Public Class clsKountaAPIWrapper
             Dim strUrl As String = m_acConfig.APIURL & "/companies/" & Company.ID & "/sites/" & SiteID & "/purchase_orders/" & lngPurchaseOrderID.ToString & ".json"
 
             Dim strJson As String = oAuth.GetRequest(strUrl, m_oAuthKeyService.OAuthResponse.AccessToken)
-            Dim objOrders As PurchaseOrder = JsonConvert.DeserializeObject(Of PurchaseOrder)(strJson)
-
-            Return objOrders
+            Return JsonConvert.DeserializeObject(Of PurchaseOrder)(strJson)
         Catch ex As Exception
             Throw ex
         End Try

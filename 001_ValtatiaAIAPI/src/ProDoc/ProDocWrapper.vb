@@ -54,8 +54,7 @@ Namespace ProDoc
 
 		Private Async Function GetData(ByVal strRequestURL As String) As Task(Of String)
 			Dim hrm As HttpResponseMessage = Await m_hcClient.GetAsync(strRequestURL)
-			Dim strResponse As String = Await hrm.Content.ReadAsStringAsync
-			Return strResponse
+			Return Await hrm.Content.ReadAsStringAsync
 		End Function
 
 		Private Async Function PutData(ByVal strRequestURL As String, ByVal obj As Object, Optional ByVal intRetry As Integer = 3) As Task(Of String)

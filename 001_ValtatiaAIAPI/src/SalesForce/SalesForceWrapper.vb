@@ -130,9 +130,7 @@ Public Class SalesForceWrapper
 
         Dim strResponse As String = Await GetData(strRequestURL)
 
-        Dim objCustomers As List(Of SalesForce.Model.Customer) = JsonConvert.DeserializeObject(Of List(Of SalesForce.Model.Customer))(strResponse)
-
-        Return objCustomers
+        Return JsonConvert.DeserializeObject(Of List(Of SalesForce.Model.Customer))(strResponse)
 
     End Function
 
@@ -140,9 +138,7 @@ Public Class SalesForceWrapper
 
         Dim strRequestURL As String = "customers/"
 
-        Dim strRes As String = Await PutData(strRequestURL, objCustomers, intRetry)
-
-        Return strRes
+        Return Await PutData(strRequestURL, objCustomers, intRetry)
 
     End Function
 
@@ -150,9 +146,7 @@ Public Class SalesForceWrapper
 
         Dim strRequestURL As String = "products/"
 
-        Dim strRes As String = Await PutData(strRequestURL, objProducts, intRetry)
-
-        Return strRes
+        Return Await PutData(strRequestURL, objProducts, intRetry)
 
     End Function
 

@@ -174,8 +174,6 @@ Public Class clsXeroAPI
     End Function
 
     Public Async Function GetTenants(ByVal blnReLogin As Boolean) As Task(Of List(Of Tenant))
-        Dim lstTenants As List(Of Tenant)
-
         Dim oXero As New clsXeroOAuth2(m_acConfig)
 
         m_oAuthKeyService = New clsXeroOAuthKeyService(m_strTokensFile)
@@ -189,9 +187,7 @@ Public Class clsXeroAPI
             End If
         End If
 
-        lstTenants = Await oXero.GetConnections(m_oAuthKeyService.OAuthResponse)
-
-        Return lstTenants
+        Return Await oXero.GetConnections(m_oAuthKeyService.OAuthResponse)
     End Function
 
     ' Invoices

@@ -233,13 +233,9 @@ Public Class clsXeroOAuth2
 
     Public Async Function GetConnections(objOAuthTokens As XeroOAuth2Token) As Task(Of List(Of Tenant))
 
-        Dim objTenants As List(Of Tenant)
-
         Try
 
-            objTenants = Await m_XeroClient.GetConnectionsAsync(objOAuthTokens)
-
-            Return objTenants
+            Return Await m_XeroClient.GetConnectionsAsync(objOAuthTokens)
 
         Catch ex As Exception
 

@@ -200,7 +200,7 @@ Public Class TokenWriter
         Select Case c.Kind
             Case "int", "smallint", "tinyint", "bigint"
                 Dim n = If(TypeOf v Is DBNull, Nothing, ToLong(v))
-                Dim size = Select4(c.Kind)
+                Dim size = IntegerSize(c.Kind)
                 If n Is Nothing Then Byte1(0) : Return
                 Byte1(size)
                 Dim b = BitConverter.GetBytes(n.Value)
@@ -274,7 +274,7 @@ Public Class TokenWriter
         End Select
     End Sub
 
-    Private Shared Function Select4(kind As String) As Integer
+    Private Shared Function IntegerSize(kind As String) As Integer
         Select Case kind
             Case "smallint" : Return 2
             Case "tinyint" : Return 1

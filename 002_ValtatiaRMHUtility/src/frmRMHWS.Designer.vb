@@ -27,9 +27,9 @@ Partial Class frmRMHWS
         Dim HomeGroup As Infragistics.Win.UltraWinToolbars.RibbonGroup = New Infragistics.Win.UltraWinToolbars.RibbonGroup("HomeGroup")
         Dim Toolbar1_ExportExcel As Infragistics.Win.UltraWinToolbars.ButtonTool = New Infragistics.Win.UltraWinToolbars.ButtonTool("Export Excel")
         Dim ButtonTool1 As Infragistics.Win.UltraWinToolbars.ButtonTool = New Infragistics.Win.UltraWinToolbars.ButtonTool("Refresh")
-        Dim Toolbar1_ExportSandwich1 As Infragistics.Win.UltraWinToolbars.ButtonTool = New Infragistics.Win.UltraWinToolbars.ButtonTool("Refresh")
+        Dim ButtonTool2 As Infragistics.Win.UltraWinToolbars.ButtonTool = New Infragistics.Win.UltraWinToolbars.ButtonTool("Refresh")
         Dim Appearance25 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance()
-        Dim Toolbar1_ExportSandwich0 As Infragistics.Win.UltraWinToolbars.ButtonTool = New Infragistics.Win.UltraWinToolbars.ButtonTool("Export Excel")
+        Dim ButtonTool3 As Infragistics.Win.UltraWinToolbars.ButtonTool = New Infragistics.Win.UltraWinToolbars.ButtonTool("Export Excel")
         Dim Appearance30 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance()
         Dim Appearance1 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance()
         Dim Appearance2 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance()
@@ -83,12 +83,12 @@ Partial Class frmRMHWS
         Me.UltraToolbarsManager1.ShowMenuShadows = Infragistics.Win.DefaultableBoolean.[True]
         Me.UltraToolbarsManager1.Style = Infragistics.Win.UltraWinToolbars.ToolbarStyle.Office2007
         Appearance25.Image = Global.Valtatia.RMHUtility.My.Resources.Resources.Refresh32
-        Toolbar1_ExportSandwich1.SharedPropsInternal.AppearancesLarge.Appearance = Appearance25
-        Toolbar1_ExportSandwich1.SharedPropsInternal.Caption = "Refresh"
+        ButtonTool2.SharedPropsInternal.AppearancesLarge.Appearance = Appearance25
+        ButtonTool2.SharedPropsInternal.Caption = "Refresh"
         Appearance30.Image = Global.Valtatia.RMHUtility.My.Resources.Resources.ReportWithNumbersRightArrow64
-        Toolbar1_ExportSandwich0.SharedPropsInternal.AppearancesLarge.Appearance = Appearance30
-        Toolbar1_ExportSandwich0.SharedPropsInternal.Caption = "Export Excel"
-        Me.UltraToolbarsManager1.Tools.AddRange(New Infragistics.Win.UltraWinToolbars.ToolBase() {Toolbar1_ExportSandwich1, Toolbar1_ExportSandwich0})
+        ButtonTool3.SharedPropsInternal.AppearancesLarge.Appearance = Appearance30
+        ButtonTool3.SharedPropsInternal.Caption = "Export Excel"
+        Me.UltraToolbarsManager1.Tools.AddRange(New Infragistics.Win.UltraWinToolbars.ToolBase() {ButtonTool2, ButtonTool3})
         '
         '_frmXeroAPIIntegration_Toolbars_Dock_Area_Left
         '

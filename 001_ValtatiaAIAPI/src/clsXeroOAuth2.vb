@@ -69,7 +69,7 @@ Public Class clsXeroOAuth2
         Dim strLoginUri As String
 
         strLoginUri = m_XeroClient.BuildLoginUri()
-        Return ShowLoginForm2(strLoginUri, wwParent)
+        Return ShowLoginForm(strLoginUri, wwParent)
 
     End Function
 
@@ -127,7 +127,7 @@ Public Class clsXeroOAuth2
     ''' controls need a single-threaded apartment thread. Without the runtime, only the download
     ''' prompt is shown and Nothing is returned.
     ''' </summary>
-    Private Function ShowLoginForm2(strUrl As String, Optional wwParent As IWin32Window = Nothing) As String
+    Private Function ShowLoginForm(strUrl As String, Optional wwParent As IWin32Window = Nothing) As String
 
         Dim strAuthenticationCode As String = Nothing
 

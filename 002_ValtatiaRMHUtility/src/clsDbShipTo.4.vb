@@ -79,7 +79,7 @@ Partial Friend NotInheritable Class clsDbShipTo
             Throw New ApplicationException("clsDbShipTo.GetDataTable: Error retrieving data from table ""ShipTo"": " & exAll.Message, exAll)
 
         End Try
-    End Function        ' GetDataTablSort() Function
+    End Function        ' GetDataTableSort() Function
 
     ''' <summary>
     ''' Retrieve all rows acording to the given parameters.

@@ -195,7 +195,7 @@ Partial Friend NotInheritable Class clsDbTransactionHold
 				Throw New ApplicationException("clsDbTransactionHold.Fill: Error retrieving data from table """ & mc_strTableName & """: " & excError.Message, excError)
 			End Try
 
-		End Sub ' Fill
+		End Sub ' FillSort
 
 		''' <summary>Fills a table with records that meet the specified criteria.</summary>
 		''' <param name="dsDataSet">The dataset to fill.</param>

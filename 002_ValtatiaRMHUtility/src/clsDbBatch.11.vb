@@ -11,7 +11,7 @@ Partial Friend NotInheritable Class clsDbBatch
 		' Only a comma-separated list of column names, each optionally followed by ASC or DESC,
 		' may appear. For example, "[Sales] DESC, [BatchNumber]" passes, while text containing a
 		' quote, semicolon, hyphen or parenthesis throws.
-		If Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", Text.RegularExpressions.RegexOptions.IgnoreCase) Then
+		If Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, cstrOrderByPattern, Text.RegularExpressions.RegexOptions.IgnoreCase) Then
 			Throw New ApplicationException("Invalid sort order: " & strOrderBy)
 		End If
 		Return strOrderBy

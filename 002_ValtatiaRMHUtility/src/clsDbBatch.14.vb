@@ -65,7 +65,7 @@ Partial Friend NotInheritable Class clsDbBatch
             ' each optionally followed by ASC or DESC, is accepted, so "[ClosingTime] DESC,
             ' [BatchNumber]" passes, while quotes, semicolons, parentheses and hyphens are rejected.
             ' A null sort is treated as empty for this check.
-            If Not Regex.IsMatch(If(strOrderBy, ""), "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
+            If Not Regex.IsMatch(If(strOrderBy, ""), cstrOrderByPattern, RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
             If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL = strSQL & " ORDER BY " & strOrderBy
             Using scCommand As New SqlCommand(strSQL, scConnection, stTransaction)
                 scCommand.Parameters.AddRange(aspParams)

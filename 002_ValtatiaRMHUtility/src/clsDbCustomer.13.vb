@@ -17,7 +17,7 @@ Partial Friend NotInheritable Class clsDbCustomer
         Try
 
             '---- check the sort expression
-            If Not Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", Text.RegularExpressions.RegexOptions.IgnoreCase) Then
+            If Not Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), cstrOrderByPattern, Text.RegularExpressions.RegexOptions.IgnoreCase) Then
                 ' This is thrown inside the Try, so the generic catch below wraps it a second
                 ' time. Callers get an ApplicationException whose inner exception carries this
                 ' message.
@@ -559,7 +559,7 @@ Partial Friend NotInheritable Class clsDbCustomer
         Try
 
             '---- check the sort expression
-            If Not Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", Text.RegularExpressions.RegexOptions.IgnoreCase) Then
+            If Not Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), cstrOrderByPattern, Text.RegularExpressions.RegexOptions.IgnoreCase) Then
                 ' This is thrown inside the Try, so the generic catch below wraps it a second
                 ' time. Callers get an ApplicationException whose inner exception carries this
                 ' message.

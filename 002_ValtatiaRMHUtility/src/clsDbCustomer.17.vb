@@ -114,7 +114,7 @@ Partial Friend NotInheritable Class clsDbCustomer
             ' optionally followed by ASC or DESC. "[LastName] DESC, [FirstName]"
             ' passes, while any text with ';', quotes or parentheses is rejected before a command
             ' is built.
-            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then
+            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, cstrOrderByPattern, RegexOptions.IgnoreCase) Then
                 Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
             End If
             If strOrderBy IsNot Nothing AndAlso strOrderBy.Trim().Length > 0 Then strSQL &= " ORDER BY " & strOrderBy
@@ -347,7 +347,7 @@ Partial Friend NotInheritable Class clsDbCustomer
             If lstParams.Count > 0 Then strSQL &= " WHERE " & Join(lstParams.ToArray, " AND ")
             ' The sort text is checked after the WHERE clause is built but before anything is sent
             ' to the server, so a bad sort expression never reaches the database.
-            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then
+            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, cstrOrderByPattern, RegexOptions.IgnoreCase) Then
                 Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
             End If
             If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
@@ -879,7 +879,7 @@ Partial Friend NotInheritable Class clsDbCustomer
 
             ' Only column names, each optionally followed by ASC or DESC, are allowed, because
             ' strOrderBy is concatenated straight into the SQL.
-            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then
+            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, cstrOrderByPattern, RegexOptions.IgnoreCase) Then
                 Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
             End If
             strSQL = "" &

@@ -523,7 +523,7 @@ Partial Friend NotInheritable Class clsDbCustomer
 		' \w accepts letters, digits and underscores, so "[LastName] DESC, FirstName" and
 		' "Customer.City ASC" pass. Any quote, semicolon, hyphen or parenthesis fails the match
 		' and throws.
-		If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then
+		If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, cstrOrderByPattern, RegexOptions.IgnoreCase) Then
 			Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
 		End If
 		' A blank sort expression still needs a term after ORDER BY; this one leaves the order unspecified.

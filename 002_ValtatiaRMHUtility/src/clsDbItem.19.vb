@@ -103,7 +103,7 @@ Partial Friend NotInheritable Class clsDbItem
             ' and passes. An empty or blank value leaves the order unspecified. This check runs
             ' inside Try, so its exception reaches the caller wrapped by the generic handler below,
             ' with the sort message in InnerException.
-            If Not Regex.IsMatch(If(strOrderBy, String.Empty), "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then
+            If Not Regex.IsMatch(If(strOrderBy, String.Empty), cstrOrderByPattern, RegexOptions.IgnoreCase) Then
                 Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
             End If
 
@@ -242,7 +242,7 @@ Partial Friend NotInheritable Class clsDbItem
             Dim strSQL As String
 
             ' Nothing and blank values pass this check and leave the order unspecified.
-            If Not Regex.IsMatch(If(strOrderBy, String.Empty), "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then
+            If Not Regex.IsMatch(If(strOrderBy, String.Empty), cstrOrderByPattern, RegexOptions.IgnoreCase) Then
                 Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
             End If
 
@@ -463,7 +463,7 @@ Partial Friend NotInheritable Class clsDbItem
 
             ' The sort check runs after the parameter loop, so a parameter-name error is reported
             ' first. Nothing and blank values pass and leave the rows unsorted.
-            If Not Regex.IsMatch(If(strOrderBy, String.Empty), "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then
+            If Not Regex.IsMatch(If(strOrderBy, String.Empty), cstrOrderByPattern, RegexOptions.IgnoreCase) Then
                 Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
             End If
 
@@ -663,7 +663,7 @@ Partial Friend NotInheritable Class clsDbItem
 
             ' Nothing and blank values pass and leave the rows unsorted. The exception is wrapped
             ' by the handler below.
-            If Not Regex.IsMatch(If(strOrderBy, String.Empty), "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then
+            If Not Regex.IsMatch(If(strOrderBy, String.Empty), cstrOrderByPattern, RegexOptions.IgnoreCase) Then
                 Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
             End If
 

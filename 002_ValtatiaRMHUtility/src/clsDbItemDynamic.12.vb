@@ -616,7 +616,7 @@ Partial Friend NotInheritable Class clsDbItemDynamic
             ' while quotes, semicolons, parentheses and dashes are rejected before any SQL is
             ' built. Column names are not checked against the table, so an unknown one fails at
             ' the server instead.
-            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then
+            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, cstrOrderByPattern, RegexOptions.IgnoreCase) Then
                 Throw New ArgumentException("Invalid sort order: " & strOrderBy)
             End If
 
@@ -875,7 +875,7 @@ Partial Friend NotInheritable Class clsDbItemDynamic
             ' The check runs after the WHERE clause is built but before the command exists, so a
             ' rejected sort string never reaches the server. The ArgumentException is caught by
             ' the general handler below and reaches the caller wrapped in an ApplicationException.
-            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then
+            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, cstrOrderByPattern, RegexOptions.IgnoreCase) Then
                 Throw New ArgumentException("Invalid sort order: " & strOrderBy)
             End If
 

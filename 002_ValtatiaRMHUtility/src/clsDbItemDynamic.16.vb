@@ -233,7 +233,7 @@ Partial Friend NotInheritable Class clsDbItemDynamic
 			' DESC, e.g. "[StoreID], [Quantity] DESC". Quotes, parentheses, semicolons and operators
 			' are rejected. Appending "" turns Nothing into an empty string, which passes and leaves
 			' the order unspecified.
-			If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy & "", "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then
+			If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy & "", cstrOrderByPattern, System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then
 				Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
 			End If
 
@@ -351,7 +351,7 @@ Partial Friend NotInheritable Class clsDbItemDynamic
 
 			' The check runs after the WHERE text is built but before any connection opens, so a
 			' bad sort never reaches the server.
-			If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy & "", "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then
+			If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy & "", cstrOrderByPattern, System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then
 				Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
 			End If
 
@@ -483,7 +483,7 @@ Partial Friend NotInheritable Class clsDbItemDynamic
 				strSQL &= " WHERE " & Join(colSqlParameterColl.ToArray(), " AND ")
 			End If
 
-			If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy & "", "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then
+			If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy & "", cstrOrderByPattern, System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then
 				Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
 			End If
 
@@ -564,7 +564,7 @@ Partial Friend NotInheritable Class clsDbItemDynamic
 
 		Try
 
-			If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy & "", "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then
+			If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy & "", cstrOrderByPattern, System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then
 				Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
 			End If
 

@@ -94,7 +94,7 @@ Partial Friend NotInheritable Class clsDbPOD_Receipt
             ' Only column names, each optionally followed by ASC or DESC, separated by commas, get
             ' through. So "[DatePosted] DESC, [ID]" passes, while a quote, semicolon, dash or
             ' parenthesis raises ArgumentException before any SQL is built.
-            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then
+            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, cstrOrderByPattern, RegexOptions.IgnoreCase) Then
                 Throw New ArgumentException("Invalid sort expression: " & strOrderBy, "strOrderBy")
             End If
             Dim strSQL As String = "" & _
@@ -214,7 +214,7 @@ Partial Friend NotInheritable Class clsDbPOD_Receipt
         ByVal ParamArray aspParams() As SqlParameter _
       ) As clsDtPOD_Receipt
         Try
-            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then
+            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, cstrOrderByPattern, RegexOptions.IgnoreCase) Then
                 Throw New ArgumentException("Invalid sort expression: " & strOrderBy, "strOrderBy")
             End If
             Dim strSQL As String
@@ -314,7 +314,7 @@ Partial Friend NotInheritable Class clsDbPOD_Receipt
         ByVal ParamArray aspParams() As SqlParameter _
       ) As clsDtPOD_Receipt
         Try
-            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then
+            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, cstrOrderByPattern, RegexOptions.IgnoreCase) Then
                 Throw New ArgumentException("Invalid sort expression: " & strOrderBy, "strOrderBy")
             End If
             Dim strSQL As String
@@ -433,7 +433,7 @@ Partial Friend NotInheritable Class clsDbPOD_Receipt
         ByVal intID As Integer _
       ) As clsDtPOD_Receipt
         Try
-            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then
+            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, cstrOrderByPattern, RegexOptions.IgnoreCase) Then
                 Throw New ArgumentException("Invalid sort expression: " & strOrderBy, "strOrderBy")
             End If
             Dim strSQL As String = "" & _
@@ -572,7 +572,7 @@ Partial Friend NotInheritable Class clsDbPOD_Receipt
         ByVal stTransaction As SqlTransaction _
       ) As clsDsPOD_Receipt
         Try
-            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then
+            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, cstrOrderByPattern, RegexOptions.IgnoreCase) Then
                 Throw New ArgumentException("Invalid sort expression: " & strOrderBy, "strOrderBy")
             End If
             Dim strSQL As String = "" & _
@@ -682,7 +682,7 @@ Partial Friend NotInheritable Class clsDbPOD_Receipt
         ByVal ParamArray aspParams() As SqlParameter _
       ) As clsDsPOD_Receipt
         Try
-            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then
+            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, cstrOrderByPattern, RegexOptions.IgnoreCase) Then
                 Throw New ArgumentException("Invalid sort expression: " & strOrderBy, "strOrderBy")
             End If
             Dim strSQL As String

@@ -278,7 +278,7 @@ Partial Friend NotInheritable Class clsDbPOD_ReceiptEntry
             Dim strSelectBase As String
 
             ' only allow column names, brackets, commas and sort directions in the sort expression
-            If Not Regex.IsMatch(strOrderBy & "", "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
+            If Not Regex.IsMatch(strOrderBy & "", cstrOrderByPattern, RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
 
             ' create the select statement
             strSelectBase = "SELECT [ID], [DBTimeStamp], [StoreID], [LinkID], [ReceiptID], [LineNumber], [EntryType], [EntryID], [ItemTaxID], [OrderNumber], [Description], [UOMID], [Quantity], [QtyInvoiced], [QtyPerUOM], [UnitCost], [LineDiscRate], [UnitCostRMS], [UnitCostInv], [OrderEntryID], [InventoryOfflineID], [Comment], [Correction], [BIDPrice], [SyncGuid] FROM [POD_ReceiptEntry] ORDER BY " & If(String.IsNullOrWhiteSpace(strOrderBy), "(SELECT NULL)", strOrderBy)
@@ -400,7 +400,7 @@ Partial Friend NotInheritable Class clsDbPOD_ReceiptEntry
             strWhere = IIf(lstWhereFields.Count > 0, " WHERE " & Join(lstWhereFields.ToArray, " AND "), "")
 
             ' only allow column names, brackets, commas and sort directions in the sort expression
-            If Not Regex.IsMatch(strOrderBy & "", "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
+            If Not Regex.IsMatch(strOrderBy & "", cstrOrderByPattern, RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
 
             ' complete the SQL statement
             strSelectBase &= strWhere
@@ -537,7 +537,7 @@ Partial Friend NotInheritable Class clsDbPOD_ReceiptEntry
             strWhere = IIf(lstWhereFields.Count > 0, " WHERE " & Join(lstWhereFields.ToArray, " AND "), "")
 
             ' only allow column names, brackets, commas and sort directions in the sort expression
-            If Not Regex.IsMatch(strOrderBy & "", "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
+            If Not Regex.IsMatch(strOrderBy & "", cstrOrderByPattern, RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
 
             ' complete the SQL statement
             strSelectBase &= strWhere
@@ -629,7 +629,7 @@ Partial Friend NotInheritable Class clsDbPOD_ReceiptEntry
             Dim strSelectBase As String
 
             ' only allow column names, brackets, commas and sort directions in the sort expression
-            If Not Regex.IsMatch(strOrderBy & "", "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
+            If Not Regex.IsMatch(strOrderBy & "", cstrOrderByPattern, RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
 
             ' strOrderBy has already passed the pattern check above and follows the ID filter.
             strSelectBase = "SELECT [ID], [DBTimeStamp], [StoreID], [LinkID], [ReceiptID], [LineNumber], [EntryType], [EntryID], [ItemTaxID], [OrderNumber], [Description], [UOMID], [Quantity], [QtyInvoiced], [QtyPerUOM], [UnitCost], [LineDiscRate], [UnitCostRMS], [UnitCostInv], [OrderEntryID], [InventoryOfflineID], [Comment], [Correction], [BIDPrice], [SyncGuid] FROM [POD_ReceiptEntry] WHERE [ID] = @ID ORDER BY " & If(String.IsNullOrWhiteSpace(strOrderBy), "(SELECT NULL)", strOrderBy)

@@ -580,7 +580,7 @@ Partial Friend NotInheritable Class clsDbPOD_ReceiptEntry
       ' by commas. "[LineNumber] ASC, [ID] DESC" passes. Text containing ';', quotes, '-' or
       ' parentheses is rejected, so expressions and function calls cannot be used for sorting.
       ' Nothing is not checked and passes through.
-      If strOrderBy IsNot Nothing AndAlso Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then
+      If strOrderBy IsNot Nothing AndAlso Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, cstrOrderByPattern, System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then
          Throw New ArgumentException("Invalid ORDER BY clause: " & strOrderBy)
       End If
       ' A blank clause gives "(SELECT NULL)", which leaves the order unspecified; any other clause

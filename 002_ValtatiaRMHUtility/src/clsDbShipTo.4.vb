@@ -695,7 +695,7 @@ Partial Friend NotInheritable Class clsDbShipTo
         ' Allows only column names, each optionally followed by ASC or DESC, separated by commas,
         ' so "[City] DESC, Zip" or "dbo.ShipTo.Name ASC" pass but any value with
         ' a semicolon, quote, dash or parenthesis is rejected. An empty string also passes.
-        If strOrderBy IsNot Nothing AndAlso Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", Text.RegularExpressions.RegexOptions.IgnoreCase) Then
+        If strOrderBy IsNot Nothing AndAlso Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, cstrOrderByPattern, Text.RegularExpressions.RegexOptions.IgnoreCase) Then
             Throw New ApplicationException("Invalid sort order: " & strOrderBy)
         End If
         ' Nothing or blank text gives "(SELECT NULL)", which leaves the order unspecified.

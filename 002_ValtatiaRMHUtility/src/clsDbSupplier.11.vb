@@ -31,7 +31,7 @@ Partial Friend NotInheritable Class clsDbSupplier
             ' anything containing parentheses, quotes, semicolons or hyphens is rejected before any
             ' SQL is built. Appending "" turns Nothing into an empty string, which passes the check
             ' and leaves the order unspecified.
-            If Not Regex.IsMatch(strOrderBy & "", "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid order by condition: " & strOrderBy)
+            If Not Regex.IsMatch(strOrderBy & "", cstrOrderByPattern, RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid order by condition: " & strOrderBy)
             strSql &= If(String.IsNullOrWhiteSpace(strOrderBy), "(SELECT NULL)", strOrderBy)
             ' Command
             Using scmSelect As SqlCommand = New SqlCommand(strSql, scConnection, stTransaction)
@@ -156,7 +156,7 @@ Partial Friend NotInheritable Class clsDbSupplier
             ' The order-by clause is checked only after the WHERE clause is built, so a bad
             ' parameter name is reported before a bad sort. The same rule applies here, and an empty
             ' or Nothing value leaves the rows unsorted.
-            If Not Regex.IsMatch(strOrderBy & "", "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid order by condition: " & strOrderBy)
+            If Not Regex.IsMatch(strOrderBy & "", cstrOrderByPattern, RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid order by condition: " & strOrderBy)
             ' ORDER BY must follow WHERE in the statement, which is why it is appended last.
             If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSql &= " ORDER BY " & strOrderBy
             ' Command
@@ -280,7 +280,7 @@ Partial Friend NotInheritable Class clsDbSupplier
             ' Validation follows the WHERE build, so parameter errors are reported first. Only
             ' column names, each optionally followed by ASC or DESC, are allowed, and an empty
             ' value leaves the rows unsorted.
-            If Not Regex.IsMatch(strOrderBy & "", "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid order by condition: " & strOrderBy)
+            If Not Regex.IsMatch(strOrderBy & "", cstrOrderByPattern, RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid order by condition: " & strOrderBy)
             ' ORDER BY must come after WHERE, hence the append after the conditions.
             If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSql &= " ORDER BY " & strOrderBy
             ' Command
@@ -362,7 +362,7 @@ Partial Friend NotInheritable Class clsDbSupplier
             Const CONST_STR_SQL_STATEMENT As String = "SELECT [Country], [HQID], [LastUpdated], [State], [ID], [SupplierName], [ContactName], [Address1], [Address2], [City], [Zip], [EmailAddress], [WebPageAddress], [Code], [DBTimeStamp], [AccountNumber], [TaxNumber], [CurrencyID], [PhoneNumber], [FaxNumber], [CustomText1], [CustomText2], [CustomText3], [CustomText4], [CustomText5], [CustomNumber1], [CustomNumber2], [CustomNumber3], [CustomNumber4], [CustomNumber5], [CustomDate1], [CustomDate2], [CustomDate3], [CustomDate4], [CustomDate5], [Notes], [Terms], [SyncGuid] FROM [Supplier] WHERE [ID] = @ID ORDER BY "
             Dim strSql As String = CONST_STR_SQL_STATEMENT
             ' Same rule as the other sorted overloads. An empty value leaves the order unspecified.
-            If Not Regex.IsMatch(strOrderBy & "", "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid order by condition: " & strOrderBy)
+            If Not Regex.IsMatch(strOrderBy & "", cstrOrderByPattern, RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid order by condition: " & strOrderBy)
             strSql &= If(String.IsNullOrWhiteSpace(strOrderBy), "(SELECT NULL)", strOrderBy)
             ' Command
             Using scmSupplier As SqlCommand = New SqlCommand(strSql, scConnection, stTransaction)
@@ -443,7 +443,7 @@ Partial Friend NotInheritable Class clsDbSupplier
             Dim strSql As String = CONST_STR_SQL_STATEMENT
             ' Same check as the table overloads. Appending "" lets Nothing through as empty, which
             ' leaves the order unspecified.
-            If Not Regex.IsMatch(strOrderBy & "", "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid order by condition: " & strOrderBy)
+            If Not Regex.IsMatch(strOrderBy & "", cstrOrderByPattern, RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid order by condition: " & strOrderBy)
             strSql &= If(String.IsNullOrWhiteSpace(strOrderBy), "(SELECT NULL)", strOrderBy)
             ' Command
             Using scmSupplier As SqlCommand = New SqlCommand(strSql, scConnection, stTransaction)
@@ -550,7 +550,7 @@ Partial Friend NotInheritable Class clsDbSupplier
             End If
             ' The order-by clause may contain only column names, each optionally followed by ASC or
             ' DESC. An empty value leaves the rows unsorted.
-            If Not Regex.IsMatch(strOrderBy & "", "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid order by condition: " & strOrderBy)
+            If Not Regex.IsMatch(strOrderBy & "", cstrOrderByPattern, RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid order by condition: " & strOrderBy)
             ' ORDER BY is appended after the WHERE clause because SQL requires that order.
             If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSql &= " ORDER BY " & strOrderBy
             ' Command

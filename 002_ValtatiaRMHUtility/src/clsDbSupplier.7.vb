@@ -300,7 +300,7 @@ Partial Friend NotInheritable Class clsDbSupplier
       ' may appear, so "[SupplierName] DESC, [ID]" passes, while text with a quote, semicolon,
       ' parenthesis or minus sign is refused. An empty string or Nothing passes too and leaves
       ' the order unspecified.
-      If Not Regex.IsMatch(If(strOrderBy, ""), "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then
+      If Not Regex.IsMatch(If(strOrderBy, ""), cstrOrderByPattern, RegexOptions.IgnoreCase) Then
         Throw New ApplicationException("Invalid sort order: " & strOrderBy)
       End If
 
@@ -420,7 +420,7 @@ Partial Friend NotInheritable Class clsDbSupplier
 
       ' The sort text goes into the SQL as written, so it must pass the same pattern as the other
       ' sort overloads.
-      If Not Regex.IsMatch(If(strOrderBy, ""), "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then
+      If Not Regex.IsMatch(If(strOrderBy, ""), cstrOrderByPattern, RegexOptions.IgnoreCase) Then
         Throw New ApplicationException("Invalid sort order: " & strOrderBy)
       End If
 
@@ -554,7 +554,7 @@ Partial Friend NotInheritable Class clsDbSupplier
 
       ' The sort check runs after the WHERE clause is built, so the ORDER BY lands at the end of
       ' the statement.
-      If Not Regex.IsMatch(If(strOrderBy, ""), "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then
+      If Not Regex.IsMatch(If(strOrderBy, ""), cstrOrderByPattern, RegexOptions.IgnoreCase) Then
         Throw New ApplicationException("Invalid sort order: " & strOrderBy)
       End If
 
@@ -640,7 +640,7 @@ Partial Friend NotInheritable Class clsDbSupplier
     Try
 
       ' The same pattern as the other sort overloads. An empty string passes here as well.
-      If Not Regex.IsMatch(If(strOrderBy, ""), "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then
+      If Not Regex.IsMatch(If(strOrderBy, ""), cstrOrderByPattern, RegexOptions.IgnoreCase) Then
         Throw New ApplicationException("Invalid sort order: " & strOrderBy)
       End If
 

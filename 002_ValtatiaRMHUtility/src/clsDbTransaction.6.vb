@@ -4,7 +4,7 @@ Partial Friend NotInheritable Class clsDbTransaction
   Private Shared Sub ValidateOrderByClause(ByVal strOrderBy As String)
     ' A Nothing clause passes without any check.
     If strOrderBy Is Nothing Then Return
-    If Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", Text.RegularExpressions.RegexOptions.IgnoreCase) Then
+    If Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, cstrOrderByPattern, Text.RegularExpressions.RegexOptions.IgnoreCase) Then
       Throw New ApplicationException("Invalid sort clause: " & strOrderBy)
     End If
   End Sub

@@ -665,7 +665,7 @@ Partial Friend NotInheritable Class clsDbTransactionEntry
         Try
 
             ' Allow only column names, brackets, commas and sort keywords in the ORDER BY clause
-            If strOrderBy IsNot Nothing AndAlso Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then
+            If strOrderBy IsNot Nothing AndAlso Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, cstrOrderByPattern, System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then
                 ' An empty string passes the check and Nothing skips it. Both leave the order
                 ' unspecified.
                 Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
@@ -870,7 +870,7 @@ Partial Friend NotInheritable Class clsDbTransactionEntry
             End If
 
             ' Allow only column names, brackets, commas and sort keywords in the ORDER BY clause
-            If strOrderBy IsNot Nothing AndAlso Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then
+            If strOrderBy IsNot Nothing AndAlso Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, cstrOrderByPattern, System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then
                 ' Same rule as the one-argument GetDataTableSort: an empty or Nothing strOrderBy
                 ' leaves the rows unsorted.
                 Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)

@@ -857,7 +857,7 @@ Partial Friend NotInheritable Class clsDbTransactionEntry
 		' An empty or Nothing expression passes and gives "(SELECT NULL)", which leaves the order
 		' unspecified. \w admits letters, digits and underscore, so "[StoreID] DESC, [ID]"
 		' passes.
-		If Not System.Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then
+		If Not System.Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), cstrOrderByPattern, System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then
 			Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
 		End If
 		' Other text is returned unchanged so callers can append it directly after ORDER BY.

@@ -210,7 +210,7 @@ Partial Friend NotInheritable Class clsDbTransactionEntry
             ' or parentheses is rejected. An empty string passes and leaves the order unspecified.
             ' A Nothing value makes Regex.IsMatch throw, and the caller gets the wrapped
             ' ApplicationException.
-            If Not Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then _
+            If Not Regex.IsMatch(strOrderBy, cstrOrderByPattern, RegexOptions.IgnoreCase) Then _
                 Throw New ApplicationException("Invalid sort order: " & strOrderBy)
 
             'Build the SQL statement from number, filtered by any parameters
@@ -342,7 +342,7 @@ Partial Friend NotInheritable Class clsDbTransactionEntry
             If asWhere.Count > 0 Then sSql += " WHERE " & Join(asWhere.ToArray, " AND ")
             ' The check must run before strOrderBy is appended, because the text is concatenated
             ' into the SQL rather than passed as a parameter.
-            If Not Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then _
+            If Not Regex.IsMatch(strOrderBy, cstrOrderByPattern, RegexOptions.IgnoreCase) Then _
                 Throw New ApplicationException("Invalid sort order: " & strOrderBy)
             If Not String.IsNullOrWhiteSpace(strOrderBy) Then sSql += " ORDER BY " & strOrderBy
 
@@ -474,7 +474,7 @@ Partial Friend NotInheritable Class clsDbTransactionEntry
             If asWhere.Count > 0 Then sSql += " WHERE " & Join(asWhere.ToArray, " AND ")
             ' The same rule as the other sort methods applies. An empty string passes this check
             ' and leaves the rows unsorted.
-            If Not Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then _
+            If Not Regex.IsMatch(strOrderBy, cstrOrderByPattern, RegexOptions.IgnoreCase) Then _
                 Throw New ApplicationException("Invalid sort order: " & strOrderBy)
             If Not String.IsNullOrWhiteSpace(strOrderBy) Then sSql += " ORDER BY " & strOrderBy
 
@@ -560,7 +560,7 @@ Partial Friend NotInheritable Class clsDbTransactionEntry
 
         Try
             ' The check precedes building sSql so rejected order text never reaches the command.
-            If Not Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then _
+            If Not Regex.IsMatch(strOrderBy, cstrOrderByPattern, RegexOptions.IgnoreCase) Then _
                 Throw New ApplicationException("Invalid sort order: " & strOrderBy)
 
             'Build the SQL statement from number, filtered by any parameters
@@ -657,7 +657,7 @@ Partial Friend NotInheritable Class clsDbTransactionEntry
         Dim dsRecord As clsDsTransactionEntry
 
         Try
-            If Not Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then _
+            If Not Regex.IsMatch(strOrderBy, cstrOrderByPattern, RegexOptions.IgnoreCase) Then _
                 Throw New ApplicationException("Invalid sort order: " & strOrderBy)
 
             'Build the SQL statement from number, filtered by any parameters

@@ -273,7 +273,7 @@ Partial Friend NotInheritable Class clsDbTransactionHold
         ' separated by commas. "[StoreID] DESC, TransactionTime" passes, while anything with a
         ' semicolon, quote, parenthesis or hyphen is rejected. An empty string passes, and Nothing
         ' skips the check entirely; both give "(SELECT NULL)", which leaves the order unspecified.
-        If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then
+        If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, cstrOrderByPattern, RegexOptions.IgnoreCase) Then
             ' This throw happens while the caller is still building its SQL inside its own Try, so
             ' the caller's Catch wraps it once more in the method's ApplicationException.
             Throw New ApplicationException("Invalid ORDER BY expression: " & strOrderBy)

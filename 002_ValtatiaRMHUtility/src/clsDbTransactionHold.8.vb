@@ -22,7 +22,7 @@ Partial Friend NotInheritable Class clsDbTransactionHold
             ' each optionally followed by ASC or DESC. For example,
             ' "[TransactionTime] DESC, [ID]" passes, but any text with a semicolon, quote, dash or
             ' parenthesis is refused before the connection is opened.
-            If Not System.Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid sort order: " & strOrderBy)
+            If Not System.Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), cstrOrderByPattern, System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid sort order: " & strOrderBy)
 
             ' Only the ID goes to the server as a parameter. The sort is joined into the text,
             ' which is why it was checked first.
@@ -191,7 +191,7 @@ Partial Friend NotInheritable Class clsDbTransactionHold
         Try
             ' Nothing becomes an empty string, so the regex check itself does not fail on a null.
             ' An empty sort passes the check and leaves the order unspecified.
-            If Not System.Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid sort order: " & strOrderBy)
+            If Not System.Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), cstrOrderByPattern, System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid sort order: " & strOrderBy)
 
             Dim mc_strSQL As String = _
                 "SELECT " & _
@@ -432,7 +432,7 @@ Partial Friend NotInheritable Class clsDbTransactionHold
 
             ' The sort is checked after the WHERE text is built but before the connection opens. A
             ' rejected sort therefore never reaches the server.
-            If Not System.Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid sort order: " & strOrderBy)
+            If Not System.Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), cstrOrderByPattern, System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid sort order: " & strOrderBy)
             ' ORDER BY must follow WHERE, which is why the sort is appended last.
             If Not String.IsNullOrWhiteSpace(strOrderBy) Then mc_strSQL &= " ORDER BY " & strOrderBy
 
@@ -641,7 +641,7 @@ Partial Friend NotInheritable Class clsDbTransactionHold
 
             ' Checked after the WHERE clause is built and before the connection opens, so a
             ' rejected sort never reaches the server.
-            If Not System.Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid sort order: " & strOrderBy)
+            If Not System.Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), cstrOrderByPattern, System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid sort order: " & strOrderBy)
             If Not String.IsNullOrWhiteSpace(strOrderBy) Then mc_strSQL &= " ORDER BY " & strOrderBy
 
             Using cnAdo As New SqlConnection(g_strConnectionString)
@@ -760,7 +760,7 @@ Partial Friend NotInheritable Class clsDbTransactionHold
 
         Try
             ' Checked first, before the SQL text exists or a connection is opened.
-            If Not System.Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid sort order: " & strOrderBy)
+            If Not System.Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), cstrOrderByPattern, System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid sort order: " & strOrderBy)
 
             Dim mc_strSQL As String = _
                 "SELECT " & _

@@ -123,7 +123,7 @@ Partial Friend NotInheritable Class clsDbTransactionHoldEntry
 			' a semicolon, quote, parenthesis or hyphen is rejected. The key is then appended to
 			' the SQL text exactly as written, so it must also be valid ORDER BY syntax for this
 			' table.
-			If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then
+			If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, cstrOrderByPattern, RegexOptions.IgnoreCase) Then
 				Throw New ApplicationException("Invalid sort key: " & strOrderBy)
 			End If
 			' ORDER BY has to follow the WHERE clause in the statement, so it is appended only
@@ -202,7 +202,7 @@ Partial Friend NotInheritable Class clsDbTransactionHoldEntry
 
 			' The sort key is checked before the statement is built, so an invalid key throws
 			' without opening a connection.
-			If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then
+			If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, cstrOrderByPattern, RegexOptions.IgnoreCase) Then
 				Throw New ApplicationException("Invalid sort key: " & strOrderBy)
 			End If
 
@@ -280,7 +280,7 @@ Partial Friend NotInheritable Class clsDbTransactionHoldEntry
 
 			Dim strSQL As String
 
-			If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then
+			If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, cstrOrderByPattern, RegexOptions.IgnoreCase) Then
 				Throw New ApplicationException("Invalid sort key: " & strOrderBy)
 			End If
 
@@ -390,7 +390,7 @@ Partial Friend NotInheritable Class clsDbTransactionHoldEntry
 				strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 			End If
 
-			If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then
+			If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, cstrOrderByPattern, RegexOptions.IgnoreCase) Then
 				Throw New ApplicationException("Invalid sort key: " & strOrderBy)
 			End If
 			If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
@@ -498,7 +498,7 @@ Partial Friend NotInheritable Class clsDbTransactionHoldEntry
 				strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 			End If
 
-			If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then
+			If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, cstrOrderByPattern, RegexOptions.IgnoreCase) Then
 				Throw New ApplicationException("Invalid sort key: " & strOrderBy)
 			End If
 			' The validated key goes after the WHERE clause. With no search parameters the
@@ -570,7 +570,7 @@ Partial Friend NotInheritable Class clsDbTransactionHoldEntry
 			Dim strSQL As String
 
 			' The key is checked before any command is created on the caller's connection.
-			If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then
+			If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, cstrOrderByPattern, RegexOptions.IgnoreCase) Then
 				Throw New ApplicationException("Invalid sort key: " & strOrderBy)
 			End If
 
@@ -645,7 +645,7 @@ Partial Friend NotInheritable Class clsDbTransactionHoldEntry
 
 			Dim strSQL As String
 
-			If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then
+			If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, cstrOrderByPattern, RegexOptions.IgnoreCase) Then
 				Throw New ApplicationException("Invalid sort key: " & strOrderBy)
 			End If
 

@@ -348,7 +348,7 @@ Partial Friend NotInheritable Class clsDbTransactionHoldEntry
       ' parenthesis throws. Only the shape is checked: a word that is not a column still fails
       ' when the query runs.
       ' Nothing and "" pass here, and callers then leave the order unspecified.
-      If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then
+      If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, cstrOrderByPattern, RegexOptions.IgnoreCase) Then
          Throw New ApplicationException("Invalid sort columns: " & strOrderBy)
       End If
    End Sub

@@ -16,7 +16,7 @@ Partial Friend NotInheritable Class clsDbWorksheet_PurchaseOrder
         Try
 
             '*** Reject ORDER BY text that could end or extend the statement. ***
-            If Not Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", Text.RegularExpressions.RegexOptions.IgnoreCase) Then
+            If Not Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), cstrOrderByPattern, Text.RegularExpressions.RegexOptions.IgnoreCase) Then
                 Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
             End If
 
@@ -807,7 +807,7 @@ Partial Friend NotInheritable Class clsDbWorksheet_PurchaseOrder
         Try
 
             '*** Reject ORDER BY text that could end or extend the statement. ***
-            If Not Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", Text.RegularExpressions.RegexOptions.IgnoreCase) Then
+            If Not Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), cstrOrderByPattern, Text.RegularExpressions.RegexOptions.IgnoreCase) Then
                 ' Same screening as in GetDataSetSort. The rejection reaches the caller as the
                 ' inner exception of the wrapped error.
                 Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
@@ -999,7 +999,7 @@ Partial Friend NotInheritable Class clsDbWorksheet_PurchaseOrder
 
             End If
             '*** Reject ORDER BY text that could end or extend the statement. ***
-            If Not Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", Text.RegularExpressions.RegexOptions.IgnoreCase) Then
+            If Not Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), cstrOrderByPattern, Text.RegularExpressions.RegexOptions.IgnoreCase) Then
                 ' The ORDER BY text is appended after the WHERE clause, the order T-SQL requires.
                 ' It gets the same screening and wrapping as in GetDataSetSort.
                 Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
@@ -1208,7 +1208,7 @@ Partial Friend NotInheritable Class clsDbWorksheet_PurchaseOrder
 
             End If
             '*** Reject ORDER BY text that could end or extend the statement. ***
-            If Not Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", Text.RegularExpressions.RegexOptions.IgnoreCase) Then
+            If Not Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), cstrOrderByPattern, Text.RegularExpressions.RegexOptions.IgnoreCase) Then
                 Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
             End If
             '*** Add ORDER BY clause to SQL statement. ***

@@ -27,7 +27,7 @@ Partial Friend NotInheritable Class clsDbWorksheet_PurchaseOrder
         ' Only column names, each optionally followed by ASC or DESC, pass. "[Price] DESC, [ID]"
         ' is accepted, while anything holding ';', quotes, parentheses or '-' is rejected
         ' before it reaches the SQL text.
-        If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then
+        If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, cstrOrderByPattern, System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then
 
             Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
         End If

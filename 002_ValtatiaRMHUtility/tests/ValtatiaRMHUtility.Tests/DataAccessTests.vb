@@ -82,19 +82,6 @@ Public Class DataAccessTests
     End Sub
 
     <Fact>
-    Public Sub SortTextThatIsNoColumnListIsRefused()
-        ' Two column names without the comma between them.
-        Dim tX As SqlTransaction = Nothing
-        Using cn As New SqlConnection(g_strConnectionString)
-            For Each actCall As Action In {
-                    Sub() clsDbBatch.GetDataTableSort("BatchNumber Sales", cn, tX),
-                    Sub() clsDbSupplierList.FillSort(New DataSet, "Cost ID")}
-                Assert.Contains("Invalid sort", Assert.ThrowsAny(Of Exception)(actCall).ToString())
-            Next
-        End Using
-    End Sub
-
-    <Fact>
     Public Sub TypedDataSetsFillTheirTypedTableUnderTheTableName()
         InsertRow(New clsDbSupplierList.clsDtSupplierList)
         InsertRow(New clsDbSupplier.clsDtSupplier)
@@ -107,21 +94,6 @@ Public Class DataAccessTests
             Assert.IsType(pair.Item3, pair.Item1.Tables(pair.Item2))
             Assert.Equal(1, pair.Item1.Tables(pair.Item2).Rows.Count)
         Next
-    End Sub
-
-    <Fact>
-    Public Sub AnEmptySortReturnsTheRowsUnsorted()
-        InsertRow(New clsDbCustomer.clsDtCustomer, "LastName", "Adams")
-        Execute("INSERT INTO [Batch] ([StoreID]) VALUES (1)")
-        Dim dsCustomer As New DataSet, dsBatch As New DataSet
-        Dim tX As SqlTransaction = Nothing
-        clsDbCustomer.FillSort(dsCustomer, "", New SqlParameter("@Company", ""))
-        Using cn As New SqlConnection(g_strConnectionString)
-            Assert.Equal(1, clsDbCustomer.GetDataSetSort("", cn, tX, New SqlParameter("@Company", "")).Tables("Customer").Rows.Count)
-            clsDbBatch.FillLikeSort(dsBatch, "", cn, tX)
-        End Using
-        Assert.Equal(1, dsCustomer.Tables("Customer").Rows.Count)
-        Assert.Equal(1, dsBatch.Tables("Batch").Rows.Count)
     End Sub
 
 

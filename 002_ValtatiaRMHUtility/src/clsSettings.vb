@@ -55,8 +55,8 @@ Public Class clsSettings
     Public EDIErrorFolder As String = ""
 
     ''' <summary>
-    ''' FileMode.Create truncates an existing file. Every failure is swallowed, so callers get no
-    ''' signal that the save did not happen.
+    ''' FileMode.Create truncates an existing file. Any failure (folder or file not writable, file
+    ''' locked) is thrown on to the caller, so a save that did not happen is not taken as done.
     ''' </summary>
     Public Sub SaveSettings()
         Try
@@ -69,6 +69,7 @@ Public Class clsSettings
                 stream.Close()
             End Using
         Catch
+            Throw
         End Try
     End Sub
 
@@ -83,6 +84,7 @@ Public Class clsSettings
                 stream.Close()
             End Using
         Catch
+            Throw
         End Try
     End Sub
 
@@ -100,6 +102,7 @@ Public Class clsSettings
                 stream.Close()
             End Using
         Catch
+            Throw
         End Try
     End Sub
     Public Shared Sub SaveSettings(objSettings As clsSettings, strPath As String)
@@ -113,6 +116,7 @@ Public Class clsSettings
                 stream.Close()
             End Using
         Catch
+            Throw
         End Try
     End Sub
 

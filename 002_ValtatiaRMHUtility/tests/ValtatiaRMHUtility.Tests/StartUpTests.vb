@@ -95,6 +95,25 @@ Public Class StartUpTests
     End Sub
 
     <Fact>
+    Public Sub Configuration_SaveAndClose_ShowsTheErrorAndStaysOpen_WhenTheSettingsFileIsInUse()
+        Dim saved = KeepSettingsFile()
+        Try
+            Using lock As New FileStream(clsSettings.SettingsFile, FileMode.OpenOrCreate, FileAccess.Read, FileShare.None)
+                FormDriver.Run(Sub(d)
+                                   Using frm As New frmConfiguration()
+                                       frm.Show()
+                                       FormDriver.ClickTool(frm, "Save And Close")
+                                       Assert.Equal(DialogResult.None, frm.DialogResult)
+                                       Assert.StartsWith("Error: ", d.Messages.Single())
+                                   End Using
+                               End Sub)
+            End Using
+        Finally
+            RestoreSettingsFile(saved)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Configuration_TestDatabaseConnection_SaysSuccessOrFailure()
         Dim messages As List(Of String) = Nothing
         FormDriver.Run(Sub(d)

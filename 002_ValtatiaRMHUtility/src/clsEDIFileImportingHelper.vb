@@ -162,173 +162,180 @@ Public Class clsEDIFileImportingHelper
                     ' Here we must read specific column from csv file
                     ' That's why we need to read the csv file to datatable
                     Dim dt As DataTable = Valtatia.RMHUtility.clsMethods.ReadTextFileToDataTable(strFile, "WO", True)
-                    For iRow As Integer = 0 To dt.Rows.Count - 1
-                        Dim drData As DataRow = dt.Rows(iRow)
+                    ' The file's writes and item look-ups share one connection and transaction: a failure
+                    ' before the Commit leaves none of its rows behind, as closing the connection rolls back.
+                    Using scConnection As New SqlClient.SqlConnection(g_strConnectionString)
+                        scConnection.Open()
+                        Dim stTransaction As SqlClient.SqlTransaction = scConnection.BeginTransaction()
+                        For iRow As Integer = 0 To dt.Rows.Count - 1
+                            Dim drData As DataRow = dt.Rows(iRow)
 
-                        ' The VAT rate is fixed at 1 for the ship-to, the order and every entry.
-                        Dim iVATRate As Integer = 1
+                            ' The VAT rate is fixed at 1 for the ship-to, the order and every entry.
+                            Dim iVATRate As Integer = 1
 
-                        ' Appending "" turns a DBNull into an empty string. Code and Description
-                        ' are read without it, so a null in either fails the whole file.
-                        Dim strSO_CustomerID As String = drData("CustCode") & ""
-                        Dim strSO_Address As String = drData("Address") & ""
-                        Dim strSOD_ItemLookupCode As String = ""
-                        strSOD_ItemLookupCode = drData("Code")
+                            ' Appending "" turns a DBNull into an empty string. Code and Description
+                            ' are read without it, so a null in either fails the whole file.
+                            Dim strSO_CustomerID As String = drData("CustCode") & ""
+                            Dim strSO_Address As String = drData("Address") & ""
+                            Dim strSOD_ItemLookupCode As String = ""
+                            strSOD_ItemLookupCode = drData("Code")
 
-                        Dim strSOD_itemDescription1 As String = drData("Description")
-                        Dim dblSOD_quantity As Decimal = Valtatia.RMHUtility.clsMethods.ParseDecimal(drData("Qty"), -1)
-                        Dim dblSOD_Price As Decimal = Valtatia.RMHUtility.clsMethods.ParseDecimal(drData("Price"), 2)
+                            Dim strSOD_itemDescription1 As String = drData("Description")
+                            Dim dblSOD_quantity As Decimal = Valtatia.RMHUtility.clsMethods.ParseDecimal(drData("Qty"), -1)
+                            Dim dblSOD_Price As Decimal = Valtatia.RMHUtility.clsMethods.ParseDecimal(drData("Price"), 2)
 
-                        ' Adding Import Ship To 20250325
-                        Dim strShipToName As String = ""
-                        Dim strShipToCompany As String = ""
-                        Dim strShipToAddress As String = ""
-                        Dim strShipToCity As String = ""
-                        Dim strShipToState As String = ""
-                        ' The ship-to columns are optional. Fields read before a failing column
-                        ' keep their values, and the rest stay empty.
-                        If dt.Columns.Contains("dbo_ShipToName") Then
-                            Try
-                                strShipToName = drData("dbo_ShipToName") & ""
-                                strShipToCompany = drData("dbo_ShipToCompany") & ""
-                                strShipToAddress = drData("dbo_ShipToAddress") & ""
-                                strShipToCity = drData("dbo_ShipToCity") & ""
-                                strShipToState = drData("dbo_ShipToState") & ""
-                            Catch ex As Exception
+                            ' Adding Import Ship To 20250325
+                            Dim strShipToName As String = ""
+                            Dim strShipToCompany As String = ""
+                            Dim strShipToAddress As String = ""
+                            Dim strShipToCity As String = ""
+                            Dim strShipToState As String = ""
+                            ' The ship-to columns are optional. Fields read before a failing column
+                            ' keep their values, and the rest stay empty.
+                            If dt.Columns.Contains("dbo_ShipToName") Then
+                                Try
+                                    strShipToName = drData("dbo_ShipToName") & ""
+                                    strShipToCompany = drData("dbo_ShipToCompany") & ""
+                                    strShipToAddress = drData("dbo_ShipToAddress") & ""
+                                    strShipToCity = drData("dbo_ShipToCity") & ""
+                                    strShipToState = drData("dbo_ShipToState") & ""
+                                Catch ex As Exception
 
-                            End Try
-                        End If
+                                End Try
+                            End If
 
-                        ' Every row overwrites this value. The order is created with the first
-                        ' row's value, but the success text shows the last row's.
-                        strSO_CustOrder = drData("CustOrder") & ""
+                            ' Every row overwrites this value. The order is created with the first
+                            ' row's value, but the success text shows the last row's.
+                            strSO_CustOrder = drData("CustOrder") & ""
 
-                        ' Customer lookup and order creation run only for the first row, so the
-                        ' customer code on later rows is ignored. If the customer is not found,
-                        ' the file fails and is copied to the error folder.
-                        If iRow = 0 Then
-                            ' Must Verify if the Customer exists
-                            Dim dtCustomer As DataTable = clsDbCustomer.GetDataTable({New SqlClient.SqlParameter("@AccountNumber", strSO_CustomerID)})
-                            If dtCustomer.Rows.Count > 0 Then
-                                Dim iShipToID As Integer = 0
-                                Dim iCustomerID As Integer = dtCustomer.Rows(0)("ID")
-                                strCompanyName = dtCustomer.Rows(0)("Company")
-                                ' check if ship to name is not empty then we will save Ship To Name
-                                If strShipToName.Length > 0 Then
-                                    iShipToID = clsDbShipTo.Insert(strShipToAddress,
-                                                                   "",
-                                                                   strShipToCity,
-                                                                   strShipToCompany,
-                                                                   "",
-                                                                   iCustomerID,
-                                                                   0,
-                                                                   DateTime.Now,
-                                                                   strShipToName,
-                                                                   strShipToState,
-                                                                   iVATRate,
-                                                                   "",
-                                                                   "",
-                                                                   "",
-                                                                   "",
-                                                                   Guid.NewGuid())
+                            ' Customer lookup and order creation run only for the first row, so the
+                            ' customer code on later rows is ignored. If the customer is not found,
+                            ' the file fails and is copied to the error folder.
+                            If iRow = 0 Then
+                                ' Must Verify if the Customer exists
+                                Dim dtCustomer As DataTable = clsDbCustomer.GetDataTable({New SqlClient.SqlParameter("@AccountNumber", strSO_CustomerID)})
+                                If dtCustomer.Rows.Count > 0 Then
+                                    Dim iShipToID As Integer = 0
+                                    Dim iCustomerID As Integer = dtCustomer.Rows(0)("ID")
+                                    strCompanyName = dtCustomer.Rows(0)("Company")
+                                    ' check if ship to name is not empty then we will save Ship To Name
+                                    If strShipToName.Length > 0 Then
+                                        iShipToID = clsDbShipTo.Insert(scConnection, stTransaction, strShipToAddress,
+                                                                       "",
+                                                                       strShipToCity,
+                                                                       strShipToCompany,
+                                                                       "",
+                                                                       iCustomerID,
+                                                                       0,
+                                                                       DateTime.Now,
+                                                                       strShipToName,
+                                                                       strShipToState,
+                                                                       iVATRate,
+                                                                       "",
+                                                                       "",
+                                                                       "",
+                                                                       "",
+                                                                       Guid.NewGuid())
+
+                                    End If
+
+                                    dblOrder_ID = clsDbOrder.InsertOrder(scConnection, stTransaction, iVATRate,
+                                                               False,
+                                                               dtNow,
+                                                               intDayOfTheMonth,
+                                                               strSO_Address,
+                                                               iCustomerID,
+                                                               iShipToID,
+                                                               False,
+                                                               0,
+                                                               0,
+                                                               0,
+                                                               dtNow,
+                                                               dtNowPlus2Years,
+                                                               blnSO_Taxable,
+                                                               0,
+                                                               strSO_CustOrder,
+                                                               0,
+                                                                False, 0, "", "", 0,
+                                                               0, 0, 0, 0, 0, 0,
+                                                               Guid.NewGuid())
+                                Else
+                                    Throw New Exception("Customer not found: " & strSO_CustomerID)
+                                End If
+                            End If
+
+                            If dblOrder_ID > 0 Then
+                                ' Looking for the ItemLookupCode
+                                Dim drItem As DataTable = clsDbItem.GetDataTable(scConnection, stTransaction, {New SqlClient.SqlParameter("@ItemLookupCode", strSOD_ItemLookupCode)})
+
+                                ' Item codes not found in the catalogue are skipped without error and
+                                ' add nothing to the totals.
+                                If drItem.Rows.Count > 0 Then
+                                    Dim drData_Item As DataRow = drItem.Rows(0)
+                                    Dim iItemCode As Integer = CType(drData_Item("ID"), Integer)
+                                    Dim strDescription As String = CType(drData_Item("Description"), String)
+                                    Dim dblCost As Decimal = drData_Item("Cost")
+                                    Dim dblPrice As Decimal = drData_Item("Price")
+                                    Dim iDiscount As Integer = 0
+
+                                    Dim bItemIsTaxable As Boolean = drData_Item("Taxable")
+                                    Dim dblDiscountRate As Decimal = 0
+                                    Dim strColor As String = ""
+                                    ' The line amount uses the CSV price. The catalogue price and cost
+                                    ' are stored alongside it on the entry.
+                                    Dim dblTotal_Exc As Decimal = dblSOD_Price * dblSOD_quantity
+                                    Dim dblTax As Decimal = 0
+
+                                    If bItemIsTaxable Then
+                                        ' The order is marked taxable as soon as any one line is
+                                        ' taxable.
+                                        blnSO_Taxable = True
+                                        ' Tax is taken as one eleventh of the line amount, the tax
+                                        ' already contained in a price carrying 10%. For example, 2 ×
+                                        ' 55.00 = 110.00 gives 10.00.
+                                        dblTax = Valtatia.RMHUtility.clsMethods.ParseDecimal(dblTotal_Exc / 11, 2)
+                                    End If
+
+                                    ' Insert Sales Order Detail
+                                    clsDbOrderEntry.Insert(scConnection, stTransaction, dblCost,
+                                                                 iVATRate,
+                                                                 dblOrder_ID,
+                                                                 iItemCode,
+                                                                 dblPrice,
+                                                                 iDiscount,
+                                                                 dblSOD_Price,
+                                                                 dblSOD_quantity,
+                                                                 0,
+                                                                 bItemIsTaxable,
+                                                                 0,
+                                                                 strDescription,
+                                                                 dblDiscountRate,
+                                                                 dtNow,
+                                                                 strColor,
+                                                                 0,
+                                                                 0,
+                                                                 0,
+                                                                 dtNow,
+                                                                 False, 0,
+                                                                 Guid.NewGuid())
+
+                                    dblTotalValue += dblTotal_Exc
+                                    dblTotalTax += dblTax
 
                                 End If
 
-                                dblOrder_ID = clsDbOrder.InsertOrder(iVATRate,
-                                                           False,
-                                                           dtNow,
-                                                           intDayOfTheMonth,
-                                                           strSO_Address,
-                                                           iCustomerID,
-                                                           iShipToID,
-                                                           False,
-                                                           0,
-                                                           0,
-                                                           0,
-                                                           dtNow,
-                                                           dtNowPlus2Years,
-                                                           blnSO_Taxable,
-                                                           0,
-                                                           strSO_CustOrder,
-                                                           0,
-                                                            False, 0, "", "", 0,
-                                                           0, 0, 0, 0, 0, 0,
-                                                           Guid.NewGuid())
-                            Else
-                                Throw New Exception("Customer not found: " & strSO_CustomerID)
                             End If
+                        Next
+
+                        ' Totals are written only when auto tax calculation is on. Each Update call
+                        ' sets a single column.
+                        If dblOrder_ID > 0 And m_blnEDIAutoCalculateTax Then
+                            clsDbOrder.Update(scConnection, stTransaction, dblOrder_ID, New SqlClient.SqlParameter() {New SqlClient.SqlParameter("@Total", dblTotalValue)})
+                            clsDbOrder.Update(scConnection, stTransaction, dblOrder_ID, New SqlClient.SqlParameter() {New SqlClient.SqlParameter("@Tax", dblTotalTax)})
+                            clsDbOrder.Update(scConnection, stTransaction, dblOrder_ID, New SqlClient.SqlParameter() {New SqlClient.SqlParameter("@Taxable", blnSO_Taxable)})
                         End If
-
-                        If dblOrder_ID > 0 Then
-                            ' Looking for the ItemLookupCode
-                            Dim drItem As DataTable = clsDbItem.GetDataTable({New SqlClient.SqlParameter("@ItemLookupCode", strSOD_ItemLookupCode)})
-
-                            ' Item codes not found in the catalogue are skipped without error and
-                            ' add nothing to the totals.
-                            If drItem.Rows.Count > 0 Then
-                                Dim drData_Item As DataRow = drItem.Rows(0)
-                                Dim iItemCode As Integer = CType(drData_Item("ID"), Integer)
-                                Dim strDescription As String = CType(drData_Item("Description"), String)
-                                Dim dblCost As Decimal = drData_Item("Cost")
-                                Dim dblPrice As Decimal = drData_Item("Price")
-                                Dim iDiscount As Integer = 0
-
-                                Dim bItemIsTaxable As Boolean = drData_Item("Taxable")
-                                Dim dblDiscountRate As Decimal = 0
-                                Dim strColor As String = ""
-                                ' The line amount uses the CSV price. The catalogue price and cost
-                                ' are stored alongside it on the entry.
-                                Dim dblTotal_Exc As Decimal = dblSOD_Price * dblSOD_quantity
-                                Dim dblTax As Decimal = 0
-
-                                If bItemIsTaxable Then
-                                    ' The order is marked taxable as soon as any one line is
-                                    ' taxable.
-                                    blnSO_Taxable = True
-                                    ' Tax is taken as one eleventh of the line amount, the tax
-                                    ' already contained in a price carrying 10%. For example, 2 ×
-                                    ' 55.00 = 110.00 gives 10.00.
-                                    dblTax = Valtatia.RMHUtility.clsMethods.ParseDecimal(dblTotal_Exc / 11, 2)
-                                End If
-
-                                ' Insert Sales Order Detail
-                                clsDbOrderEntry.InsertOrderEntry(dblCost,
-                                                             iVATRate,
-                                                             dblOrder_ID,
-                                                             iItemCode,
-                                                             dblPrice,
-                                                             iDiscount,
-                                                             dblSOD_Price,
-                                                             dblSOD_quantity,
-                                                             0,
-                                                             bItemIsTaxable,
-                                                             0,
-                                                             strDescription,
-                                                             dblDiscountRate,
-                                                             dtNow,
-                                                             strColor,
-                                                             0,
-                                                             0,
-                                                             0,
-                                                             dtNow,
-                                                             False, 0,
-                                                             Guid.NewGuid())
-
-                                dblTotalValue += dblTotal_Exc
-                                dblTotalTax += dblTax
-
-                            End If
-
-                        End If
-                    Next
-
-                    ' Totals are written only when auto tax calculation is on. Each Update call
-                    ' sets a single column.
-                    If dblOrder_ID > 0 And m_blnEDIAutoCalculateTax Then
-                        clsDbOrder.Update(dblOrder_ID, New SqlClient.SqlParameter() {New SqlClient.SqlParameter("@Total", dblTotalValue)})
-                        clsDbOrder.Update(dblOrder_ID, New SqlClient.SqlParameter() {New SqlClient.SqlParameter("@Tax", dblTotalTax)})
-                        clsDbOrder.Update(dblOrder_ID, New SqlClient.SqlParameter() {New SqlClient.SqlParameter("@Taxable", blnSO_Taxable)})
-                    End If
+                        stTransaction.Commit()
+                    End Using
 
                     ' The file is counted as a success even when no order was created.
                     dblTotalSuccess += 1

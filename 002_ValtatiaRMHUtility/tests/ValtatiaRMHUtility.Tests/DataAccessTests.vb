@@ -38,9 +38,13 @@ Public Class DataAccessTests
     Public Sub OrderInsertReturnsItsIdentity_UpdateSetsTotalOnly()
         ' The values that clsEDIFileImportingHelper passes for a new order.
         Dim dtNow As New Date(2024, 5, 1, 10, 0, 0)
-        Dim intID = clsDbOrder.InsertOrder(3, False, dtNow, 2, "1 Main St", 7, 0, False, 0, 0, 0, dtNow, dtNow.AddDays(760), True, 0, "PO-1", 0, False, 0, "", "", 0, 0, 0, 0, 0, 0, 0, Guid.NewGuid())
+        Dim intID As Integer
+        Using cn As New SqlConnection(g_strConnectionString)
+            cn.Open()
+            intID = clsDbOrder.InsertOrder(cn, Nothing, 3, False, dtNow, 2, "1 Main St", 7, 0, False, 0, 0, 0, dtNow, dtNow.AddDays(760), True, 0, "PO-1", 0, False, 0, "", "", 0, 0, 0, 0, 0, 0, 0, Guid.NewGuid())
 
-        clsDbOrder.Update(intID, New SqlParameter() {New SqlParameter("@Total", 110D)})
+            clsDbOrder.Update(cn, Nothing, intID, New SqlParameter() {New SqlParameter("@Total", 110D)})
+        End Using
 
         Dim row = Query("SELECT [StoreID], [CustomerID], [ReferenceNumber], [Taxable], [Tax], [Total] FROM [Order] WHERE [ID] = " & intID).Rows(0)
         Assert.Equal(New Object() {3, 7, "PO-1", True, 0D, 110D}, row.ItemArray)

@@ -25,6 +25,8 @@ Public Class ServiceImportTests
         File.WriteAllText(Path.Combine(root, "in", "unknown.csv"), Header & vbCrLf & "C001,1 Main St,NOPE,Unknown,1,99,PO-2,,,,," & vbCrLf)
         File.WriteAllText(Path.Combine(root, "in", "bad.csv"), Header & vbCrLf & "C001,1 Main St" & vbCrLf)
         File.WriteAllText(Path.Combine(root, "in", "nocust.csv"), Header & vbCrLf & "C999,1 Main St,TAX1,Taxed,1,55,PO-3,,,,," & vbCrLf)
+        ' A good first row, then a row cut short after the Code (no Description): nothing of this file may stay.
+        File.WriteAllText(Path.Combine(root, "in", "partial.csv"), Header & vbCrLf & "C001,1 Main St,TAX1,Taxed,1,55,PO-4,Al Smith,Acme,3 Back St,Perth,WA" & vbCrLf & "C001,1 Main St,FREE1" & vbCrLf)
 
         helper.ImportWO()
 
@@ -33,9 +35,10 @@ Public Class ServiceImportTests
         Assert.Equal({"PO-1", 140D, 10D, True, 2}, {orders.Rows(0)(0), CDec(orders.Rows(0)(1)), CDec(orders.Rows(0)(2)), CBool(orders.Rows(0)(3)), CInt(orders.Rows(0)(5))})
         Assert.Equal({"PO-2", 0D, False, 0, 0}, {orders.Rows(1)(0), CDec(orders.Rows(1)(1)), CBool(orders.Rows(1)(3)), CInt(orders.Rows(1)(4)), CInt(orders.Rows(1)(5))})
         Assert.Equal(CInt(orders.Rows(0)(4)), CInt(Query("SELECT [ID] FROM [ShipTo] WHERE [Name] = 'Jo Bloggs'").Rows(0)(0)))
+        Assert.Equal({2, 1}, {CInt(Query("SELECT COUNT(*) FROM [OrderEntry]").Rows(0)(0)), CInt(Query("SELECT COUNT(*) FROM [ShipTo]").Rows(0)(0))})
         Assert.Empty(Directory.GetFiles(Path.Combine(root, "in")))
         Assert.Equal({"good.csv", "unknown.csv"}, Directory.GetFiles(Path.Combine(root, "done")).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(f) f))
-        Assert.Equal({"bad.csv", "nocust.csv"}, Directory.GetFiles(Path.Combine(root, "error")).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(f) f))
+        Assert.Equal({"bad.csv", "nocust.csv", "partial.csv"}, Directory.GetFiles(Path.Combine(root, "error")).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(f) f))
     End Sub
 
 

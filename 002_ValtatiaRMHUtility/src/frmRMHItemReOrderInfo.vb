@@ -156,7 +156,7 @@ Public Class frmRMHItemReOrderInfo
                         ' The worker must start before ShowDialog, because ShowDialog blocks until
                         ' RunWorkerCompleted closes the dialog.
                         m_frmWatingStatus = New frmWaitingStatus("Processing data. Please wait...", bgwProcess)
-                        bgwProcess.RunWorkerAsync()
+                        bgwProcess.RunWorkerAsync(gvData.Rows.GetFilteredInNonGroupByRows().Select(Function(r) CType(r.ListObject, DataRowView).Row).ToList())
                         m_frmWatingStatus.ShowDialog()
                     End If
             End Select
@@ -266,14 +266,16 @@ Public Class frmRMHItemReOrderInfo
                 ' of it is.
                 tnsUpdate = cnn.BeginTransaction("UpdateRestockLevel")
 
-                ' Only rows that pass the current grid filter are written. Rows hidden by the Find
-                ' box are left unchanged.
-                Dim intRowCount As Integer = gvData.Rows.GetFilteredInNonGroupByRows.Count
+                ' Only rows that passed the grid filter when the button was clicked are written.
+                ' The UI thread passes them in as DataRows. Rows hidden by the Find box are left
+                ' unchanged.
+                Dim lstRow As List(Of DataRow) = e.Argument
+                Dim intRowCount As Integer = lstRow.Count
                 For i As Integer = 0 To intRowCount - 1
-                    Dim row As UltraGridRow = gvData.Rows.GetFilteredInNonGroupByRows(i)
-                    Dim intID As Integer = CType(row.Cells("ID").Value, Integer)
-                    Dim strItemLookupCode As String = CType(row.Cells("ItemLookupCode").Value, String)
-                    Dim intSuggestRestockLevel As Integer = CType(row.Cells("SuggestedRestockLevel").Value, Integer)
+                    Dim row As DataRow = lstRow(i)
+                    Dim intID As Integer = CType(row("ID"), Integer)
+                    Dim strItemLookupCode As String = CType(row("ItemLookupCode"), String)
+                    Dim intSuggestRestockLevel As Integer = CType(row("SuggestedRestockLevel"), Integer)
                     'Reset to 0
                     Call clsDbItemDynamic.UpdateRestockLevel(cnn, tnsUpdate, -1, intID, 0, 0)
                     'Update to suggest restocklevel
@@ -297,14 +299,15 @@ Public Class frmRMHItemReOrderInfo
                 End Try
             End Using
         Catch ex As Exception
-            ' The exception travels as UserState so ProgressChanged can show it on the UI thread.
-            bgwProcess.ReportProgress(0, ex)
+            ' The exception travels as the result, so RunWorkerCompleted shows it once the wait
+            ' form has gone.
+            e.Result = ex
         End Try
     End Sub
 
     Private Sub bgwProcess_ProgressChanged(sender As Object, e As ProgressChangedEventArgs) Handles bgwProcess.ProgressChanged
-        ' A non-null UserState only comes from the catch in DoWork and signals an error, not
-        ' progress.
+        ' DoWork reports progress without a user state, so this worker never reaches the exception
+        ' branch.
         If e.UserState IsNot Nothing Then
             Dim ex As Exception = CType(e.UserState, Exception)
             MessageBox.Show(Me, ex.Message, "Error")
@@ -325,6 +328,7 @@ Public Class frmRMHItemReOrderInfo
             m_frmWatingStatus.Dispose()
             m_frmWatingStatus.Close()
         End If
-        Me.BeginInvoke(New MethodInvoker(Sub() MessageBox.Show("Done", "Information")))
+        Dim ex As Exception = e.Result
+        Me.BeginInvoke(New MethodInvoker(Sub() If ex Is Nothing Then MessageBox.Show("Done", "Information") Else MessageBox.Show(ex.Message, "Error")))
     End Sub
 End Class

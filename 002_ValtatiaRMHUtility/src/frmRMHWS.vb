@@ -131,7 +131,7 @@ Public Class frmRMHWS
                         ' ProgressChanged and RunWorkerCompleted read it. ShowDialog blocks here
                         ' until RunWorkerCompleted closes it.
                         m_frmWatingStatus = New frmWaitingStatus("Processing data. Please wait...", bgwProcess)
-                        bgwProcess.RunWorkerAsync()
+                        bgwProcess.RunWorkerAsync(gvData.Rows.GetFilteredInNonGroupByRows().Select(Function(r) CType(r.ListObject, DataRowView).Row).ToList())
                         'Wait
                         m_frmWatingStatus.ShowDialog()
                     End If
@@ -233,16 +233,17 @@ Public Class frmRMHWS
                 Dim SQLtran As SqlTransaction
                 SQLtran = m_SQLcon.BeginTransaction("UpdateRestockLevel")
 
-                ' Each pass re-reads the filtered rows by index, so the count taken here must
-                ' still match the grid while the loop runs. Progress is i * (100 / total): with 4
-                ' rows it reports 0, 25, 50 and 75, so it never reaches 100 inside the loop. With
-                ' no rows the loop is skipped and nothing is divided.
-                intTotal = gvData.Rows.GetFilteredInNonGroupByRows().Count()
+                ' The rows are the DataRows of the grid's filtered rows, passed in by the UI
+                ' thread. Progress is i * (100 / total): with 4 rows it reports 0, 25, 50 and 75,
+                ' so it never reaches 100 inside the loop. With no rows the loop is skipped and
+                ' nothing is divided.
+                Dim lstRow As List(Of DataRow) = e.Argument
+                intTotal = lstRow.Count
                 For i = 0 To intTotal - 1
-                    Dim Row As UltraGridRow = gvData.Rows.GetFilteredInNonGroupByRows()(i)
-                    Dim intID As Integer = CInt(Row.Cells("ID").Value)
-                    Dim strItemLookupCode As String = CStr(Row.Cells("ItemLookupCode").Value)
-                    Dim intSuggestedRestockLevel As Integer = CInt(Row.Cells("SuggestedRestockLevel").Value)
+                    Dim Row As DataRow = lstRow(i)
+                    Dim intID As Integer = CInt(Row("ID"))
+                    Dim strItemLookupCode As String = CStr(Row("ItemLookupCode"))
+                    Dim intSuggestedRestockLevel As Integer = CInt(Row("SuggestedRestockLevel"))
 
                     'Reset first
                     clsDbItemDynamic.UpdateRestockLevel(m_SQLcon, SQLtran, -1, intID, 0, 0)
@@ -265,9 +266,9 @@ Public Class frmRMHWS
             End Using
         Catch ex As Exception
             ' An error inside the loop skips the commit. Disposing the connection then ends the
-            ' uncommitted transaction. The exception travels as UserState so that the message box
-            ' runs on the UI thread.
-            bgwProcess.ReportProgress(0, ex)
+            ' uncommitted transaction. The exception travels as the result, so RunWorkerCompleted
+            ' shows it once the wait form has gone.
+            e.Result = ex
         End Try
     End Sub
     Private Sub bgwProcess_ProgressChanged(ByVal sender As Object, ByVal e As System.ComponentModel.ProgressChangedEventArgs) Handles bgwProcess.ProgressChanged
@@ -293,7 +294,8 @@ Public Class frmRMHWS
             m_frmWatingStatus.Dispose()
             m_frmWatingStatus.Close()
         End If
-        Me.BeginInvoke(New MethodInvoker(Sub() MessageBox.Show("Done", "Information")))
+        Dim ex As Exception = e.Result
+        Me.BeginInvoke(New MethodInvoker(Sub() If ex Is Nothing Then MessageBox.Show("Done", "Information") Else MessageBox.Show(ex.Message, "Error")))
     End Sub
 
 End Class

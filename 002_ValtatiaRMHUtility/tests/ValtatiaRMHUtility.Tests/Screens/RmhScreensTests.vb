@@ -81,6 +81,14 @@ Public Class RmhScreensTests
                 f.txtFilter.Text = "" : FormDriver.CallPrivate(f, "txtFilter_KeyUp", f.txtFilter, New KeyEventArgs(Keys.Back))
                 d.FilePath = export : d.Watch(f.SaveFileDialog1)
                 FormDriver.ClickTool(f, "Export Excel")
+                ' the server goes away after the list loaded: the error, not "Done", comes once the wait form has gone
+                Dim strConnection = g_strConnectionString
+                g_strConnectionString = "Data Source=127.0.0.1,1; Initial Catalog=HQ; User ID=sa; Password=standin; Connection Timeout=2"
+                FormDriver.ClickTool(f, "Fix ReStock Level")
+                Dim n = d.Messages.Count
+                d.WaitUntil(Function() d.Messages.Count > n)
+                g_strConnectionString = strConnection
+                Assert.StartsWith("Error: Snix_Connect", d.Messages.Skip(n).Single())
                 FormDriver.ClickTool(f, "Fix ReStock Level")
                 d.WaitFor("Information: Done")
                 f.btnResetFilter.PerformClick()
